@@ -444,6 +444,7 @@ Partial Public Class FormQueryRentadorNuovoComponente
             '---------------------------------------------
         End Try
         If Not ErroreAperturaConnessione Then
+            Try
             ' Qry Base
             '------------------
             '-----------------------------------------------------------------------------
@@ -566,7 +567,9 @@ Partial Public Class FormQueryRentadorNuovoComponente
             ' -----------------------------------------------------------------------------------
             ' ... Chiudo la connessione
             '---------------------------
+            Finally
             Connessione.Close()
+            End Try
             ' -----------------------------------------------------------------------------------
         Else
             ' MsgBox
