@@ -89,6 +89,7 @@ Partial Public Class FormQueryRentadorNuovoComponente
         Dim MsgBoxStr As String
         Dim LeggiProgressBar As Boolean
 
+        Try
         Errore = False
         Try
             SocDB.Open()
@@ -290,6 +291,8 @@ Partial Public Class FormQueryRentadorNuovoComponente
             MsgBox(My.Resources.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio & ": " & MsgBoxStr, MsgBoxStyle.OkOnly, My.Resources.Resources.Attenzione)
         End If
 
+        Finally
+        If SocDB IsNot Nothing Then SocDB.Close()
 
         ' Hide the bar only if this call made it visible.
         If LeggiProgressBar = True Then
@@ -298,6 +301,7 @@ Partial Public Class FormQueryRentadorNuovoComponente
 
         Albero.EndUpdate()
         Albero.Cursor = Cursors.Default
+        End Try
 
 
     End Sub
@@ -372,6 +376,7 @@ Partial Public Class FormQueryRentadorNuovoComponente
             MsgBoxStr = ex.Message
         End Try
         If Errore = False Then
+            Try
 
 
             ' Here operators are keyed by SIDOperatoreNT rather than SIDOperatore, so their nodes
@@ -481,7 +486,9 @@ Partial Public Class FormQueryRentadorNuovoComponente
 
 
             End If
+            Finally
             SocDB.Close()
+            End Try
 
 
         Else
