@@ -74,6 +74,7 @@ Partial Public Class FormQueryRentadorNuovoComponente
         ' Redraw is held back while the old children are removed and the new ones added. It is
         ' paired with EndUpdate at the end of the method, together with restoring the cursor.
         Albero.BeginUpdate()
+        Try
 
         'Legge il nome del server della struttura
         NomeServer = NodoPadre.Tag.NomeServer
@@ -416,6 +417,8 @@ Partial Public Class FormQueryRentadorNuovoComponente
 
         End If
 
+        Finally
+        If Connessione IsNot Nothing Then Connessione.Close()
         'Disabilita la ProgressBar
         If ProgressBarAttivata = True Then
             ' ProgressBarAttivata is True only when the bar was made visible above, so it is
@@ -426,6 +429,7 @@ Partial Public Class FormQueryRentadorNuovoComponente
         'Ripristina il cursore
         Albero.EndUpdate()
         Albero.Cursor = System.Windows.Forms.Cursors.Default
+        End Try
 
     End Sub
 
