@@ -186,6 +186,7 @@ Partial Public Class FormQueryRentadorNuovoComponente
         End Try
 
         If Not ErroreLettura = True Then
+            Try
 
             Stringa = "Select SIDFlag3, DescrizioneFlag3"
             Stringa = Stringa & " from TipiFlag3"
@@ -299,7 +300,9 @@ Partial Public Class FormQueryRentadorNuovoComponente
 
             End If
 
+            Finally
             Connessione.Close()
+            End Try
 
         Else
 
@@ -346,6 +349,7 @@ Partial Public Class FormQueryRentadorNuovoComponente
         ' Paired with EndUpdate at the end, which every branch below reaches, so the tree is
         ' redrawn once after all nodes are added.
         Albero.BeginUpdate()
+        Try
 
         NomeServer = NodoPadre.Tag.NomeServer
         NomeDataBase = NodoPadre.Tag.NomeDataBase
@@ -587,6 +591,8 @@ Partial Public Class FormQueryRentadorNuovoComponente
 
         End If
 
+        Finally
+        If Connessione IsNot Nothing Then Connessione.Close()
         ' Hide the bar only if this call showed it.
         If ProgressBarCaricamentoDatiAttiva Then
 
@@ -598,6 +604,7 @@ Partial Public Class FormQueryRentadorNuovoComponente
 
         ' Restores the cursor set to WaitCursor at the start, on every path that reaches the end.
         Albero.Cursor = Cursors.Default
+        End Try
 
     End Sub
 
