@@ -106,6 +106,7 @@ Partial Public Class Asset
         End Try
 
         If Not ErroreConnessione Then
+            Try
             SQL = "Select EstensioneFile, NoteEstensione"
             SQL += " from EstensioniFile"
             SQL += " order by EstensioneFile"
@@ -203,7 +204,9 @@ Partial Public Class Asset
                 Nodo.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.DOCUMENTO_VIETATO)
 
             End If
+            Finally
             Connessione.Close()
+            End Try
         Else
             MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio & ": " & ErroreConnessioneDescrizione, MsgBoxStyle.OkOnly, My.Resources.Attenzione)
         End If
