@@ -98,6 +98,7 @@ Partial Public Class Asset
 
         ' Connessione avvenuta
         If Errore = False Then
+            Try
 
             QueryString = "Select SoftwareProvider, DescrizioneSoftwareProvider"
             QueryString = QueryString & " from HardwareSoftwareProviders"
@@ -230,7 +231,9 @@ Partial Public Class Asset
 
             End If
 
+            Finally
             MiaConnessione.Close()
+            End Try
 
         Else
             ' On a failed connection no child node is added, so the parent shows neither the
@@ -285,6 +288,7 @@ Partial Public Class Asset
         ' There is no early exit, so the EndUpdate and MostraCursoreDefault calls below run on
         ' every path that does not throw.
         Albero.BeginUpdate()
+        Try
 
         NomeServer = CType(NodoPadre.Tag.NomeServer, String)
         NomeDataBase = CType(NodoPadre.Tag.NomeDataBase, String)
@@ -539,12 +543,13 @@ Partial Public Class Asset
 
             End If
 
-            MiaConnessione.Close()
-
         Else
             MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio & ": " & MessaggioErrore, MsgBoxStyle.OkOnly, My.Resources.Attenzione)
 
         End If
+
+        Finally
+        If Not MiaConnessione Is Nothing Then MiaConnessione.Close()
 
         ' The bar is hidden only when this method showed it.
         If ProgressBarCaricamentoDatiPresente = True Then
@@ -554,6 +559,7 @@ Partial Public Class Asset
         Albero.EndUpdate()
 
         RaiseEvent MostraCursoreDefault()
+        End Try
 
     End Sub
 
