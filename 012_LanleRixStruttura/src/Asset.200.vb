@@ -75,6 +75,7 @@ Partial Public Class Asset
         End Try
 
         If Not ErroreOpenConnection Then
+            Try
             StringaSQL = "Select SIDModuloStampa, DescrizioneModuloStampa"
             StringaSQL &= " from ModuliStampa"
             StringaSQL &= " where TipoModulo = @TipoModulo"
@@ -188,7 +189,9 @@ Partial Public Class Asset
                 Nodo.ImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_MODULO_STAMPA_VIETATO)
                 Nodo.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_MODULO_STAMPA_VIETATO)
             End If
+            Finally
             Connessione.Close()
+            End Try
         Else
             ' A failed open adds no node. Only the earlier access-denied nodes have been removed.
             MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio & ": " & DescrizioneErrore, MsgBoxStyle.OkOnly, My.Resources.Attenzione)
@@ -230,6 +233,7 @@ Partial Public Class Asset
         RaiseEvent MostraCursoreClessidra()
         ' Repainting is suspended while many nodes may be added or renamed.
         Albero.BeginUpdate()
+        Try
 
         NomeServer = NodoPadre.Tag.NomeServer
         NomeDataBase = NodoPadre.Tag.NomeDataBase
@@ -444,17 +448,19 @@ Partial Public Class Asset
                     Nodo.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_MODULO_STAMPA_VIETATO)
                 End If
             End If
-            Connessione.Close()
         Else
             ' A failed open adds no node, and the tree keeps whatever the cleanup left.
             MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio & ": " & DescrizioneErrore, MsgBoxStyle.OkOnly, My.Resources.Attenzione)
         End If
+        Finally
+        If Not Connessione Is Nothing Then Connessione.Close()
         ' The bar is hidden only if it was shown above.
         If ConteggioProgressBar Then
             ProgressBarCaricamentoDati_internal.Visible = False
         End If
         Albero.EndUpdate()
         RaiseEvent MostraCursoreDefault()
+        End Try
     End Sub
 
 End Class
