@@ -54,6 +54,7 @@ Partial Public Class Asset
         End Try
 
         If Not errConnessione Then
+            Try
 
             'Costuisco la Stringa SQL per caricare gli anni di scaricamento dei componenti
             If myVersioneDatabase < New Version(2, 5, 6) Then
@@ -199,7 +200,9 @@ Partial Public Class Asset
             End If
 
             'Chiusura della connessione
+            Finally
             myConnection.Close()
+            End Try
         Else
             MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio & ": " & MessaggioErrore, MsgBoxStyle.OkOnly, My.Resources.Attenzione)
         End If
