@@ -55,6 +55,7 @@ Partial Public Class Asset
 
         'Attivazione albero
         Albero.BeginUpdate()
+        Try
 
         'Recupera Informazioni Nodo Padre
         NomeServer = CStr(NodoPadre.Tag.NomeServer)
@@ -411,9 +412,6 @@ Partial Public Class Asset
 
             End If
 
-            'Chiude la connessione al database
-            ConnessioneSql.Close()
-
             'Errore
         Else
 
@@ -421,6 +419,10 @@ Partial Public Class Asset
             MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio & ": " & MessaggioErrore, , My.Resources.Attenzione)
 
         End If
+
+        Finally
+        'Chiude la connessione al database
+        If Not ConnessioneSql Is Nothing Then ConnessioneSql.Close()
 
         'Rimozione progress bar
         If EsisteProgressBar Then
@@ -433,6 +435,7 @@ Partial Public Class Asset
 
         'Ripristina cursore sfondo
         RaiseEvent MostraCursoreDefault()
+        End Try
 
     End Sub
 
