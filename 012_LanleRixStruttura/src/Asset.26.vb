@@ -61,6 +61,7 @@ Partial Public Class Asset
         End If
 
         Dim Connection As New SqlConnection(SP.StringaConnessione(NomeServer, NomeDataBase))
+        Try
         Dim myReader As SqlDataReader
         Dim Stm As String = ""
 
@@ -229,11 +230,11 @@ Partial Public Class Asset
                     Figlio.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_CENTROCOSTO_VIETATO)
                 End If
             End If
-
-            Connection.Close()
         Else
             MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio & ": " & OpenMessage, MsgBoxStyle.OkOnly, My.Resources.Attenzione)
         End If
+        Finally
+        Connection.Close()
         ' The bar is hidden only when this call made it visible.
         If LineStartAuto Then
             ProgressBarCaricamentoDati_internal.Visible = False
@@ -242,6 +243,7 @@ Partial Public Class Asset
         Albero.EndUpdate()
 
         RaiseEvent MostraCursoreDefault()
+        End Try
 
     End Sub
 
@@ -279,6 +281,7 @@ Partial Public Class Asset
         End Try
 
         If Not OpenError Then
+            Try
             Stm = "Select SIDCentroCosto, DescrizioneCentroCosto"
             Stm = Stm & " from CentriCosto"
             Stm = Stm & " where SIDOrganizzazione = @SIDOrganizzazione"
@@ -360,7 +363,9 @@ Partial Public Class Asset
                 Figlio.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_CENTROCOSTO_VIETATO)
             End If
 
+            Finally
             Connection.Close()
+            End Try
         Else
             ' On a failed connection no node is added or changed, and the user only sees the
             ' message box.
