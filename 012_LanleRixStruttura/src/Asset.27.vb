@@ -37,6 +37,7 @@ Partial Public Class Asset
     RaiseEvent MostraCursoreClessidra()
 
     Albero.BeginUpdate()
+    Try
 
     s_NomeServer = NodoPadre.Tag.NomeServer
     s_NomeDatabase = NodoPadre.Tag.NomeDataBase
@@ -329,13 +330,14 @@ Partial Public Class Asset
 
       End If
 
-      Cn.Close()
-
     Else
 
       MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio & ": " & s_MessaggioErrore, MsgBoxStyle.OkOnly, My.Resources.Attenzione)
 
     End If
+
+    Finally
+    If Not Cn Is Nothing Then Cn.Close()
 
     ' The bar is hidden only if this call made it visible.
     If ProgressBarVisibile Then
@@ -345,6 +347,7 @@ Partial Public Class Asset
     ' path reach it.
     Albero.EndUpdate()
     RaiseEvent MostraCursoreDefault()
+    End Try
 
   End Sub
 
@@ -395,6 +398,7 @@ Partial Public Class Asset
     End Try
 
     If Not b_Errore Then
+      Try
 
       '*** Prepara lo statement
 
@@ -518,7 +522,9 @@ Partial Public Class Asset
 
       End If
 
+      Finally
       Cn.Close()
+      End Try
 
     Else
 
