@@ -73,6 +73,7 @@ Partial Public Class Asset
         ' Paired with EndUpdate at the end of the method, so the nodes are added and removed
         ' without a redraw for each one.
         Albero.BeginUpdate()
+        Try
         NomeServer = NodoPadre.Tag.NomeServer
         NomeDatabase = NodoPadre.Tag.NomeDataBase
         ConfigurazioneLanleRix = NodoPadre.Tag.ConfigurazioneLanleRix
@@ -246,18 +247,19 @@ Partial Public Class Asset
 
             End If
 
-            ' Closed only on the path where Open succeeded.
-            ConnessioneDB.Close()
         Else
             ' Only a failure to open the connection reaches the user as a dialog.
             MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio & ": " & erroreMessaggio, MsgBoxStyle.OkOnly, My.Resources.Attenzione)
         End If
+        Finally
+        If Not ConnessioneDB Is Nothing Then ConnessioneDB.Close()
 
         ' ConBarraCaricamentoDati is set only when a progress bar was present and made visible, so
         ' this hides only a bar this call showed.
         If ConBarraCaricamentoDati Then ProgressBarCaricamentoDati_internal.Visible = False
         Albero.EndUpdate()
         RaiseEvent MostraCursoreDefault()
+        End Try
     End Sub
 
     ''' <summary>
@@ -323,6 +325,7 @@ Partial Public Class Asset
         End Try
 
         If Not erroreSQL Then
+            Try
             sSQL = "Select SIDFornitore, DescrizioneFornitore"
             sSQL = sSQL & " from Fornitori"
             sSQL = sSQL & " where SIDOrganizzazione = @SIDOrganizzazione"
@@ -397,7 +400,9 @@ Partial Public Class Asset
                 nodo.ImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_FORNITORE_VIETATO)
                 nodo.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_FORNITORE_VIETATO)
             End If
+            Finally
             ConnessioneDB.Close()
+            End Try
         Else
             MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio & ": " & erroreMessaggio, MsgBoxStyle.OkOnly, My.Resources.Attenzione)
         End If
