@@ -90,6 +90,7 @@ Partial Public Class Asset
         ' Errore is shared by the open and the query steps. Once it is set, later steps are
         ' skipped.
         If Errore = False Then
+            Try
 
             ' Carica Fornitori 3.5.0
             Sql = "Select SIDFornitore, DescrizioneFornitore, SwDisabled"
@@ -318,7 +319,9 @@ Partial Public Class Asset
             End If
 
             ' The connection is closed whether or not the query succeeded.
+            Finally
             SqlConn.Close()
+            End Try
 
         Else
             ' When the connection cannot be opened, only a message box is shown and the tree is
