@@ -61,6 +61,7 @@ Partial Public Class Asset
         ' and is reached on every path, because every database call below catches its own
         ' exception.
         Albero.BeginUpdate()
+        Try
         ' Tag is read late-bound, so a parent tag that lacks any of these members fails at run
         ' time, not at compile time.
         NomeServer = NodoPadre.Tag.NomeServer
@@ -624,19 +625,19 @@ Partial Public Class Asset
                     NodoFornitore.SelectedImageIndex = Icone.ImageListDinamica.Images.IndexOfKey(Icone.IMMAGINE_FORNITORE_VIETATO)
                 End If
             End If
-            ' Every reader has been closed by this point on all paths, including the ones where a
-            ' query failed.
-            Connessione.Close()
         Else
             ' Only a failed open reaches this message. Query failures are shown as access-denied
             ' nodes instead.
             MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio & ": " & DescrizioneErrore, MsgBoxStyle.OkOnly, My.Resources.Attenzione)
         End If
+        Finally
+        If Not Connessione Is Nothing Then Connessione.Close()
         ' The bar is hidden only when this method showed it.
         If VisualizzaBarraCaricamento Then ProgressBarCaricamentoDati_internal.Visible = False
         Albero.EndUpdate()
         'Visualizza il cursore di default...
         RaiseEvent MostraCursoreDefault()
+        End Try
     End Sub
 #End Region
 End Class
