@@ -12,7 +12,7 @@ Public Class Issue68AssetDialoghiTest
     ' hardware of a type of workstation (Asset.56), the transfers of a room's workstations (Asset.14),
     ' the 2.5 composition chart (Asset.36), the 3.5 service-level chart
     ' (Asset_ImpostaParametriAssetEAvvioBackupDB) and the rating chart (Asset.43) are disposed once
-    ' the item ends (a dialog is answered OK, and Cancel when shown again).
+    ' the item ends (each showing of a dialog is answered OK, and Cancel if it stays open).
     <Xunit.Theory>
     <Xunit.InlineData("CTMenuStripAssetProprietà", "GraficoBackLog", "3.5.1")>
     <Xunit.InlineData("CTMenuStripAssetElencoTicketChiusi", "Organizzazione250", "2.5.0")>
@@ -43,27 +43,9 @@ Public Class Issue68AssetDialoghiTest
         Issue31AlberoTest.ConAlbero(Sub(Struttura)
                                         Dim Titolo As String = Nothing
                                         AddHandler Struttura.RichiestaQueryChiamateChiuse250, Sub(NomeServer, NomeDataBase, Attesa, Versione, Conta1, Conta2, Conta3, Elenco1, Elenco2, Elenco3, NomeQuery) Titolo = NomeQuery
-                                        Struttura.Albero.SelectedNode = Issue31AlberoTest.Nodo(Struttura.Albero.Nodes, "Flag1Hardware", "2.5.0")
-                                        Conferma(AddressOf Struttura.EnumeraChiamateChiuse250)
+                                        Issue31AlberoTest.Clic(Issue31AlberoTest.Nodo(Struttura.Albero.Nodes, "Flag1Hardware", "2.5.0"), "CTMenuStripAssetElencoTicketChiusi", DialogResult.Yes)
                                         Xunit.Assert.StartsWith("Elenco chiamate chiuse per flag ", Titolo)
                                     End Sub)
-    End Sub
-
-    ' Runs Azione answering each showing of the modal windows it opens: OK where there is one, else Yes.
-    Private Shared Sub Conferma(Azione As Action)
-        Dim Risposte As New List(Of Form)
-        Using Orologio As New Timer With {.Interval = 50}
-            AddHandler Orologio.Tick, Sub()
-                                          For Each F As Form In Application.OpenForms.Cast(Of Form)().Where(Function(A) A.Modal AndAlso A.Visible AndAlso Not Risposte.Contains(A)).ToList()
-                                              Risposte.Add(F)
-                                              AddHandler F.VisibleChanged, Sub() If Not F.Visible Then Risposte.Remove(F)
-                                              Dim OK = F.Controls.Find("ButtonOK", True)
-                                              F.BeginInvoke(New MethodInvoker(Sub() If OK.Length > 0 Then DirectCast(OK(0), Button).PerformClick() Else F.DialogResult = DialogResult.Yes))
-                                          Next
-                                      End Sub
-            Orologio.Start()
-            Azione()
-        End Using
     End Sub
 
 End Class
