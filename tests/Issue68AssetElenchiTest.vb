@@ -4,8 +4,9 @@ Imports System.Windows.Forms
 Imports LanleRix.Forms
 
 ''' <summary>
-''' Issue 68, the mends of 012 Asset's list requests (Asset.72 to Asset.74) that a run without SQL
-''' Server can show: the condition the list passes on for its elements.
+''' Issue 68, the mends of 012 Asset's list requests (Asset.72 to Asset.74, Asset.Caricamenti) that a
+''' run without SQL Server can show: the condition the list passes on for its elements, the joins of
+''' the organisation export.
 ''' </summary>
 Public Class Issue68AssetElenchiTest
 
