@@ -402,17 +402,17 @@ Partial Public Class Asset
         Else
             MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio & ": " & MessaggioErrore, MsgBoxStyle.OkOnly, My.Resources.Attenzione)
         End If
+        Finally
+            If RecordLetti IsNot Nothing Then RecordLetti.Close()
+            If Connessione IsNot Nothing Then Connessione.Close()
         ' The bar is hidden only when this call made it visible.
         If ProgressBarOperativa = True Then
             ProgressBarCaricamentoDati_internal.Visible = False
         End If
 
-        Finally
-            If RecordLetti IsNot Nothing Then RecordLetti.Close()
-            If Connessione IsNot Nothing Then Connessione.Close()
-            Albero.EndUpdate()
+        Albero.EndUpdate()
 
-            RaiseEvent MostraCursoreDefault()
+        RaiseEvent MostraCursoreDefault()
         End Try
     End Sub
 
