@@ -310,13 +310,13 @@ Partial Public Class Asset
             ' access-denied nodes in the tree.
             MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio & ": " & Messaggio, MsgBoxStyle.OkOnly, My.Resources.Attenzione)
         End If
-        ' The bar is hidden only if this method made it visible.
-        If ProgressBarAttiva Then ProgressBarCaricamentoDati_internal.Visible = False
         Finally
             If Dr IsNot Nothing AndAlso Not Dr.IsClosed Then Dr.Close()
             If Cn IsNot Nothing Then Cn.Close()
-            Albero.EndUpdate()
-            RaiseEvent MostraCursoreDefault()
+        ' The bar is hidden only if this method made it visible.
+        If ProgressBarAttiva Then ProgressBarCaricamentoDati_internal.Visible = False
+        Albero.EndUpdate()
+        RaiseEvent MostraCursoreDefault()
         End Try
     End Sub
 
