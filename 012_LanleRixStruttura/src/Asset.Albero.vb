@@ -216,15 +216,15 @@ Partial Public Class Asset
             ' access-denied nodes.
             MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio & ": " & MessaggioConnessione, MsgBoxStyle.OkOnly, My.Resources.Attenzione)
         End If
+        Finally
+            If DataReaderDB IsNot Nothing AndAlso Not DataReaderDB.IsClosed Then DataReaderDB.Close()
+            If ConnessioneDB IsNot Nothing Then ConnessioneDB.Close()
         ' The bar was made visible only when it existed, so it is hidden under the same condition.
         If ProgressBarDisponibile = True Then
             ProgressBarCaricamentoDati_internal.Visible = False
         End If
-        Finally
-            If DataReaderDB IsNot Nothing AndAlso Not DataReaderDB.IsClosed Then DataReaderDB.Close()
-            If ConnessioneDB IsNot Nothing Then ConnessioneDB.Close()
-            Albero.EndUpdate()
-            RaiseEvent MostraCursoreDefault()
+        Albero.EndUpdate()
+        RaiseEvent MostraCursoreDefault()
         End Try
     End Sub
     ''' <summary>
