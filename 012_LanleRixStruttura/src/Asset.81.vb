@@ -290,12 +290,13 @@ Partial Public Class Asset
             Else
 
                 Dim NumeroProgressivoSito As Integer = 0
-                ' Only the first read is wrapped in Try; an exception from a later read in the
-                ' loop reaches the caller.
+                ' Only the first read is wrapped in Try; an exception from it, as from a later read
+                ' in the loop, reaches the caller.
                 Try
                     ReturnSiti = MetodiRemoti20.LeggiSito(StringaShareLanleRixConnect, NumeroProgressivoSito, SitoConnettoreLanleRix)
                 Catch Eccezzione As Exception
                     Dim SS As String = Eccezzione.Message
+                    Throw
                 End Try
                 If ReturnSiti = LanleRixCon.MetodiRemoti.ReturnGestioneSiti.LETTURA_SITO_ESEGUITA Then
                     NodoFiglioLanleRix = NodoPadre.Nodes.Add(SitoConnettoreLanleRix.StringaEstesa) 'crea il nodo figlio
