@@ -44,6 +44,7 @@ Partial Public Class SfogliaStruttura
         End Try
 
         If ErroreInConnessione = False Then
+            Try
 
             SQLQuery = "Select SIDGruppoDiServizi, DescrizioneGruppoDiServizi"
             SQLQuery = SQLQuery + " from SEGruppiDiServizi"
@@ -127,7 +128,9 @@ Partial Public Class SfogliaStruttura
                 NodoNuovo.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_GRUPPO_SERVIZI_VIETATO)
             End If
 
+            Finally
             Connessione.Close()
+            End Try
 
         Else
 
@@ -183,6 +186,7 @@ Partial Public Class SfogliaStruttura
 		Dim SQLQuery As String
 		Dim CaricaBarra As Boolean
 
+		Try
 		Connessione = New SqlClient.SqlConnection(LogiXSP_internal.StringaConnessione(NomeServer_internal, NomeDataBase_internal))
 		Try
 			Connessione.Open()
@@ -369,19 +373,20 @@ Partial Public Class SfogliaStruttura
 
 			End If
 
-			Connessione.Close()
-
 		Else
 
 			MsgBox(My.Resources.Errore_durante_la_connessione_al_database + ". " + My.Resources.Il_sistema_ha_risposto_con_il_messaggio + ": " + MessaggioSistema, MsgBoxStyle.OkOnly, My.Resources.Attenzione)
 
 		End If
+		Finally
+		If Not Connessione Is Nothing Then Connessione.Close()
 
 		If CaricaBarra Then
 			ProgressBarCaricamentoDati.Visible = False
 		End If
 
 		Albero.EndUpdate()
+		End Try
 
 	End Sub
 
@@ -419,6 +424,7 @@ Partial Public Class SfogliaStruttura
 		End Try
 
 		If ErroreInConnessione = False Then
+			Try
 
 			SQLQuery = "Select SIDServizioEnterprise, DescrizioneServizioEnterprise"
 			SQLQuery = SQLQuery + " from SEGruppiDiServiziServiziEnterprise"
@@ -499,7 +505,9 @@ Partial Public Class SfogliaStruttura
 				NodoNuovo.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_SERVIZIO_ENTERPRISE_VIETATO)
 			End If
 
+			Finally
 			Connessione.Close()
+			End Try
 
 		Else
 
