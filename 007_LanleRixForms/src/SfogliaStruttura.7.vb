@@ -47,6 +47,7 @@ Partial Public Class SfogliaStruttura
         'Inibisco la proprietà di aggiornamento dell'albero in modo da non farlo aggiornare
         'automaticamente ogni volta che aggiungo un nodo
         Albero.BeginUpdate()
+        Try
 
         'Memorizzo la configurazione LanleRix in modo da associarla ai nuovi nodi
         ConfigurazioneLanleRix = NodoPadre.Tag.ConfigurazioneLanleRix
@@ -227,17 +228,19 @@ Partial Public Class SfogliaStruttura
                     NuovoNodo.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_GRUPPO_SERVIZI_VIETATO)
                 End If
             End If
-            ' Closing the connection also closes any reader still open on it.
-            Connessione.Close()
         Else
             MsgBox(My.Resources.Errore_durante_la_connessione_al_database & ". " & My.Resources.Il_sistema_ha_risposto_con_il_messaggio & ": " & DescrizioneErrore, MsgBoxStyle.OkOnly, My.Resources.Attenzione)
         End If
+        Finally
+        ' Closing the connection also closes any reader still open on it.
+        If Not Connessione Is Nothing Then Connessione.Close()
         ' The bar is hidden only if this call made it visible.
         If SwAggiornamentoProgressBar = True Then
             ProgressBarCaricamentoDati.Visible = False
         End If
         'Riabilita la proprietà di aggiornamento dell'albero dopo aver popolato i nodi
         Albero.EndUpdate()
+        End Try
     End Sub
 
     ''' <summary>
@@ -273,6 +276,7 @@ Partial Public Class SfogliaStruttura
 
         'Visualizza i Fornitori presenti nella rete
         If VerificaErrore = False Then
+            Try
             Sql = "Select SIDFornitore, DescrizioneFornitore, SwDisabled"
             Sql = Sql & " from Fornitori"
             Sql = Sql & " where SIDOrganizzazione = @SIDOrganizzazione"
@@ -345,7 +349,9 @@ Partial Public Class SfogliaStruttura
                 NuovoNodo.ImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_FORNITORE_VIETATO)
                 NuovoNodo.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_FORNITORE_VIETATO)
             End If
+            Finally
             Connessione.Close()
+            End Try
         Else
             MsgBox(My.Resources.Errore_durante_la_connessione_al_database & ". " & My.Resources.Il_sistema_ha_risposto_con_il_messaggio & ": " & DescrizioneErrore, MsgBoxStyle.OkOnly, My.Resources.Attenzione)
         End If
