@@ -42,6 +42,7 @@ Partial Public Class SfogliaStruttura
         ' Set before loading, so the node counts as opened even if the load fails.
         NodoPadre.Tag.NodoAperto = True
         Albero.BeginUpdate()
+        Try
 
         ' Copied into every supplier node, which passes it on to its contract nodes.
         ConfigurazioneLanleRix = NodoPadre.Tag.ConfigurazioneLanleRix
@@ -355,12 +356,13 @@ Partial Public Class SfogliaStruttura
                     Nodo.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_FORNITORE_VIETATO)
                 End If
             End If
-            ConnessioneDB.Close()
         Else
             MsgBox(My.Resources.Errore_durante_la_connessione_al_database & ". " &
                    My.Resources.Il_sistema_ha_risposto_con_il_messaggio &
                    ": " & MessaggioErrore, MsgBoxStyle.OkOnly, My.Resources.Attenzione)
         End If
+        Finally
+        If Not ConnessioneDB Is Nothing Then ConnessioneDB.Close()
         ' The bar is hidden only when this call showed it.
         If IndicatoreProgressBar Then
             ProgressBarCaricamentoDati.Visible = False
@@ -368,6 +370,7 @@ Partial Public Class SfogliaStruttura
         ' Pairs with BeginUpdate at the start. Every path must reach this line, or the tree stops
         ' repainting.
         Albero.EndUpdate()
+        End Try
 
     End Sub
 
@@ -411,6 +414,7 @@ Partial Public Class SfogliaStruttura
             MessaggioErrore = ex.Message
         End Try
         If Not Errore Then
+            Try
 
             Query = "Select SIDContratto, DescrizioneContratto, SwDisabled"
             Query = Query & " from Contratti"
@@ -491,7 +495,9 @@ Partial Public Class SfogliaStruttura
 
             End If
 
+            Finally
             ConnessioneDB.Close()
+            End Try
         Else
             MsgBox(My.Resources.Errore_durante_la_connessione_al_database &
                    ". " & My.Resources.Il_sistema_ha_risposto_con_il_messaggio &
