@@ -72,6 +72,7 @@ Partial Public Class SfogliaStruttura
 
         'Disabilita il ridisegno del controllo albero
         Albero.BeginUpdate()
+        Try
 
         'Carica impostazioni di configurazione
         ConfigurazioneLanleRix = NodoPadre.Tag.ConfigurazioneLanleRix
@@ -521,10 +522,6 @@ Partial Public Class SfogliaStruttura
 
             End If
 
-            ' Each reader is closed before the next command runs on the same connection. By this
-            ' point only the connection is still open.
-            cn.Close()
-
         Else
 
             'Errore di comunicazione con il database
@@ -535,6 +532,8 @@ Partial Public Class SfogliaStruttura
                    My.Resources.Attenzione)
 
         End If
+        Finally
+        If Not cn Is Nothing Then cn.Close()
 
         ' The bar is hidden only when this call showed it, so a bar hidden from the start stays
         ' untouched.
@@ -545,6 +544,7 @@ Partial Public Class SfogliaStruttura
         'Abilita l'aggiornamento del controllo Albero
         'ed esegue il ridisegno completo
         Albero.EndUpdate()
+        End Try
 
     End Sub
 
@@ -591,6 +591,7 @@ Partial Public Class SfogliaStruttura
         'l'elenco delle aree presenti nell'organizzazione attuale 
         If Not SwErroreDiConnessione = True _
             Then
+            Try
 
             sSQL = "Select SIDArea, DescrizioneArea"
             sSQL = sSQL & " from Aree"
@@ -707,7 +708,9 @@ Partial Public Class SfogliaStruttura
             End If
 
             'Chiude una connessione eventualmente aperta
+            Finally
             cn.Close()
+            End Try
 
         Else
 
