@@ -245,6 +245,7 @@ Partial Public Class SfogliaStruttura
         End Try
 
         If datConOpen = False Then
+            Try
             'se la connessione viene correttamente aperta allora effettuiamo le select, etc...
             strDescrizioneComando = "Select SIDPostazione, DescrizionePostazione"
             strDescrizioneComando = strDescrizioneComando + " from Postazioni"
@@ -350,7 +351,9 @@ Partial Public Class SfogliaStruttura
             End If
 
             ' This runs only when the open succeeded.
+            Finally
             Connessione.Close()
+            End Try
         Else
             ' On a failed open the room is left without children.
             MsgBox(My.Resources.Errore_durante_la_connessione_al_database _
