@@ -50,6 +50,7 @@ Partial Public Class SfogliaStruttura
         ' Painting stays suspended until EndUpdate at the end, which every branch below falls
         ' through to.
         Albero.BeginUpdate()
+        Try
         c = NodoPadre.Tag.ConfigurazioneLanleRix
         ' NodoVuoto children are dropped before reloading, such as the access-denied node from an
         ' earlier failed open. Workstation nodes are kept and matched by SIDPostazione below
@@ -296,8 +297,6 @@ Partial Public Class SfogliaStruttura
                     Nodo.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_POSTAZIONE_VIETATA)
                 End If
             End If
-            '
-            Connessione.Close()
         Else
             ' Only a connection failure shows a message box; a failed query shows up as the red
             ' access-denied node instead.
@@ -305,11 +304,14 @@ Partial Public Class SfogliaStruttura
                    MsgBoxStyle.OkOnly, _
                    My.Resources.Attenzione)
         End If
+        Finally
+        If Not Connessione Is Nothing Then Connessione.Close()
         '
         If ErroreStoredProcedure Then
             ProgressBarCaricamentoDati.Visible = False
         End If
         Albero.EndUpdate()
+        End Try
         '
     End Sub
 
