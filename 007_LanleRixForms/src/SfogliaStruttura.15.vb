@@ -58,6 +58,7 @@ Partial Public Class SfogliaStruttura
         End Try
 
         If StarErrore = False Then
+            Try
 
             ' ricerco prima interno
             IstruzioneSql = "Select SIDPostazione, SIDTipoPostazione, DescrizionePostazione"
@@ -170,7 +171,9 @@ Partial Public Class SfogliaStruttura
                 Nodo_Work.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_POSTAZIONE_VIETATA)
             End If
 
+            Finally
             ConnessioneSql.Close()
+            End Try
         Else
             ' MyErrore here always holds the message from the failed Open.
             Call MsgBox(My.Resources.Errore_durante_la_connessione_al_database + ". " + My.Resources.Il_sistema_ha_risposto_con_il_messaggio + ": " + MyErrore, MsgBoxStyle.OkOnly, My.Resources.Attenzione)
