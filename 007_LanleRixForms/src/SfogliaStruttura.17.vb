@@ -59,6 +59,7 @@ Partial Public Class SfogliaStruttura
         End Try
 
         If Errore = False Then
+            Try
 
             StringaQuery = "Select SIDOrganizzazione, SIDPostazione, SIDHardware, SIDTipoHardware"
             StringaQuery = StringaQuery & " from Hardware"
@@ -174,7 +175,9 @@ Partial Public Class SfogliaStruttura
                 NodoHardware.SelectedImageIndex = Me.Icone_internal.ImageListDinamica.Images.IndexOfKey(Me.Icone_internal.IMMAGINE_ICONA_IGNOTO_VIETATO)
             End If
 
+            Finally
             ConnessioneAlDB.Close()
+            End Try
         Else
             MsgBox(My.Resources.Errore_di_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio & ": " & MessaggeriDiErrore, MsgBoxStyle.OkOnly, My.Resources.Attenzione)
         End If
@@ -218,6 +221,7 @@ Partial Public Class SfogliaStruttura
         ' leave the tree frozen.
         NodoPadre.Tag.NodoAperto = True
         Me.Albero.BeginUpdate()
+        Try
 
         ConfigurazioneLanleRix = NodoPadre.Tag.ConfigurazioneLanleRix
 
@@ -424,12 +428,11 @@ Partial Public Class SfogliaStruttura
                     NodoArea.SelectedImageIndex = Me.Icone_internal.ImageListDinamica.Images.IndexOfKey(Me.Icone_internal.IMMAGINE_AREA_VIETATA)
                 End If
             End If
-
-            ' The connection is closed only after every command on it has finished.
-            ConnessioneAlDB.Close()
         Else
             MsgBox(My.Resources.Errore_durante_la_connessione_al_database & ". " & My.Resources.Il_sistema_ha_risposto_con_il_messaggio & ": " & MessaggeriDiErrore, MsgBoxStyle.OkOnly, My.Resources.Attenzione)
         End If
+        Finally
+        If Not ConnessioneAlDB Is Nothing Then ConnessioneAlDB.Close()
 
         ' The bar is hidden only when it was shown; a control without a progress bar never touches
         ' it.
@@ -438,6 +441,7 @@ Partial Public Class SfogliaStruttura
         End If
 
         Me.Albero.EndUpdate()
+        End Try
     End Sub
 
 End Class
