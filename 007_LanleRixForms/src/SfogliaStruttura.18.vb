@@ -45,6 +45,7 @@ Partial Public Class SfogliaStruttura
         ' BeginUpdate stops repainting while nodes are removed and added. It must be paired with
         ' the EndUpdate at the end of the method.
         Me.Albero.BeginUpdate()
+        Try
 
         ConfigNodoPadre = NodoPadre.Tag.ConfigurazioneLanleRix
 
@@ -268,14 +269,13 @@ Partial Public Class SfogliaStruttura
                 End If
 
             End If
-
-            ' The connection is closed only on the path where Open succeeded.
-            ConnessioneAlDb.Close()
         Else
             ' The message box appears only when Open fails. Query failures are shown as red nodes
             ' in the tree instead.
             MsgBox(My.Resources.Errore_durante_la_connessione_al_database & ". " & My.Resources.Il_sistema_ha_risposto_con_il_messaggio & ": " & ErroreMessaggio, MsgBoxStyle.OkOnly, My.Resources.Attenzione)
         End If
+        Finally
+        If Not ConnessioneAlDb Is Nothing Then ConnessioneAlDb.Close()
 
         ' The bar is hidden only when this method showed it.
         If gestisciProgressBar Then
@@ -283,6 +283,7 @@ Partial Public Class SfogliaStruttura
         End If
 
         Me.Albero.EndUpdate()
+        End Try
 
     End Sub
 
@@ -316,6 +317,7 @@ Partial Public Class SfogliaStruttura
         NodoPadre.Tag.NodoAperto = True
 
         Me.Albero.BeginUpdate()
+        Try
 
         ConfigNodoPadre = NodoPadre.Tag.ConfigurazioneLanleRix
 
@@ -511,17 +513,18 @@ Partial Public Class SfogliaStruttura
                     NodoAttuale.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_BUILDING_VIETATO)
                 End If
             End If
-
-            ConnessioneAlDb.Close()
         Else
             MsgBox(My.Resources.Errore_durante_la_connessione_al_database & ". " & My.Resources.Il_sistema_ha_risposto_con_il_messaggio & ": " & ErroreMessaggio, MsgBoxStyle.OkOnly, My.Resources.Attenzione)
         End If
+        Finally
+        If Not ConnessioneAlDb Is Nothing Then ConnessioneAlDb.Close()
 
         If gestisciProgressBar Then
             Me.ProgressBarCaricamentoDati.Visible = False
         End If
 
         Me.Albero.EndUpdate()
+        End Try
 
     End Sub
 
