@@ -76,6 +76,7 @@ Partial Public Class SfogliaStruttura
 
         Dim NumeroRecord As Long
         Dim GestioneProgressBar As Boolean
+        Try
 
         Try
             Connection.Open()
@@ -268,17 +269,18 @@ Partial Public Class SfogliaStruttura
                     Nodo.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_PIANO_VIETATO)
                 End If
             End If
-
-            Connection.Close()
         Else
             ' On a connection failure the tree keeps its existing floors. Only the old markers
             ' have been removed.
             MsgBox(My.Resources.Errore_durante_la_connessione_al_database & ". " & My.Resources.Il_sistema_ha_risposto_con_il_messaggio & ": " & TestoErrore, , My.Resources.Attenzione)
         End If
+        Finally
+        Connection.Close()
         ' The bar is hidden only if this call made it visible.
         If GestioneProgressBar Then ProgressBarCaricamentoDati.Visible = False
 
         Albero.EndUpdate()
+        End Try
     End Sub
 
 
