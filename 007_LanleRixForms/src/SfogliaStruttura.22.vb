@@ -72,6 +72,7 @@ Partial Public Class SfogliaStruttura
         End If
 
         Dim myConnection As New SqlConnection(Me.LogiXSP_internal.StringaConnessione(Me.NomeServer_internal, Me.NomeDataBase_internal))
+        Try
 
         Try
             myConnection.Open()
@@ -311,18 +312,18 @@ Partial Public Class SfogliaStruttura
                     Nodo.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_ICONA_IGNOTO_VIETATO)
                 End If
             End If
-            ' The connection is closed here only when it opened. A failed Open goes straight to
-            ' the message box.
-            myConnection.Close()
         Else
             MsgBox(My.Resources.Errore_di_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio & ": " & MessaggioErrore, MsgBoxStyle.OkOnly, My.Resources.Attenzione)
         End If
+        Finally
+        myConnection.Close()
         ' The bar is hidden only when this method showed it.
         If SwCaricaDatiProgressBar = True Then
             Me.ProgressBarCaricamentoDati.Visible = False
         End If
         Me.Albero.EndUpdate()
         Me.Albero.Cursor = System.Windows.Forms.Cursors.Default
+        End Try
 
     End Sub
 
