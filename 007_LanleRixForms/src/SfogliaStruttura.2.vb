@@ -425,6 +425,7 @@ Partial Public Class SfogliaStruttura
         End Try
 
         If Not Errore Then
+            Try
             Comandino = "Select DescrizioneOrganizzazione"
             Comandino += " from Organizzazioni"
             Comandino += " where SIDOrganizzazione = @SIDOrganizzazione"
@@ -474,7 +475,9 @@ Partial Public Class SfogliaStruttura
                     End If
                 End With
             End If
+            Finally
             Connessione.Close()
+            End Try
         End If
         If Errore Then
             MsgBox(My.Resources.Errore_durante_la_connessione_al_database _
