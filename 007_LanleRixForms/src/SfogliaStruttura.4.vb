@@ -47,6 +47,7 @@ Partial Public Class SfogliaStruttura
         End Try
         '
         If NodoLetturaErrore = False Then
+            Try
             ' Databases before version 2.5.6 take the year from the transfer history. Later
             ' versions take it from dbo.FNHardwareLastMove. The same switch is repeated in both
             ' query builders of CaricaAnniPostazioneScarico and must stay in step with this one.
@@ -160,7 +161,9 @@ Partial Public Class SfogliaStruttura
                 NodoFiglio.SelectedImageIndex = Me.Icone_internal.ImageListDinamica.Images.IndexOfKey(Me.Icone_internal.IMMAGINE_CARTELLA_VIETATA)
             End If
             '
+            Finally
             Cn.Close()
+            End Try
         Else
             'Errore di connessione al database
             MsgBox(My.Resources.Errore_durante_la_connessione_al_database & ". " & My.Resources.Il_sistema_ha_risposto_con_il_messaggio & ": " & Errore, vbOKOnly, My.Resources.Attenzione)
@@ -201,6 +204,7 @@ Partial Public Class SfogliaStruttura
         ' Paired with EndUpdate at the end of the method. Every path must reach that call, or the
         ' tree stops repainting.
         Me.Albero.BeginUpdate()
+        Try
         '
         NomeDataServer = NodoPadre.Tag.NomeServer
         NomeDataBase = NodoPadre.Tag.NomeDataBase
@@ -434,13 +438,13 @@ Partial Public Class SfogliaStruttura
                     NodoFiglio.SelectedImageIndex = Me.Icone_internal.ImageListDinamica.Images.IndexOfKey(Me.Icone_internal.IMMAGINE_CARTELLA_VIETATA)
                 End If
             End If
-            '
-            Cn.Close()
         Else
             'Errore di connessione al database
             MsgBox(My.Resources.Errore_durante_la_connessione_al_database & ". " & My.Resources.Il_sistema_ha_risposto_con_il_messaggio & ": " & Errore, vbOKOnly, My.Resources.Attenzione)
         End If
         '
+        Finally
+        If Not Cn Is Nothing Then Cn.Close()
         If GestioneProgressBar = True Then
             ' Hidden only when this method made it visible.
             Me.ProgressBarCaricamentoDati.Visible = False
@@ -448,6 +452,7 @@ Partial Public Class SfogliaStruttura
         Me.Albero.EndUpdate()
         ' Restores the cursor that was set to wait at the start of the method.
         Me.Albero.Cursor = System.Windows.Forms.Cursors.Default
+        End Try
     End Sub
 #End Region
 
