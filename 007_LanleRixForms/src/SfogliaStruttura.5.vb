@@ -69,6 +69,7 @@ Partial Public Class SfogliaStruttura
         End Try
 
         If KO = False Then
+            Try
 
             ' *******************************************
             ' Visualizzo l'anno di scaricamento
@@ -203,7 +204,9 @@ Partial Public Class SfogliaStruttura
             End If
 
             ' Chiudo la connessione con il database
+            Finally
             ConnessioneDB.Close()
+            End Try
 
         Else
             ' A failed connection adds no node to the tree; the user sees only this message.
@@ -253,6 +256,7 @@ Partial Public Class SfogliaStruttura
         ' Every path below reaches EndUpdate and the cursor reset at the end. A Return placed in
         ' between would leave the tree frozen and the wait cursor on.
         Albero.BeginUpdate()
+        Try
 
         NomeServer_App = NodoPadre.Tag.NomeServer
         NomeDataBase_App = NodoPadre.Tag.NomeDataBase
@@ -529,13 +533,12 @@ Partial Public Class SfogliaStruttura
 
             End If
 
-            ' Chiudo la connessione con il database
-            ConnessioneDB.Close()
-
         Else
             MsgBox(My.Resources.Errore_durante_la_connessione_al_database & ". " & My.Resources.Il_sistema_ha_risposto_con_il_messaggio & ": " & MessaggioErrore, MsgBoxStyle.OkOnly, My.Resources.Attenzione)
         End If
 
+        Finally
+        If Not ConnessioneDB Is Nothing Then ConnessioneDB.Close()
 
         ' The bar is hidden on every path where it was shown, including a failed count or load
         ' query.
@@ -548,6 +551,7 @@ Partial Public Class SfogliaStruttura
         Albero.EndUpdate()
 
         Albero.Cursor = Cursors.Default
+        End Try
 
     End Sub
 
