@@ -153,6 +153,7 @@ Public Class SfogliaStrutturaPianiOperativi
         End Try
 
         If WriteMsg = False Then
+            Try
 
             '---------------------------------
             'Leggo Dati
@@ -212,8 +213,10 @@ Public Class SfogliaStrutturaPianiOperativi
 
             End If
 
+            Finally
             ' Closing the connection also closes the reader still open on it.
             DbConn.Close()
+            End Try
 
         Else
             MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio & ": " & Errore, MsgBoxStyle.OkOnly, My.Resources.Attenzione)
@@ -260,6 +263,7 @@ Public Class SfogliaStrutturaPianiOperativi
         ' Repainting stops while nodes are added. This must stay paired with the EndUpdate at the
         ' end of the method.
         Albero.BeginUpdate()
+        Try
 
         ' The full load copies this configuration to each level-one child it creates or refreshes.
         ' Children added by CaricaTipiPianoOperativo1PrimoValore and nodes of lower levels are not
@@ -506,20 +510,21 @@ Public Class SfogliaStrutturaPianiOperativi
 
             End If
 
-            DbConn.Close()
-
         Else
 
             MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio & ": " & Errore, MsgBoxStyle.OkOnly, My.Resources.Attenzione)
 
         End If
 
+        Finally
+        If Not DbConn Is Nothing Then DbConn.Close()
         ' The bar is hidden only if this method showed it.
         If UsaTransactionReadOnly = True Then
             Me.ProgressBarCaricamentoDati.Visible = False
         End If
 
         Albero.EndUpdate()
+        End Try
 
     End Sub
 
@@ -562,6 +567,7 @@ Public Class SfogliaStrutturaPianiOperativi
         End Try
 
         If WriteMsg = False Then
+            Try
 
             ' Same filter and order as the full load, so this first child is one that the full
             ' load will find and merge by SID.
@@ -648,8 +654,10 @@ Public Class SfogliaStrutturaPianiOperativi
 
             End If
 
+            Finally
             ' Closing the connection also closes the reader still open on it.
             DbConn.Close()
+            End Try
 
         Else
 
@@ -692,6 +700,7 @@ Public Class SfogliaStrutturaPianiOperativi
         NodoPadre.Tag.NodoAperto = True
 
         Albero.BeginUpdate()
+        Try
 
         'Elimino eventuale nodo vuoto dalla struttura
         If Not NodoPadre.FirstNode Is Nothing Then
@@ -914,19 +923,20 @@ Public Class SfogliaStrutturaPianiOperativi
 
             End If
 
-            DbConn.Close()
-
         Else
 
             MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio & ": " & Errore, MsgBoxStyle.OkOnly, My.Resources.Attenzione)
 
         End If
 
+        Finally
+        If Not DbConn Is Nothing Then DbConn.Close()
         If UsaTransactionReadOnly = True Then
             Me.ProgressBarCaricamentoDati.Visible = False
         End If
 
         Albero.EndUpdate()
+        End Try
 
     End Sub
 
@@ -968,6 +978,7 @@ Public Class SfogliaStrutturaPianiOperativi
         End Try
 
         If WriteMsg = False Then
+            Try
 
             Sql = "Select SIDTipoPianoOperativo2, DescrizioneTipoPianoOperativo2"
             Sql += " from TipiPianoOperativo2"
@@ -1052,8 +1063,10 @@ Public Class SfogliaStrutturaPianiOperativi
 
             End If
 
+            Finally
             ' Closing the connection also closes the reader still open on it.
             DbConn.Close()
+            End Try
 
         Else
 
@@ -1096,6 +1109,7 @@ Public Class SfogliaStrutturaPianiOperativi
         NodoPadre.Tag.NodoAperto = True
 
         Albero.BeginUpdate()
+        Try
 
         'Elimino eventuale nodo vuoto dalla struttura
         If Not NodoPadre.FirstNode Is Nothing Then
@@ -1317,19 +1331,20 @@ Public Class SfogliaStrutturaPianiOperativi
 
             End If
 
-            DbConn.Close()
-
         Else
 
             MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio & ": " & Errore, MsgBoxStyle.OkOnly, My.Resources.Attenzione)
 
         End If
 
+        Finally
+        If Not DbConn Is Nothing Then DbConn.Close()
         If UsaTransactionReadOnly = True Then
             Me.ProgressBarCaricamentoDati.Visible = False
         End If
 
         Albero.EndUpdate()
+        End Try
 
     End Sub
 
@@ -1371,6 +1386,7 @@ Public Class SfogliaStrutturaPianiOperativi
         End Try
 
         If WriteMsg = False Then
+            Try
 
             Sql = "Select SIDTipoPianoOperativo3, DescrizioneTipoPianoOperativo3"
             Sql += " from TipiPianoOperativo3"
@@ -1460,8 +1476,10 @@ Public Class SfogliaStrutturaPianiOperativi
 
             End If
 
+            Finally
             ' Closing the connection also closes the reader still open on it.
             DbConn.Close()
+            End Try
 
         Else
 
