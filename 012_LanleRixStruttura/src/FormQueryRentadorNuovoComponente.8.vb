@@ -486,6 +486,7 @@ Partial Public Class FormQueryRentadorNuovoComponente
 
         'Verifica del superamento della connessione
         If ErroreDB = False Then
+            Try
 
             'Scrive la stringa SQL di selezione dei record
             stringasql = "Select SIDFlag1, DescrizioneFlag1"
@@ -606,8 +607,10 @@ Partial Public Class FormQueryRentadorNuovoComponente
 
             End If
 
+            Finally
             'Chiude il database
             Connessione.Close()
+            End Try
 
         Else
 
