@@ -71,6 +71,7 @@ Partial Public Class FormQueryRentadorNuovoComponente
         ' Repainting stays suspended while nodes are added. The matching EndUpdate runs at the end
         ' of the method on every path that returns normally.
         Albero.BeginUpdate()
+        Try
 
         NomeServer = NodoPadre.Tag.NomeServer
         NomeDataBase = NodoPadre.Tag.NomeDataBase
@@ -298,14 +299,14 @@ Partial Public Class FormQueryRentadorNuovoComponente
 
             End If
 
-            CNTipiFlag1.Close()
-
         Else
 
             MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio & ": " & MessaggioErrore, MsgBoxStyle.OkOnly, My.Resources.Attenzione)
 
         End If
 
+        Finally
+        If CNTipiFlag1 IsNot Nothing Then CNTipiFlag1.Close()
         ' After a failed connection this flag is still False, so a bar that was never shown is not
         ' touched.
         If (ConProgressBarAggiornata) Then
@@ -316,6 +317,7 @@ Partial Public Class FormQueryRentadorNuovoComponente
 
         Albero.EndUpdate()
         Albero.Cursor = Cursors.Default
+        End Try
 
 
     End Sub
@@ -362,6 +364,7 @@ Partial Public Class FormQueryRentadorNuovoComponente
         End Try
 
         If Not (ErroreIntercettato) Then
+            Try
 
             StringaSelect = "Select SIDFlag2, DescrizioneFlag2"
             StringaSelect = StringaSelect & " from TipiFlag2"
@@ -457,7 +460,9 @@ Partial Public Class FormQueryRentadorNuovoComponente
 
             End If
 
+            Finally
             CNTipiFlag2.Close()
+            End Try
 
         Else
 
@@ -509,6 +514,7 @@ Partial Public Class FormQueryRentadorNuovoComponente
 
         Albero.Cursor = Cursors.WaitCursor
         Albero.BeginUpdate()
+        Try
 
         NomeServer = NodoPadre.Tag.NomeServer
         NomeDataBase = NodoPadre.Tag.NomeDataBase
@@ -724,14 +730,14 @@ Partial Public Class FormQueryRentadorNuovoComponente
 
             End If
 
-            CNTipiFlag2.Close()
-
         Else
 
             MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio & ": " & MessaggioErrore, MsgBoxStyle.OkOnly, My.Resources.Attenzione)
 
         End If
 
+        Finally
+        If CNTipiFlag2 IsNot Nothing Then CNTipiFlag2.Close()
         ' The bar is hidden only if this method showed it.
         If (ConProgressBarAggiornata) Then
 
@@ -741,6 +747,7 @@ Partial Public Class FormQueryRentadorNuovoComponente
 
         Albero.EndUpdate()
         Albero.Cursor = Cursors.Default
+        End Try
 
     End Sub
 
