@@ -231,6 +231,7 @@ Partial Public Class FormQueryRentadorNuovoComponente
         ' BeginUpdate must be matched by EndUpdate at the end. Every branch here falls through to
         ' it, so adding an early Return would leave the tree frozen.
         Me.Albero.BeginUpdate()
+        Try
 
         NomeServer = NodoPadre.Tag.NomeServer
         NomeDataBase = NodoPadre.Tag.NomeDataBase
@@ -448,17 +449,19 @@ Partial Public Class FormQueryRentadorNuovoComponente
                 End If
 
             End If 'If ErroreComando=False then
-            ConnessioneDati.Close()
 
         Else
             ' Unlike CaricaStruttura, no node is added here. The parent is left without children.
             MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio & ": " & MessaggioErroreDiConnessione, MsgBoxStyle.OkOnly, My.Resources.Attenzione)
         End If
 
+        Finally
+        If ConnessioneDati IsNot Nothing Then ConnessioneDati.Close()
         ' Hide the bar only if this call showed it.
         If ProgressBarVisibile = True Then Me.ProgressBarCaricamentoDati_internal.Visible = False
         Me.Albero.EndUpdate()
         Me.Albero.Cursor = Cursors.Default
+        End Try
 
     End Sub
 End Class
