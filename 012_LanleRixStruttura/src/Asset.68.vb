@@ -161,6 +161,7 @@ Partial Public Class Asset
                     Dim FormCerca As New FormCercaElementi
                     BoolResisenzaDaElencoContenitori = True
                     BoolEffettuaRicerca = FormCerca.ShowDialogConDati(DatoQuery, BoolResisenzaDaElencoContenitori)
+                    FormCerca.Dispose()
                 Else
                     ' Only No excludes discarded elements. The box offers Yes and No only, so the
                     ' other answer includes them.
@@ -286,6 +287,7 @@ Partial Public Class Asset
                     Dim FormCerca As New FormCercaElementi
                     BoolResisenzaDaElencoContenitori = False
                     BoolEffettuaRicerca = FormCerca.ShowDialogConDati(DatoQuery, BoolResisenzaDaElencoContenitori)
+                    FormCerca.Dispose()
                 End If
 
                 ' When the dialog returns False, nothing is built and no event is raised.
@@ -378,6 +380,7 @@ Partial Public Class Asset
                     Dim FormCerca As New FormCercaElementi
                     BoolResisenzaDaElencoContenitori = False
                     BoolEffettuaRicerca = FormCerca.ShowDialogConDati(DatoQuery, BoolResisenzaDaElencoContenitori)
+                    FormCerca.Dispose()
                 End If
 
                 ' When the dialog returns False, the method leaves without raising the event.
@@ -471,6 +474,7 @@ Partial Public Class Asset
                     Dim FormCerca As New FormCercaElementi
                     BoolResisenzaDaElencoContenitori = False
                     BoolEffettuaRicerca = FormCerca.ShowDialogConDati(DatoQuery, BoolResisenzaDaElencoContenitori)
+                    FormCerca.Dispose()
                 End If
 
                 ' When the dialog returns False, no event is raised.
@@ -570,6 +574,7 @@ Partial Public Class Asset
                     Dim FormCerca As New FormCercaElementi
                     BoolResisenzaDaElencoContenitori = False
                     BoolEffettuaRicerca = FormCerca.ShowDialogConDati(DatoQuery, BoolResisenzaDaElencoContenitori)
+                    FormCerca.Dispose()
                 End If
 
                 ' When the dialog returns False, no event is raised.
@@ -674,6 +679,7 @@ Partial Public Class Asset
                     Dim FormCerca As New FormCercaElementi
                     BoolResisenzaDaElencoContenitori = False
                     BoolEffettuaRicerca = FormCerca.ShowDialogConDati(DatoQuery, BoolResisenzaDaElencoContenitori)
+                    FormCerca.Dispose()
                 End If
 
                 ' When the dialog returns False, no event is raised.
@@ -783,6 +789,7 @@ Partial Public Class Asset
                     Dim FormCerca As New FormCercaElementi
                     BoolResisenzaDaElencoContenitori = False
                     BoolEffettuaRicerca = FormCerca.ShowDialogConDati(DatoQuery, BoolResisenzaDaElencoContenitori)
+                    FormCerca.Dispose()
                 End If
 
                 ' When the dialog returns False, no event is raised.
@@ -883,6 +890,7 @@ Partial Public Class Asset
                     Dim FormCerca As New FormCercaElementi
                     BoolResisenzaDaElencoContenitori = False
                     BoolEffettuaRicerca = FormCerca.ShowDialogConDati(DatoQuery, BoolResisenzaDaElencoContenitori)
+                    FormCerca.Dispose()
                 End If
 
                 ' When the dialog returns False, no event is raised.
@@ -969,6 +977,7 @@ Partial Public Class Asset
                     Dim FormCerca As New FormCercaElementi
                     BoolResisenzaDaElencoContenitori = True
                     BoolEffettuaRicerca = FormCerca.ShowDialogConDati(DatoQuery, BoolResisenzaDaElencoContenitori)
+                    FormCerca.Dispose()
                 Else
                     ' Only No excludes discarded elements.
                     If MsgBox(My.Resources.Vuoi_includere_anche_gli_elementi_scaricati_nell_elenco, buttons:=MsgBoxStyle.YesNo Or MsgBoxStyle.Question, _
@@ -1104,6 +1113,7 @@ Partial Public Class Asset
                     Dim FormCerca As New FormCercaElementi
                     BoolResisenzaDaElencoContenitori = True
                     BoolEffettuaRicerca = FormCerca.ShowDialogConDati(DatoQuery, BoolResisenzaDaElencoContenitori)
+                    FormCerca.Dispose()
                 Else
                     ' Only No excludes discarded elements.
                     If MsgBox(My.Resources.Vuoi_includere_anche_gli_elementi_scaricati_nell_elenco, buttons:=MsgBoxStyle.YesNo Or MsgBoxStyle.Question, _
@@ -1216,6 +1226,7 @@ Partial Public Class Asset
                     Dim FormCerca As New FormCercaElementi
                     BoolResisenzaDaElencoContenitori = True
                     BoolEffettuaRicerca = FormCerca.ShowDialogConDati(DatoQuery, BoolResisenzaDaElencoContenitori)
+                    FormCerca.Dispose()
                 Else
                     ' Only No excludes discarded elements.
                     If MsgBox(My.Resources.Vuoi_includere_anche_gli_elementi_scaricati_nell_elenco, buttons:=MsgBoxStyle.YesNo Or MsgBoxStyle.Question, _
@@ -1329,6 +1340,7 @@ Partial Public Class Asset
                     Dim FormCerca As New FormCercaElementi
                     BoolResisenzaDaElencoContenitori = True
                     BoolEffettuaRicerca = FormCerca.ShowDialogConDati(DatoQuery, BoolResisenzaDaElencoContenitori)
+                    FormCerca.Dispose()
                 Else
                     ' Only No excludes discarded elements.
                     If MsgBox(My.Resources.Vuoi_includere_anche_gli_elementi_scaricati_nell_elenco, buttons:=MsgBoxStyle.YesNo Or MsgBoxStyle.Question, _
@@ -1428,6 +1440,7 @@ Partial Public Class Asset
                     Dim FormCerca As New FormCercaElementi
                     BoolResisenzaDaElencoContenitori = True
                     BoolEffettuaRicerca = FormCerca.ShowDialogConDati(DatoQuery, BoolResisenzaDaElencoContenitori)
+                    FormCerca.Dispose()
                 Else
                     If MsgBox(My.Resources.Vuoi_includere_anche_gli_elementi_scaricati_nell_elenco, buttons:=MsgBoxStyle.YesNo Or MsgBoxStyle.Question, _
                                 title:=My.Resources.Attenzione) = vbNo Then
@@ -1528,6 +1541,7 @@ Partial Public Class Asset
                     Dim FormCerca As New FormCercaElementi
                     BoolResisenzaDaElencoContenitori = True
                     BoolEffettuaRicerca = FormCerca.ShowDialogConDati(DatoQuery, BoolResisenzaDaElencoContenitori)
+                    FormCerca.Dispose()
                 Else
                     If MsgBox(My.Resources.Vuoi_includere_anche_gli_elementi_scaricati_nell_elenco, buttons:=MsgBoxStyle.YesNo Or MsgBoxStyle.Question, _
                                 title:=My.Resources.Attenzione) = vbNo Then
@@ -1633,6 +1647,7 @@ Partial Public Class Asset
                     Dim FormCerca As New FormCercaElementi
                     BoolResisenzaDaElencoContenitori = True
                     BoolEffettuaRicerca = FormCerca.ShowDialogConDati(DatoQuery, BoolResisenzaDaElencoContenitori)
+                    FormCerca.Dispose()
                 Else
                     If MsgBox(My.Resources.Vuoi_includere_anche_gli_elementi_scaricati_nell_elenco, buttons:=MsgBoxStyle.YesNo Or MsgBoxStyle.Question, _
                                 title:=My.Resources.Attenzione) = vbNo Then
@@ -1728,6 +1743,7 @@ Partial Public Class Asset
                     Dim FormCerca As New FormCercaElementi
                     BoolResisenzaDaElencoContenitori = True
                     BoolEffettuaRicerca = FormCerca.ShowDialogConDati(DatoQuery, BoolResisenzaDaElencoContenitori)
+                    FormCerca.Dispose()
                 Else
                     If MsgBox(My.Resources.Vuoi_includere_anche_gli_elementi_scaricati_nell_elenco, buttons:=MsgBoxStyle.YesNo Or MsgBoxStyle.Question, _
                                 title:=My.Resources.Attenzione) = vbNo Then
@@ -1820,6 +1836,7 @@ Partial Public Class Asset
                     Dim FormCerca As New FormCercaElementi
                     BoolResisenzaDaElencoContenitori = True
                     BoolEffettuaRicerca = FormCerca.ShowDialogConDati(DatoQuery, BoolResisenzaDaElencoContenitori)
+                    FormCerca.Dispose()
                 Else
                     If MsgBox(My.Resources.Vuoi_includere_anche_gli_elementi_scaricati_nell_elenco, buttons:=MsgBoxStyle.YesNo Or MsgBoxStyle.Question, _
                                 title:=My.Resources.Attenzione) = vbNo Then
@@ -1919,6 +1936,7 @@ Partial Public Class Asset
                     Dim FormCerca As New FormCercaElementi
                     BoolResisenzaDaElencoContenitori = True
                     BoolEffettuaRicerca = FormCerca.ShowDialogConDati(DatoQuery, BoolResisenzaDaElencoContenitori)
+                    FormCerca.Dispose()
                 Else
                     If MsgBox(My.Resources.Vuoi_includere_anche_gli_elementi_scaricati_nell_elenco, buttons:=MsgBoxStyle.YesNo Or MsgBoxStyle.Question, _
                                 title:=My.Resources.Attenzione) = vbNo Then
@@ -2025,6 +2043,7 @@ Partial Public Class Asset
                     Dim FormCerca As New FormCercaElementi
                     BoolResisenzaDaElencoContenitori = True
                     BoolEffettuaRicerca = FormCerca.ShowDialogConDati(DatoQuery, BoolResisenzaDaElencoContenitori)
+                    FormCerca.Dispose()
                 Else
                     If MsgBox(My.Resources.Vuoi_includere_anche_gli_elementi_scaricati_nell_elenco, buttons:=MsgBoxStyle.YesNo Or MsgBoxStyle.Question, _
                                 title:=My.Resources.Attenzione) = vbNo Then
@@ -2119,6 +2138,7 @@ Partial Public Class Asset
                     Dim FormCerca As New FormCercaElementi
                     BoolResisenzaDaElencoContenitori = True
                     BoolEffettuaRicerca = FormCerca.ShowDialogConDati(DatoQuery, BoolResisenzaDaElencoContenitori)
+                    FormCerca.Dispose()
                 Else
                     If MsgBox(My.Resources.Vuoi_includere_anche_gli_elementi_scaricati_nell_elenco, buttons:=MsgBoxStyle.YesNo Or MsgBoxStyle.Question, _
                                 title:=My.Resources.Attenzione) = vbNo Then
@@ -2211,6 +2231,7 @@ Partial Public Class Asset
                     Dim FormCerca As New FormCercaElementi
                     BoolResisenzaDaElencoContenitori = True
                     BoolEffettuaRicerca = FormCerca.ShowDialogConDati(DatoQuery, BoolResisenzaDaElencoContenitori)
+                    FormCerca.Dispose()
                 Else
                     If MsgBox(My.Resources.Vuoi_includere_anche_gli_elementi_scaricati_nell_elenco, buttons:=MsgBoxStyle.YesNo Or MsgBoxStyle.Question, _
                                 title:=My.Resources.Attenzione) = vbNo Then
