@@ -86,6 +86,7 @@ Partial Public Class Asset
                     ' the method without raising the event. The filter text and flag are handed to
                     ' the dialog, and the clauses below read them after the call.
                     SwSelezionata = ScegliFiltriDialog.ShowDialogConDati(ElementoDaCercareAggiuntivo, SwCercaAggiuntiva)
+                    ScegliFiltriDialog.Dispose()
                 Else
 
 
@@ -218,6 +219,7 @@ Partial Public Class Asset
                     Dim ScegliFiltriDialog As New FormCercaElementi
                     SwCercaAggiuntiva = True
                     SwSelezionata = ScegliFiltriDialog.ShowDialogConDati(ElementoDaCercareAggiuntivo, SwCercaAggiuntiva)
+                    ScegliFiltriDialog.Dispose()
                 Else
 
 
@@ -316,6 +318,7 @@ Partial Public Class Asset
                     Dim ScegliFiltriDialog As New FormCercaElementi
                     SwCercaAggiuntiva = True
                     SwSelezionata = ScegliFiltriDialog.ShowDialogConDati(ElementoDaCercareAggiuntivo, SwCercaAggiuntiva)
+                    ScegliFiltriDialog.Dispose()
                 Else
 
 
@@ -418,6 +421,7 @@ Partial Public Class Asset
                     Dim ScegliFiltriDialog As New FormCercaElementi
                     SwCercaAggiuntiva = True
                     SwSelezionata = ScegliFiltriDialog.ShowDialogConDati(ElementoDaCercareAggiuntivo, SwCercaAggiuntiva)
+                    ScegliFiltriDialog.Dispose()
                 Else
 
 
@@ -516,6 +520,7 @@ Partial Public Class Asset
                     Dim ScegliFiltriDialog As New FormCercaElementi
                     SwCercaAggiuntiva = True
                     SwSelezionata = ScegliFiltriDialog.ShowDialogConDati(ElementoDaCercareAggiuntivo, SwCercaAggiuntiva)
+                    ScegliFiltriDialog.Dispose()
                 Else
 
 
@@ -609,6 +614,7 @@ Partial Public Class Asset
                     Dim ScegliFiltriDialog As New FormCercaElementi
                     SwCercaAggiuntiva = True
                     SwSelezionata = ScegliFiltriDialog.ShowDialogConDati(ElementoDaCercareAggiuntivo, SwCercaAggiuntiva)
+                    ScegliFiltriDialog.Dispose()
                 Else
 
 
@@ -709,6 +715,7 @@ Partial Public Class Asset
                     Dim ScegliFiltriDialog As New FormCercaElementi
                     SwCercaAggiuntiva = True
                     SwSelezionata = ScegliFiltriDialog.ShowDialogConDati(ElementoDaCercareAggiuntivo, SwCercaAggiuntiva)
+                    ScegliFiltriDialog.Dispose()
                 Else
 
 
@@ -803,6 +810,7 @@ Partial Public Class Asset
                     Dim ScegliFiltriDialog As New FormCercaElementi
                     SwCercaAggiuntiva = False
                     SwSelezionata = ScegliFiltriDialog.ShowDialogConDati(ElementoDaCercareAggiuntivo, SwCercaAggiuntiva)
+                    ScegliFiltriDialog.Dispose()
 
                 End If
 
@@ -885,6 +893,7 @@ Partial Public Class Asset
                     Dim ScegliFiltriDialog As New FormCercaElementi
                     SwCercaAggiuntiva = False
                     SwSelezionata = ScegliFiltriDialog.ShowDialogConDati(ElementoDaCercareAggiuntivo, SwCercaAggiuntiva)
+                    ScegliFiltriDialog.Dispose()
 
                 End If
 
@@ -969,6 +978,7 @@ Partial Public Class Asset
                     Dim ScegliFiltriDialog As New FormCercaElementi
                     SwCercaAggiuntiva = False
                     SwSelezionata = ScegliFiltriDialog.ShowDialogConDati(ElementoDaCercareAggiuntivo, SwCercaAggiuntiva)
+                    ScegliFiltriDialog.Dispose()
 
                 End If
 
@@ -1059,6 +1069,7 @@ Partial Public Class Asset
                     Dim ScegliFiltriDialog As New FormCercaElementi
                     SwCercaAggiuntiva = False
                     SwSelezionata = ScegliFiltriDialog.ShowDialogConDati(ElementoDaCercareAggiuntivo, SwCercaAggiuntiva)
+                    ScegliFiltriDialog.Dispose()
 
                 End If
 
@@ -1155,6 +1166,7 @@ Partial Public Class Asset
                     Dim ScegliFiltriDialog As New FormCercaElementi
                     SwCercaAggiuntiva = False
                     SwSelezionata = ScegliFiltriDialog.ShowDialogConDati(ElementoDaCercareAggiuntivo, SwCercaAggiuntiva)
+                    ScegliFiltriDialog.Dispose()
 
                 End If
 
@@ -1255,6 +1267,7 @@ Partial Public Class Asset
                     Dim ScegliFiltriDialog As New FormCercaElementi
                     SwCercaAggiuntiva = False
                     SwSelezionata = ScegliFiltriDialog.ShowDialogConDati(ElementoDaCercareAggiuntivo, SwCercaAggiuntiva)
+                    ScegliFiltriDialog.Dispose()
 
                 End If
 
@@ -1338,6 +1351,7 @@ Partial Public Class Asset
                     Dim ScegliFiltriDialog As New FormCercaElementi
                     SwCercaAggiuntiva = False
                     SwSelezionata = ScegliFiltriDialog.ShowDialogConDati(ElementoDaCercareAggiuntivo, SwCercaAggiuntiva)
+                    ScegliFiltriDialog.Dispose()
 
                 End If
 
@@ -1420,6 +1434,7 @@ Partial Public Class Asset
                     Dim ScegliFiltriDialog As New FormCercaElementi
                     SwCercaAggiuntiva = True
                     SwSelezionata = ScegliFiltriDialog.ShowDialogConDati(ElementoDaCercareAggiuntivo, SwCercaAggiuntiva)
+                    ScegliFiltriDialog.Dispose()
                 Else
 
 
@@ -1556,6 +1571,7 @@ Partial Public Class Asset
                     Dim ScegliFiltriDialog As New FormCercaElementi
                     SwCercaAggiuntiva = True
                     SwSelezionata = ScegliFiltriDialog.ShowDialogConDati(ElementoDaCercareAggiuntivo, SwCercaAggiuntiva)
+                    ScegliFiltriDialog.Dispose()
                 Else
 
 
@@ -1677,6 +1693,7 @@ Partial Public Class Asset
                     Dim ScegliFiltriDialog As New FormCercaElementi
                     SwCercaAggiuntiva = True
                     SwSelezionata = ScegliFiltriDialog.ShowDialogConDati(ElementoDaCercareAggiuntivo, SwCercaAggiuntiva)
+                    ScegliFiltriDialog.Dispose()
                 Else
 
 
@@ -1791,6 +1808,7 @@ Partial Public Class Asset
                     Dim ScegliFiltriDialog As New FormCercaElementi
                     SwCercaAggiuntiva = True
                     SwSelezionata = ScegliFiltriDialog.ShowDialogConDati(ElementoDaCercareAggiuntivo, SwCercaAggiuntiva)
+                    ScegliFiltriDialog.Dispose()
                 Else
 
 
@@ -1888,6 +1906,7 @@ Partial Public Class Asset
                     Dim ScegliFiltriDialog As New FormCercaElementi
                     SwCercaAggiuntiva = True
                     SwSelezionata = ScegliFiltriDialog.ShowDialogConDati(ElementoDaCercareAggiuntivo, SwCercaAggiuntiva)
+                    ScegliFiltriDialog.Dispose()
                 Else
 
 
@@ -1991,6 +2010,7 @@ Partial Public Class Asset
                     Dim ScegliFiltriDialog As New FormCercaElementi
                     SwCercaAggiuntiva = True
                     SwSelezionata = ScegliFiltriDialog.ShowDialogConDati(ElementoDaCercareAggiuntivo, SwCercaAggiuntiva)
+                    ScegliFiltriDialog.Dispose()
                 Else
 
 
@@ -2091,6 +2111,7 @@ Partial Public Class Asset
                     Dim ScegliFiltriDialog As New FormCercaElementi
                     SwCercaAggiuntiva = True
                     SwSelezionata = ScegliFiltriDialog.ShowDialogConDati(ElementoDaCercareAggiuntivo, SwCercaAggiuntiva)
+                    ScegliFiltriDialog.Dispose()
                 Else
 
 
