@@ -86,6 +86,7 @@ Partial Public Class Asset
                     ' location branches below hand it False.
                     IncludeElementiScaricati = True
                     RisultatoOk = FormCerca.ShowDialogConDati(StringaDaCercare, IncludeElementiScaricati)
+                    FormCerca.Dispose()
                 Else
                     ' Asked only when no search dialog is shown. Any answer other than No includes
                     ' disposed items.
@@ -201,6 +202,7 @@ Partial Public Class Asset
                     ' organisation branch and the non-location branches hand it True.
                     IncludeElementiScaricati = False
                     RisultatoOk = FormCerca.ShowDialogConDati(StringaDaCercare, IncludeElementiScaricati)
+                    FormCerca.Dispose()
                 End If
                 If RisultatoOk = False Then Exit Sub
                 ' Hardware installati su componenti dell'area
@@ -266,6 +268,7 @@ Partial Public Class Asset
                     Dim FormCerca As New FormCercaElementi
                     IncludeElementiScaricati = False
                     RisultatoOk = FormCerca.ShowDialogConDati(StringaDaCercare, IncludeElementiScaricati)
+                    FormCerca.Dispose()
                 End If
                 If RisultatoOk = False Then Exit Sub
                 ' Hardware installati su componenti del sito
@@ -332,6 +335,7 @@ Partial Public Class Asset
                     Dim FormCerca As New FormCercaElementi
                     IncludeElementiScaricati = False
                     RisultatoOk = FormCerca.ShowDialogConDati(StringaDaCercare, IncludeElementiScaricati)
+                    FormCerca.Dispose()
                 End If
                 If RisultatoOk = False Then Exit Sub
                 ' Hardware installati su componenti del building
@@ -401,6 +405,7 @@ Partial Public Class Asset
                     Dim FormCerca As New FormCercaElementi
                     IncludeElementiScaricati = False
                     RisultatoOk = FormCerca.ShowDialogConDati(StringaDaCercare, IncludeElementiScaricati)
+                    FormCerca.Dispose()
                 End If
                 If RisultatoOk = False Then Exit Sub
                 ' Hardware installati su componenti del piano
@@ -476,6 +481,7 @@ Partial Public Class Asset
                     Dim FormCerca As New FormCercaElementi
                     IncludeElementiScaricati = False
                     RisultatoOk = FormCerca.ShowDialogConDati(StringaDaCercare, IncludeElementiScaricati)
+                    FormCerca.Dispose()
                 End If
                 If RisultatoOk = False Then Exit Sub
                 ' Hardware installati su componenti della room
@@ -557,6 +563,7 @@ Partial Public Class Asset
                     Dim FormCerca As New FormCercaElementi
                     IncludeElementiScaricati = False
                     RisultatoOk = FormCerca.ShowDialogConDati(StringaDaCercare, IncludeElementiScaricati)
+                    FormCerca.Dispose()
                 End If
                 If RisultatoOk = False Then Exit Sub
                 ' Hardware installati su componenti della postazione
@@ -627,6 +634,7 @@ Partial Public Class Asset
                     Dim FormCerca As New FormCercaElementi
                     IncludeElementiScaricati = False
                     RisultatoOk = FormCerca.ShowDialogConDati(StringaDaCercare, IncludeElementiScaricati)
+                    FormCerca.Dispose()
                 End If
                 If RisultatoOk = False Then Exit Sub
                 ' Componenti hardware del sistema
@@ -695,6 +703,7 @@ Partial Public Class Asset
                     Dim FormCerca As New FormCercaElementi
                     IncludeElementiScaricati = True
                     RisultatoOk = FormCerca.ShowDialogConDati(StringaDaCercare, IncludeElementiScaricati)
+                    FormCerca.Dispose()
                 Else
                     If MsgBox(My.Resources.Vuoi_includere_anche_gli_elementi_scaricati_nell_elenco, MsgBoxStyle.Question + MsgBoxStyle.YesNo, My.Resources.Attenzione) = MsgBoxResult.No Then
                         IncludeElementiScaricati = False
@@ -795,6 +804,7 @@ Partial Public Class Asset
                     Dim FormCerca As New FormCercaElementi
                     IncludeElementiScaricati = True
                     RisultatoOk = FormCerca.ShowDialogConDati(StringaDaCercare, IncludeElementiScaricati)
+                    FormCerca.Dispose()
                 Else
                     If MsgBox(My.Resources.Vuoi_includere_anche_gli_elementi_scaricati_nell_elenco, MsgBoxStyle.Question + MsgBoxStyle.YesNo, My.Resources.Attenzione) = MsgBoxResult.No Then
                         IncludeElementiScaricati = False
@@ -877,6 +887,7 @@ Partial Public Class Asset
                     Dim FormCerca As New FormCercaElementi
                     IncludeElementiScaricati = True
                     RisultatoOk = FormCerca.ShowDialogConDati(StringaDaCercare, IncludeElementiScaricati)
+                    FormCerca.Dispose()
                 Else
                     If MsgBox(My.Resources.Vuoi_includere_anche_gli_elementi_scaricati_nell_elenco, MsgBoxStyle.Question + MsgBoxStyle.YesNo, My.Resources.Attenzione) = MsgBoxResult.No Then
                         IncludeElementiScaricati = False
@@ -960,6 +971,7 @@ Partial Public Class Asset
                     Dim FormCerca As New FormCercaElementi
                     IncludeElementiScaricati = True
                     RisultatoOk = FormCerca.ShowDialogConDati(StringaDaCercare, IncludeElementiScaricati)
+                    FormCerca.Dispose()
                 Else
                     If MsgBox(My.Resources.Vuoi_includere_anche_gli_elementi_scaricati_nell_elenco, MsgBoxStyle.Question + MsgBoxStyle.YesNo, My.Resources.Attenzione) = MsgBoxResult.No Then
                         IncludeElementiScaricati = False
@@ -1029,6 +1041,7 @@ Partial Public Class Asset
                     Dim FormCerca As New FormCercaElementi
                     IncludeElementiScaricati = True
                     RisultatoOk = FormCerca.ShowDialogConDati(StringaDaCercare, IncludeElementiScaricati)
+                    FormCerca.Dispose()
                 Else
                     If MsgBox(My.Resources.Vuoi_includere_anche_gli_elementi_scaricati_nell_elenco, MsgBoxStyle.Question + MsgBoxStyle.YesNo, My.Resources.Attenzione) = MsgBoxResult.No Then
                         IncludeElementiScaricati = False
@@ -1102,6 +1115,7 @@ Partial Public Class Asset
                     Dim FormCerca As New FormCercaElementi
                     IncludeElementiScaricati = True
                     RisultatoOk = FormCerca.ShowDialogConDati(StringaDaCercare, IncludeElementiScaricati)
+                    FormCerca.Dispose()
                 Else
                     If MsgBox(My.Resources.Vuoi_includere_anche_gli_elementi_scaricati_nell_elenco, MsgBoxStyle.Question + MsgBoxStyle.YesNo, My.Resources.Attenzione) = MsgBoxResult.No Then
                         IncludeElementiScaricati = False
@@ -1181,6 +1195,7 @@ Partial Public Class Asset
                     Dim FormCerca As New FormCercaElementi
                     IncludeElementiScaricati = True
                     RisultatoOk = FormCerca.ShowDialogConDati(StringaDaCercare, IncludeElementiScaricati)
+                    FormCerca.Dispose()
                 Else
                     If MsgBox(My.Resources.Vuoi_includere_anche_gli_elementi_scaricati_nell_elenco, MsgBoxStyle.Question + MsgBoxStyle.YesNo, My.Resources.Attenzione) = MsgBoxResult.No Then
                         IncludeElementiScaricati = False
@@ -1249,6 +1264,7 @@ Partial Public Class Asset
                     Dim FormCerca As New FormCercaElementi
                     IncludeElementiScaricati = True
                     RisultatoOk = FormCerca.ShowDialogConDati(StringaDaCercare, IncludeElementiScaricati)
+                    FormCerca.Dispose()
                 Else
                     If MsgBox(My.Resources.Vuoi_includere_anche_gli_elementi_scaricati_nell_elenco, MsgBoxStyle.Question + MsgBoxStyle.YesNo, My.Resources.Attenzione) = MsgBoxResult.No Then
                         IncludeElementiScaricati = False
@@ -1317,6 +1333,7 @@ Partial Public Class Asset
                     Dim FormCerca As New FormCercaElementi
                     IncludeElementiScaricati = True
                     RisultatoOk = FormCerca.ShowDialogConDati(StringaDaCercare, IncludeElementiScaricati)
+                    FormCerca.Dispose()
                 Else
                     If MsgBox(My.Resources.Vuoi_includere_anche_gli_elementi_scaricati_nell_elenco, MsgBoxStyle.Question + MsgBoxStyle.YesNo, My.Resources.Attenzione) = MsgBoxResult.No Then
                         IncludeElementiScaricati = False
@@ -1389,6 +1406,7 @@ Partial Public Class Asset
                     Dim FormCerca As New FormCercaElementi
                     IncludeElementiScaricati = True
                     RisultatoOk = FormCerca.ShowDialogConDati(StringaDaCercare, IncludeElementiScaricati)
+                    FormCerca.Dispose()
                 Else
                     If MsgBox(My.Resources.Vuoi_includere_anche_gli_elementi_scaricati_nell_elenco, MsgBoxStyle.Question + MsgBoxStyle.YesNo, My.Resources.Attenzione) = MsgBoxResult.No Then
                         IncludeElementiScaricati = False
@@ -1467,6 +1485,7 @@ Partial Public Class Asset
                     Dim FormCerca As New FormCercaElementi
                     IncludeElementiScaricati = True
                     RisultatoOk = FormCerca.ShowDialogConDati(StringaDaCercare, IncludeElementiScaricati)
+                    FormCerca.Dispose()
                 Else
                     If MsgBox(My.Resources.Vuoi_includere_anche_gli_elementi_scaricati_nell_elenco, MsgBoxStyle.Question + MsgBoxStyle.YesNo, My.Resources.Attenzione) = MsgBoxResult.No Then
                         IncludeElementiScaricati = False
@@ -1540,6 +1559,7 @@ Partial Public Class Asset
                     Dim FormCerca As New FormCercaElementi
                     IncludeElementiScaricati = True
                     RisultatoOk = FormCerca.ShowDialogConDati(StringaDaCercare, IncludeElementiScaricati)
+                    FormCerca.Dispose()
                 Else
                     If MsgBox(My.Resources.Vuoi_includere_anche_gli_elementi_scaricati_nell_elenco, MsgBoxStyle.Question + MsgBoxStyle.YesNo, My.Resources.Attenzione) = MsgBoxResult.No Then
                         IncludeElementiScaricati = False
@@ -1607,6 +1627,7 @@ Partial Public Class Asset
                     Dim FormCerca As New FormCercaElementi
                     IncludeElementiScaricati = True
                     RisultatoOk = FormCerca.ShowDialogConDati(StringaDaCercare, IncludeElementiScaricati)
+                    FormCerca.Dispose()
                 Else
                     If MsgBox(My.Resources.Vuoi_includere_anche_gli_elementi_scaricati_nell_elenco, MsgBoxStyle.Question + MsgBoxStyle.YesNo, My.Resources.Attenzione) = MsgBoxResult.No Then
                         IncludeElementiScaricati = False
