@@ -99,6 +99,7 @@ Partial Public Class Asset
                     ' exclusion clause is built below.
                     Scarico = True
                     SwContinua = FrmCerca.ShowDialogConDati(StringaRicerca, Scarico)
+                    FrmCerca.Dispose()
                 Else
                     ' No keeps decommissioned equipment out and Yes lets it in. The box offers
                     ' only these two answers, so this path always goes on to build the query.
@@ -207,6 +208,7 @@ Partial Public Class Asset
                     ' not change the query text built here.
                     Scarico = False
                     SwContinua = FrmCerca.ShowDialogConDati(StringaRicerca, Scarico)
+                    FrmCerca.Dispose()
                 End If
 
                 If SwContinua = False Then Exit Sub
@@ -277,6 +279,7 @@ Partial Public Class Asset
                     Dim FrmCerca As New FormCercaElementi
                     Scarico = False
                     SwContinua = FrmCerca.ShowDialogConDati(StringaRicerca, Scarico)
+                    FrmCerca.Dispose()
                 End If
 
                 If SwContinua = False Then Exit Sub
@@ -347,6 +350,7 @@ Partial Public Class Asset
                     Dim FrmCerca As New FormCercaElementi
                     Scarico = False
                     SwContinua = FrmCerca.ShowDialogConDati(StringaRicerca, Scarico)
+                    FrmCerca.Dispose()
                 End If
 
                 If SwContinua = False Then Exit Sub
@@ -420,6 +424,7 @@ Partial Public Class Asset
                     Dim FrmCerca As New FormCercaElementi
                     Scarico = False
                     SwContinua = FrmCerca.ShowDialogConDati(StringaRicerca, Scarico)
+                    FrmCerca.Dispose()
                 End If
 
                 If SwContinua = False Then Exit Sub
@@ -497,6 +502,7 @@ Partial Public Class Asset
                     Dim FrmCerca As New FormCercaElementi
                     Scarico = False
                     SwContinua = FrmCerca.ShowDialogConDati(StringaRicerca, Scarico)
+                    FrmCerca.Dispose()
                 End If
 
                 If SwContinua = False Then Exit Sub
@@ -579,6 +585,7 @@ Partial Public Class Asset
                     Dim FrmCerca As New FormCercaElementi
                     Scarico = False
                     SwContinua = FrmCerca.ShowDialogConDati(StringaRicerca, Scarico)
+                    FrmCerca.Dispose()
                 End If
 
                 If SwContinua = False Then Exit Sub
@@ -651,6 +658,7 @@ Partial Public Class Asset
                     Dim FrmCerca As New FormCercaElementi
                     Scarico = False
                     SwContinua = FrmCerca.ShowDialogConDati(StringaRicerca, Scarico)
+                    FrmCerca.Dispose()
                 End If
 
                 If SwContinua = False Then Exit Sub
@@ -726,6 +734,7 @@ Partial Public Class Asset
                     Dim FrmCerca As New FormCercaElementi
                     Scarico = True
                     SwContinua = FrmCerca.ShowDialogConDati(StringaRicerca, Scarico)
+                    FrmCerca.Dispose()
                 Else
                     If MsgBox(My.Resources.Vuoi_includere_anche_gli_elementi_scaricati_nell_elenco, _
                             MsgBoxStyle.YesNo + MsgBoxStyle.Question, My.Resources.Attenzione) = MsgBoxResult.No Then
@@ -838,6 +847,7 @@ Partial Public Class Asset
                     Dim FrmCerca As New FormCercaElementi
                     Scarico = True
                     SwContinua = FrmCerca.ShowDialogConDati(StringaRicerca, Scarico)
+                    FrmCerca.Dispose()
                 Else
                     If MsgBox(My.Resources.Vuoi_includere_anche_gli_elementi_scaricati_nell_elenco, _
                             MsgBoxStyle.YesNo + MsgBoxStyle.Question, My.Resources.Attenzione) = MsgBoxResult.No Then
@@ -933,6 +943,7 @@ Partial Public Class Asset
                     Dim FrmCerca As New FormCercaElementi
                     Scarico = True
                     SwContinua = FrmCerca.ShowDialogConDati(StringaRicerca, Scarico)
+                    FrmCerca.Dispose()
                 Else
                     If MsgBox(My.Resources.Vuoi_includere_anche_gli_elementi_scaricati_nell_elenco, _
                             MsgBoxStyle.YesNo + MsgBoxStyle.Question, My.Resources.Attenzione) = MsgBoxResult.No Then
@@ -1029,6 +1040,7 @@ Partial Public Class Asset
                     Dim FrmCerca As New FormCercaElementi
                     Scarico = True
                     SwContinua = FrmCerca.ShowDialogConDati(StringaRicerca, Scarico)
+                    FrmCerca.Dispose()
                 Else
                     If MsgBox(My.Resources.Vuoi_includere_anche_gli_elementi_scaricati_nell_elenco, _
                             MsgBoxStyle.YesNo + MsgBoxStyle.Question, My.Resources.Attenzione) = MsgBoxResult.No Then
@@ -1105,6 +1117,7 @@ Partial Public Class Asset
                     Dim FrmCerca As New FormCercaElementi
                     Scarico = True
                     SwContinua = FrmCerca.ShowDialogConDati(StringaRicerca, Scarico)
+                    FrmCerca.Dispose()
                 Else
                     If MsgBox(My.Resources.Vuoi_includere_anche_gli_elementi_scaricati_nell_elenco, _
                             MsgBoxStyle.YesNo + MsgBoxStyle.Question, My.Resources.Attenzione) = MsgBoxResult.No Then
@@ -1182,6 +1195,7 @@ Partial Public Class Asset
                     Dim FrmCerca As New FormCercaElementi
                     Scarico = True
                     SwContinua = FrmCerca.ShowDialogConDati(StringaRicerca, Scarico)
+                    FrmCerca.Dispose()
                 Else
                     If MsgBox(My.Resources.Vuoi_includere_anche_gli_elementi_scaricati_nell_elenco, _
                             MsgBoxStyle.YesNo + MsgBoxStyle.Question, My.Resources.Attenzione) = MsgBoxResult.No Then
@@ -1261,6 +1275,7 @@ Partial Public Class Asset
                     Dim FrmCerca As New FormCercaElementi
                     Scarico = True
                     SwContinua = FrmCerca.ShowDialogConDati(StringaRicerca, Scarico)
+                    FrmCerca.Dispose()
                 Else
                     If MsgBox(My.Resources.Vuoi_includere_anche_gli_elementi_scaricati_nell_elenco, _
                             MsgBoxStyle.YesNo + MsgBoxStyle.Question, My.Resources.Attenzione) = MsgBoxResult.No Then
@@ -1334,6 +1349,7 @@ Partial Public Class Asset
                     Dim FrmCerca As New FormCercaElementi
                     Scarico = True
                     SwContinua = FrmCerca.ShowDialogConDati(StringaRicerca, Scarico)
+                    FrmCerca.Dispose()
                 Else
                     If MsgBox(My.Resources.Vuoi_includere_anche_gli_elementi_scaricati_nell_elenco, _
                             MsgBoxStyle.YesNo + MsgBoxStyle.Question, My.Resources.Attenzione) = MsgBoxResult.No Then
@@ -1408,6 +1424,7 @@ Partial Public Class Asset
                     Dim FrmCerca As New FormCercaElementi
                     Scarico = True
                     SwContinua = FrmCerca.ShowDialogConDati(StringaRicerca, Scarico)
+                    FrmCerca.Dispose()
                 Else
                     If MsgBox(My.Resources.Vuoi_includere_anche_gli_elementi_scaricati_nell_elenco, _
                             MsgBoxStyle.YesNo + MsgBoxStyle.Question, My.Resources.Attenzione) = MsgBoxResult.No Then
@@ -1486,6 +1503,7 @@ Partial Public Class Asset
                     Dim FrmCerca As New FormCercaElementi
                     Scarico = True
                     SwContinua = FrmCerca.ShowDialogConDati(StringaRicerca, Scarico)
+                    FrmCerca.Dispose()
                 Else
                     If MsgBox(My.Resources.Vuoi_includere_anche_gli_elementi_scaricati_nell_elenco, _
                             MsgBoxStyle.YesNo + MsgBoxStyle.Question, My.Resources.Attenzione) = MsgBoxResult.No Then
@@ -1565,6 +1583,7 @@ Partial Public Class Asset
                     Dim FrmCerca As New FormCercaElementi
                     Scarico = True
                     SwContinua = FrmCerca.ShowDialogConDati(StringaRicerca, Scarico)
+                    FrmCerca.Dispose()
                 Else
                     If MsgBox(My.Resources.Vuoi_includere_anche_gli_elementi_scaricati_nell_elenco, _
                             MsgBoxStyle.YesNo + MsgBoxStyle.Question, My.Resources.Attenzione) = MsgBoxResult.No Then
@@ -1637,6 +1656,7 @@ Partial Public Class Asset
                     Dim FrmCerca As New FormCercaElementi
                     Scarico = True
                     SwContinua = FrmCerca.ShowDialogConDati(StringaRicerca, Scarico)
+                    FrmCerca.Dispose()
                 Else
                     If MsgBox(My.Resources.Vuoi_includere_anche_gli_elementi_scaricati_nell_elenco, _
                             MsgBoxStyle.YesNo + MsgBoxStyle.Question, My.Resources.Attenzione) = MsgBoxResult.No Then
@@ -1709,6 +1729,7 @@ Partial Public Class Asset
                     Dim FrmCerca As New FormCercaElementi
                     Scarico = True
                     SwContinua = FrmCerca.ShowDialogConDati(StringaRicerca, Scarico)
+                    FrmCerca.Dispose()
                 Else
                     If MsgBox(My.Resources.Vuoi_includere_anche_gli_elementi_scaricati_nell_elenco, _
                             MsgBoxStyle.YesNo + MsgBoxStyle.Question, My.Resources.Attenzione) = MsgBoxResult.No Then
