@@ -72,6 +72,7 @@ Partial Public Class Asset
                     ' receives this value together with StringaRicerca. The value SwCercaTesto
                     ' holds after the call is what the exclusion test below reads.
                     SwProsegui = FormCerca.ShowDialogConDati(StringaRicerca, SwCercaTesto)
+                    FormCerca.Dispose()
                 Else
                     ' Without a text search, the user is asked whether retired items should be
                     ' listed. No sets SwCercaTesto to False, which later excludes hardware on the
@@ -152,6 +153,7 @@ Partial Public Class Asset
                     ' it, and no retired-workstation clause is built for these node types.
                     SwCercaTesto = False
                     SwProsegui = FormCerca.ShowDialogConDati(StringaRicerca, SwCercaTesto)
+                    FormCerca.Dispose()
                 End If
                 If SwProsegui = False Then Exit Sub
                 TipoQuery = StoredProcedures.TipoQueryHardwareSoftwareServizi.QueryStandard
@@ -199,6 +201,7 @@ Partial Public Class Asset
                     Dim FormCerca As New FormCercaElementi
                     SwCercaTesto = False
                     SwProsegui = FormCerca.ShowDialogConDati(StringaRicerca, SwCercaTesto)
+                    FormCerca.Dispose()
                 End If
                 If SwProsegui = False Then Exit Sub
                 TipoQuery = StoredProcedures.TipoQueryHardwareSoftwareServizi.QueryStandard
@@ -247,6 +250,7 @@ Partial Public Class Asset
                     Dim FormCerca As New FormCercaElementi
                     SwCercaTesto = False
                     SwProsegui = FormCerca.ShowDialogConDati(StringaRicerca, SwCercaTesto)
+                    FormCerca.Dispose()
                 End If
                 If SwProsegui = False Then Exit Sub
                 TipoQuery = StoredProcedures.TipoQueryHardwareSoftwareServizi.QueryStandard
@@ -300,6 +304,7 @@ Partial Public Class Asset
                     Dim FormCerca As New FormCercaElementi
                     SwCercaTesto = False
                     SwProsegui = FormCerca.ShowDialogConDati(StringaRicerca, SwCercaTesto)
+                    FormCerca.Dispose()
                 End If
                 If SwProsegui = False Then Exit Sub
                 TipoQuery = StoredProcedures.TipoQueryHardwareSoftwareServizi.QueryStandard
@@ -357,6 +362,7 @@ Partial Public Class Asset
                     Dim FormCerca As New FormCercaElementi
                     SwCercaTesto = False
                     SwProsegui = FormCerca.ShowDialogConDati(StringaRicerca, SwCercaTesto)
+                    FormCerca.Dispose()
                 End If
                 If SwProsegui = False Then Exit Sub
                 TipoQuery = StoredProcedures.TipoQueryHardwareSoftwareServizi.QueryStandard
@@ -418,6 +424,7 @@ Partial Public Class Asset
                     Dim FormCerca As New FormCercaElementi
                     SwCercaTesto = False
                     SwProsegui = FormCerca.ShowDialogConDati(StringaRicerca, SwCercaTesto)
+                    FormCerca.Dispose()
                 End If
                 If SwProsegui = False Then Exit Sub
                 TipoQuery = StoredProcedures.TipoQueryHardwareSoftwareServizi.QueryStandard
@@ -473,6 +480,7 @@ Partial Public Class Asset
                     Dim FormCerca As New FormCercaElementi
                     SwCercaTesto = False
                     SwProsegui = FormCerca.ShowDialogConDati(StringaRicerca, SwCercaTesto)
+                    FormCerca.Dispose()
                 End If
                 If SwProsegui = False Then Exit Sub
                 TipoQuery = StoredProcedures.TipoQueryHardwareSoftwareServizi.QueryStandard
@@ -518,6 +526,7 @@ Partial Public Class Asset
                     Dim FormCerca As New FormCercaElementi
                     SwCercaTesto = True
                     SwProsegui = FormCerca.ShowDialogConDati(StringaRicerca, SwCercaTesto)
+                    FormCerca.Dispose()
                 Else
                     If MsgBox(My.Resources.Resources.Vuoi_includere_anche_gli_elementi_scaricati_nell_elenco, MsgBoxStyle.YesNo + MsgBoxStyle.Question, My.Resources.Resources.Attenzione) = MsgBoxResult.No Then
                         SwCercaTesto = False
@@ -619,6 +628,7 @@ Partial Public Class Asset
                     Dim FormCerca As New FormCercaElementi
                     SwCercaTesto = True
                     SwProsegui = FormCerca.ShowDialogConDati(StringaRicerca, SwCercaTesto)
+                    FormCerca.Dispose()
                 Else
                     If MsgBox(My.Resources.Resources.Vuoi_includere_anche_gli_elementi_scaricati_nell_elenco, MsgBoxStyle.YesNo + MsgBoxStyle.Question, My.Resources.Resources.Attenzione) = MsgBoxResult.No Then
                         SwCercaTesto = False
@@ -693,6 +703,7 @@ Partial Public Class Asset
                     Dim FormCerca As New FormCercaElementi
                     SwCercaTesto = True
                     SwProsegui = FormCerca.ShowDialogConDati(StringaRicerca, SwCercaTesto)
+                    FormCerca.Dispose()
                 Else
                     If MsgBox(My.Resources.Resources.Vuoi_includere_anche_gli_elementi_scaricati_nell_elenco, MsgBoxStyle.YesNo + MsgBoxStyle.Question, My.Resources.Resources.Attenzione) = MsgBoxResult.No Then
                         SwCercaTesto = False
@@ -765,6 +776,7 @@ Partial Public Class Asset
                     Dim FormCerca As New FormCercaElementi
                     SwCercaTesto = True
                     SwProsegui = FormCerca.ShowDialogConDati(StringaRicerca, SwCercaTesto)
+                    FormCerca.Dispose()
                 Else
                     If MsgBox(My.Resources.Resources.Vuoi_includere_anche_gli_elementi_scaricati_nell_elenco, MsgBoxStyle.YesNo + MsgBoxStyle.Question, My.Resources.Resources.Attenzione) = MsgBoxResult.No Then
                         SwCercaTesto = False
@@ -815,6 +827,7 @@ Partial Public Class Asset
                     Dim FormCerca As New FormCercaElementi
                     SwCercaTesto = True
                     SwProsegui = FormCerca.ShowDialogConDati(StringaRicerca, SwCercaTesto)
+                    FormCerca.Dispose()
                 Else
                     If MsgBox(My.Resources.Resources.Vuoi_includere_anche_gli_elementi_scaricati_nell_elenco, MsgBoxStyle.YesNo + MsgBoxStyle.Question, My.Resources.Resources.Attenzione) = MsgBoxResult.No Then
                         SwCercaTesto = False
@@ -865,6 +878,7 @@ Partial Public Class Asset
                     Dim FormCerca As New FormCercaElementi
                     SwCercaTesto = True
                     SwProsegui = FormCerca.ShowDialogConDati(StringaRicerca, SwCercaTesto)
+                    FormCerca.Dispose()
                 Else
                     If MsgBox(My.Resources.Resources.Vuoi_includere_anche_gli_elementi_scaricati_nell_elenco, MsgBoxStyle.YesNo + MsgBoxStyle.Question, My.Resources.Resources.Attenzione) = MsgBoxResult.No Then
                         SwCercaTesto = False
@@ -917,6 +931,7 @@ Partial Public Class Asset
                     Dim FormCerca As New FormCercaElementi
                     SwCercaTesto = True
                     SwProsegui = FormCerca.ShowDialogConDati(StringaRicerca, SwCercaTesto)
+                    FormCerca.Dispose()
                 Else
                     If MsgBox(My.Resources.Resources.Vuoi_includere_anche_gli_elementi_scaricati_nell_elenco, MsgBoxStyle.YesNo + MsgBoxStyle.Question, My.Resources.Resources.Attenzione) = MsgBoxResult.No Then
                         SwCercaTesto = False
@@ -966,6 +981,7 @@ Partial Public Class Asset
                     Dim FormCerca As New FormCercaElementi
                     SwCercaTesto = True
                     SwProsegui = FormCerca.ShowDialogConDati(StringaRicerca, SwCercaTesto)
+                    FormCerca.Dispose()
                 Else
                     If MsgBox(My.Resources.Resources.Vuoi_includere_anche_gli_elementi_scaricati_nell_elenco, MsgBoxStyle.YesNo + MsgBoxStyle.Question, My.Resources.Resources.Attenzione) = MsgBoxResult.No Then
                         SwCercaTesto = False
@@ -1016,6 +1032,7 @@ Partial Public Class Asset
                     Dim FormCerca As New FormCercaElementi
                     SwCercaTesto = True
                     SwProsegui = FormCerca.ShowDialogConDati(StringaRicerca, SwCercaTesto)
+                    FormCerca.Dispose()
                 Else
                     If MsgBox(My.Resources.Resources.Vuoi_includere_anche_gli_elementi_scaricati_nell_elenco, MsgBoxStyle.YesNo + MsgBoxStyle.Question, My.Resources.Resources.Attenzione) = MsgBoxResult.No Then
                         SwCercaTesto = False
@@ -1069,6 +1086,7 @@ Partial Public Class Asset
                     Dim FormCerca As New FormCercaElementi
                     SwCercaTesto = True
                     SwProsegui = FormCerca.ShowDialogConDati(StringaRicerca, SwCercaTesto)
+                    FormCerca.Dispose()
                 Else
                     If MsgBox(My.Resources.Resources.Vuoi_includere_anche_gli_elementi_scaricati_nell_elenco, MsgBoxStyle.YesNo + MsgBoxStyle.Question, My.Resources.Resources.Attenzione) = MsgBoxResult.No Then
                         SwCercaTesto = False
@@ -1123,6 +1141,7 @@ Partial Public Class Asset
                     Dim FormCerca As New FormCercaElementi
                     SwCercaTesto = True
                     SwProsegui = FormCerca.ShowDialogConDati(StringaRicerca, SwCercaTesto)
+                    FormCerca.Dispose()
                 Else
                     If MsgBox(My.Resources.Resources.Vuoi_includere_anche_gli_elementi_scaricati_nell_elenco, MsgBoxStyle.YesNo + MsgBoxStyle.Question, My.Resources.Resources.Attenzione) = MsgBoxResult.No Then
                         SwCercaTesto = False
@@ -1172,6 +1191,7 @@ Partial Public Class Asset
                     Dim FormCerca As New FormCercaElementi
                     SwCercaTesto = True
                     SwProsegui = FormCerca.ShowDialogConDati(StringaRicerca, SwCercaTesto)
+                    FormCerca.Dispose()
                 Else
                     If MsgBox(My.Resources.Resources.Vuoi_includere_anche_gli_elementi_scaricati_nell_elenco, MsgBoxStyle.YesNo + MsgBoxStyle.Question, My.Resources.Resources.Attenzione) = MsgBoxResult.No Then
                         SwCercaTesto = False
@@ -1218,6 +1238,7 @@ Partial Public Class Asset
                     Dim FormCerca As New FormCercaElementi
                     SwCercaTesto = True
                     SwProsegui = FormCerca.ShowDialogConDati(StringaRicerca, SwCercaTesto)
+                    FormCerca.Dispose()
                 Else
                     If MsgBox(My.Resources.Resources.Vuoi_includere_anche_gli_elementi_scaricati_nell_elenco, MsgBoxStyle.YesNo + MsgBoxStyle.Question, My.Resources.Resources.Attenzione) = MsgBoxResult.No Then
                         SwCercaTesto = False
