@@ -86,6 +86,7 @@ Partial Public Class Asset
 
                     SwCercaStringaGenerica = True
                     SwEsito = FrmCercaC.ShowDialogConDati(StrStringaGenerica, SwCercaStringaGenerica)
+                    FrmCercaC.Dispose()
                 Else
                     ' Only a No answer leads to the clause that excludes hardware whose
                     ' SIDPostazione equals GUID_POSTAZIONE_SCARICO_250. Yes leaves that column
@@ -194,6 +195,7 @@ Partial Public Class Asset
                     ' passed with the event, carrying whatever value it holds after the dialog.
                     SwCercaStringaGenerica = False
                     SwEsito = FrmCercaC.ShowDialogConDati(StrStringaGenerica, SwCercaStringaGenerica)
+                    FrmCercaC.Dispose()
                 End If
 
                 ' Stops here when the dialog returns False; otherwise SwEsito keeps its initial
@@ -263,6 +265,7 @@ Partial Public Class Asset
 
                     SwCercaStringaGenerica = False
                     SwEsito = FrmCercaC.ShowDialogConDati(StrStringaGenerica, SwCercaStringaGenerica)
+                    FrmCercaC.Dispose()
                 End If
 
                 If Not SwEsito Then Exit Select
@@ -329,6 +332,7 @@ Partial Public Class Asset
 
                     SwCercaStringaGenerica = False
                     SwEsito = FrmCercaC.ShowDialogConDati(StrStringaGenerica, SwCercaStringaGenerica)
+                    FrmCercaC.Dispose()
                 End If
 
                 If Not SwEsito Then Exit Select
@@ -397,6 +401,7 @@ Partial Public Class Asset
 
                     SwCercaStringaGenerica = False
                     SwEsito = FrmCercaC.ShowDialogConDati(StrStringaGenerica, SwCercaStringaGenerica)
+                    FrmCercaC.Dispose()
                 End If
 
                 If Not SwEsito Then Exit Select
@@ -469,6 +474,7 @@ Partial Public Class Asset
 
                     SwCercaStringaGenerica = False
                     SwEsito = FrmCercaC.ShowDialogConDati(StrStringaGenerica, SwCercaStringaGenerica)
+                    FrmCercaC.Dispose()
                 End If
 
                 If Not SwEsito Then Exit Select
@@ -546,6 +552,7 @@ Partial Public Class Asset
 
                     SwCercaStringaGenerica = False
                     SwEsito = FrmCercaC.ShowDialogConDati(StrStringaGenerica, SwCercaStringaGenerica)
+                    FrmCercaC.Dispose()
                 End If
 
                 If Not SwEsito Then Exit Select
@@ -616,6 +623,7 @@ Partial Public Class Asset
 
                     SwCercaStringaGenerica = False
                     SwEsito = FrmCercaC.ShowDialogConDati(StrStringaGenerica, SwCercaStringaGenerica)
+                    FrmCercaC.Dispose()
                 End If
 
                 If Not SwEsito Then Exit Select
@@ -679,6 +687,7 @@ Partial Public Class Asset
 
                     SwCercaStringaGenerica = True
                     SwEsito = FrmCercaC.ShowDialogConDati(StrStringaGenerica, SwCercaStringaGenerica)
+                    FrmCercaC.Dispose()
                 Else
                     If MsgBox(My.Resources.Vuoi_includere_anche_gli_elementi_scaricati_nell_elenco, MsgBoxStyle.Question + MsgBoxStyle.YesNo, My.Resources.Attenzione) = MsgBoxResult.No Then
                         SwCercaStringaGenerica = False
@@ -793,6 +802,7 @@ Partial Public Class Asset
 
                     SwCercaStringaGenerica = True
                     SwEsito = FrmCercaC.ShowDialogConDati(StrStringaGenerica, SwCercaStringaGenerica)
+                    FrmCercaC.Dispose()
                 Else
                     If MsgBox(My.Resources.Vuoi_includere_anche_gli_elementi_scaricati_nell_elenco, MsgBoxStyle.Question + MsgBoxStyle.YesNo, My.Resources.Attenzione) = MsgBoxResult.No Then
                         SwCercaStringaGenerica = False
@@ -889,6 +899,7 @@ Partial Public Class Asset
 
                     SwCercaStringaGenerica = True
                     SwEsito = FrmCercaC.ShowDialogConDati(StrStringaGenerica, SwCercaStringaGenerica)
+                    FrmCercaC.Dispose()
                 Else
                     If MsgBox(My.Resources.Vuoi_includere_anche_gli_elementi_scaricati_nell_elenco, MsgBoxStyle.Question + MsgBoxStyle.YesNo, My.Resources.Attenzione) = MsgBoxResult.No Then
                         SwCercaStringaGenerica = False
@@ -984,6 +995,7 @@ Partial Public Class Asset
 
                     SwCercaStringaGenerica = True
                     SwEsito = FrmCercaC.ShowDialogConDati(StrStringaGenerica, SwCercaStringaGenerica)
+                    FrmCercaC.Dispose()
                 Else
                     If MsgBox(My.Resources.Vuoi_includere_anche_gli_elementi_scaricati_nell_elenco, MsgBoxStyle.Question + MsgBoxStyle.YesNo, My.Resources.Attenzione) = MsgBoxResult.No Then
                         SwCercaStringaGenerica = False
@@ -1054,6 +1066,7 @@ Partial Public Class Asset
 
                     SwCercaStringaGenerica = True
                     SwEsito = FrmCercaC.ShowDialogConDati(StrStringaGenerica, SwCercaStringaGenerica)
+                    FrmCercaC.Dispose()
                 Else
                     If MsgBox(My.Resources.Vuoi_includere_anche_gli_elementi_scaricati_nell_elenco, MsgBoxStyle.Question + MsgBoxStyle.YesNo, My.Resources.Attenzione) = MsgBoxResult.No Then
                         SwCercaStringaGenerica = False
@@ -1121,6 +1134,7 @@ Partial Public Class Asset
 
                     SwCercaStringaGenerica = True
                     SwEsito = FrmCercaC.ShowDialogConDati(StrStringaGenerica, SwCercaStringaGenerica)
+                    FrmCercaC.Dispose()
                 Else
                     If MsgBox(My.Resources.Vuoi_includere_anche_gli_elementi_scaricati_nell_elenco, MsgBoxStyle.Question + MsgBoxStyle.YesNo, My.Resources.Attenzione) = MsgBoxResult.No Then
                         SwCercaStringaGenerica = False
@@ -1190,6 +1204,7 @@ Partial Public Class Asset
 
                     SwCercaStringaGenerica = True
                     SwEsito = FrmCercaC.ShowDialogConDati(StrStringaGenerica, SwCercaStringaGenerica)
+                    FrmCercaC.Dispose()
                 Else
                     If MsgBox(My.Resources.Vuoi_includere_anche_gli_elementi_scaricati_nell_elenco, MsgBoxStyle.Question + MsgBoxStyle.YesNo, My.Resources.Attenzione) = MsgBoxResult.No Then
                         SwCercaStringaGenerica = False
@@ -1260,6 +1275,7 @@ Partial Public Class Asset
 
                     SwCercaStringaGenerica = True
                     SwEsito = FrmCercaC.ShowDialogConDati(StrStringaGenerica, SwCercaStringaGenerica)
+                    FrmCercaC.Dispose()
                 Else
                     If MsgBox(My.Resources.Vuoi_includere_anche_gli_elementi_scaricati_nell_elenco, MsgBoxStyle.Question + MsgBoxStyle.YesNo, My.Resources.Attenzione) = MsgBoxResult.No Then
                         SwCercaStringaGenerica = False
@@ -1330,6 +1346,7 @@ Partial Public Class Asset
 
                     SwCercaStringaGenerica = True
                     SwEsito = FrmCercaC.ShowDialogConDati(StrStringaGenerica, SwCercaStringaGenerica)
+                    FrmCercaC.Dispose()
                 Else
                     If MsgBox(My.Resources.Vuoi_includere_anche_gli_elementi_scaricati_nell_elenco, MsgBoxStyle.Question + MsgBoxStyle.YesNo, My.Resources.Attenzione) = MsgBoxResult.No Then
                         SwCercaStringaGenerica = False
@@ -1403,6 +1420,7 @@ Partial Public Class Asset
 
                     SwCercaStringaGenerica = True
                     SwEsito = FrmCercaC.ShowDialogConDati(StrStringaGenerica, SwCercaStringaGenerica)
+                    FrmCercaC.Dispose()
                 Else
                     If MsgBox(My.Resources.Vuoi_includere_anche_gli_elementi_scaricati_nell_elenco, MsgBoxStyle.Question + MsgBoxStyle.YesNo, My.Resources.Attenzione) = MsgBoxResult.No Then
                         SwCercaStringaGenerica = False
@@ -1477,6 +1495,7 @@ Partial Public Class Asset
 
                     SwCercaStringaGenerica = True
                     SwEsito = FrmCercaC.ShowDialogConDati(StrStringaGenerica, SwCercaStringaGenerica)
+                    FrmCercaC.Dispose()
                 Else
                     If MsgBox(My.Resources.Vuoi_includere_anche_gli_elementi_scaricati_nell_elenco, MsgBoxStyle.Question + MsgBoxStyle.YesNo, My.Resources.Attenzione) = MsgBoxResult.No Then
                         SwCercaStringaGenerica = False
@@ -1546,6 +1565,7 @@ Partial Public Class Asset
 
                     SwCercaStringaGenerica = True
                     SwEsito = FrmCercaC.ShowDialogConDati(StrStringaGenerica, SwCercaStringaGenerica)
+                    FrmCercaC.Dispose()
                 Else
                     If MsgBox(My.Resources.Vuoi_includere_anche_gli_elementi_scaricati_nell_elenco, MsgBoxStyle.Question + MsgBoxStyle.YesNo, My.Resources.Attenzione) = MsgBoxResult.No Then
                         SwCercaStringaGenerica = False
@@ -1618,6 +1638,7 @@ Partial Public Class Asset
 
                     SwCercaStringaGenerica = True
                     SwEsito = FrmCercaC.ShowDialogConDati(StrStringaGenerica, SwCercaStringaGenerica)
+                    FrmCercaC.Dispose()
                 Else
                     If MsgBox(My.Resources.Vuoi_includere_anche_gli_elementi_scaricati_nell_elenco, MsgBoxStyle.Question + MsgBoxStyle.YesNo, My.Resources.Attenzione) = MsgBoxResult.No Then
                         SwCercaStringaGenerica = False
