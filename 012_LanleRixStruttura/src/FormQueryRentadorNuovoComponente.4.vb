@@ -235,9 +235,6 @@ Partial Public Class FormQueryRentadorNuovoComponente
 
             End If
 
-            ' The connection is closed only on the path where Open succeeded.
-            CnLavoro.Close()
-
         Else
             ' Only a failed connection is reported with a message box. Query failures show up as
             ' red nodes in the tree.
