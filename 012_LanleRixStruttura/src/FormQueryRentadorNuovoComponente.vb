@@ -228,8 +228,8 @@ Partial Public Class FormQueryRentadorNuovoComponente
         'NODO APERTO
         NodoPadre.Tag.NodoAperto = True
         Me.Albero.Cursor = Cursors.WaitCursor
-        ' BeginUpdate must be matched by EndUpdate at the end. Every branch here falls through to
-        ' it, so adding an early Return would leave the tree frozen.
+        ' BeginUpdate must be matched by EndUpdate in the Finally at the end, which also runs when
+        ' a read fails, so the tree is not left frozen.
         Me.Albero.BeginUpdate()
         Try
 
