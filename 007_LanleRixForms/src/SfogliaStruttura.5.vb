@@ -253,8 +253,8 @@ Partial Public Class SfogliaStruttura
         NodoPadre.Tag.NodoAperto = True
 
         Albero.Cursor = Cursors.WaitCursor
-        ' Every path below reaches EndUpdate and the cursor reset at the end. A Return placed in
-        ' between would leave the tree frozen and the wait cursor on.
+        ' Every path below reaches EndUpdate and the cursor reset in the Finally at the end, which
+        ' also runs when a read fails, so the tree is not left frozen with the wait cursor on.
         Albero.BeginUpdate()
         Try
 
