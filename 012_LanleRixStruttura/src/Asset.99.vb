@@ -64,8 +64,8 @@ Partial Public Class Asset
 
         RaiseEvent MostraCursoreClessidra()
 
-        ' Every BeginUpdate needs the EndUpdate at the end of this method. An early return added
-        ' in between would leave the tree frozen.
+        ' Every BeginUpdate needs the EndUpdate at the end of this method. It is in the Finally,
+        ' so an exception or an early return in between still reaches it.
         Albero.BeginUpdate()
         Try
 
