@@ -243,8 +243,7 @@ Partial Public Class Asset
         RaiseEvent MostraCursoreClessidra()
 
         ' BeginUpdate stops redrawing while nodes are added. Every path below reaches
-        ' EndUpdate, and an Exit Sub or an unhandled exception added above it would leave the
-        ' tree frozen.
+        ' EndUpdate in the Finally, an exception too, so the tree is not left frozen.
         Albero.BeginUpdate()
         Try
 
