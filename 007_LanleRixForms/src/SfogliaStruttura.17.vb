@@ -217,8 +217,7 @@ Partial Public Class SfogliaStruttura
         Dim UsaProgressBar As Boolean
 
 
-        ' Repainting is suspended until EndUpdate at the end. An early exit from this method would
-        ' leave the tree frozen.
+        ' Repainting is suspended until EndUpdate in the Finally at the end, which every path reaches.
         NodoPadre.Tag.NodoAperto = True
         Me.Albero.BeginUpdate()
         Try
