@@ -249,10 +249,8 @@ Partial Public Class SP35
 
             End If
 
-            ' Reached on every path after a successful open, including timeouts and failed checks.
-            ' An exception thrown outside the Try blocks skips this Close, and the Using block then
-            ' disposes the connection.
-            ConnessioneSQL.Close()
+            ' The Using block closes the connection on every path after a successful open,
+            ' including timeouts, failed checks and exceptions.
 
         Else
             Me.ErroreFunzione_internal = True
@@ -474,8 +472,6 @@ Partial Public Class SP35
                 End If
 
             End If
-
-            ConnessioneSQL.Close()
 
         Else
             Me.ErroreFunzione_internal = True
