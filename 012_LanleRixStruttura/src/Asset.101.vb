@@ -353,8 +353,6 @@ Partial Public Class Asset
 
             End If
 
-            'Chiudo la connessione al db.
-            SQLServer.Close()
         Else
             ' On a connection failure nothing is added to the tree; only the exception text is
             ' reported to the user.
