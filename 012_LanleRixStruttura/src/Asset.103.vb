@@ -594,9 +594,6 @@ Partial Public Class Asset
 
             End If
 
-            ' The connection is closed here on the branch where it was opened.
-            ConnessioneDB.Close()
-
         Else
             ' This message box is shown only when the connection could not be opened.
             MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio & _
