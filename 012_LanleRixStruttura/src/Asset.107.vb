@@ -285,8 +285,6 @@ Partial Public Class Asset
                 End If
             End If
 
-            SqlConnectionAlberoStruttura.Close()
-
         Else
             ' Only a failed open reaches this message. Query failures show the access-denied
             ' node instead.
@@ -557,8 +555,6 @@ Partial Public Class Asset
                     NodoCorrente.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_COPERTURA_VIETATA)
                 End If
             End If
-
-            SqlConnectionAlberoStruttura.Close()
 
         Else
             ' Reached only when opening the connection fails.
