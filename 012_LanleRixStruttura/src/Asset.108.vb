@@ -254,8 +254,6 @@ Partial Public Class Asset
                 NodoTemp.ImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_TIPO_GRUPPOSUPPORTO2_VIETATO)
                 NodoTemp.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_TIPO_GRUPPOSUPPORTO2_VIETATO)
             End If
-            ' Reached only when the open succeeded, whether or not the query worked.
-            Connessione.Close()
         Else
             ' Shown only when the connection could not be opened. The message includes the
             ' exception text from the open.
