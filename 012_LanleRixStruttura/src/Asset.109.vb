@@ -500,8 +500,6 @@ Partial Public Class Asset
           NodoTemp.SelectedImageIndex = Icone.ImageListDinamica.Images.IndexOfKey(Icone.IMMAGINE_TIPO_GRUPPOSUPPORTO2_VIETATO)
         End If
       End If
-      ' Closed only on this branch; when Open failed there is no open connection to close.
-      ConnessioneAlDB.Close()
     Else
       ' TestoMsg here always holds the message from the failed Open, since no other error can be
       ' set before this branch.
