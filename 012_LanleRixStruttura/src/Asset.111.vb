@@ -305,8 +305,6 @@ Partial Public Class Asset
           Nodo.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_GRUPPOSUPPORTO_VIETATO)
         End If
       End If
-      ' The connection is closed only on the path where it was opened.
-      Cnsql.Close()
     Else
       ' On a failed open no query runs, and the only change to the tree is the marker removal
       ' above.
