@@ -749,10 +749,6 @@ Partial Public Class Asset
 
       End If
 
-      ' This line is also reached after query failures, because those failures are caught and only
-      ' set the flag.
-      Conn_Global.Close()
-
     Else
 
       ' Shown only when Open failed. No node is added in this case.
