@@ -400,9 +400,6 @@ Partial Public Class Asset
                     NodoFiglio1.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_OPERATORE_VIETATO)
                 End If
             End If
-
-            ' Chiudo la connessione
-            Connessione.Close()
         Else
             ' Only a failed connection raises a message. Query failures are shown only as the
             ' placeholder node.
