@@ -101,7 +101,6 @@ Partial Public Class Asset
                         ReturnGestioneDataShare = MetodiRemoti20.LeggiDataShare(NumeroProgressivoShare, NomeDataShare)
                     Catch Eccezzione As Exception
                         Dim ss2 As String = Eccezzione.Message
-                        ErroreRemoting = True
                         Throw
                     End Try
                 End If
