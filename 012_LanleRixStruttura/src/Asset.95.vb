@@ -303,8 +303,6 @@ Partial Public Class Asset
 
                 End If
             End If
-            ' Reached only when the connection opened, whether or not the queries succeeded.
-            Cn.Close()
         Else
             ' Only a connection failure gets a message box; query failures are shown as
             ' access-denied nodes in the tree.
