@@ -258,8 +258,6 @@ Partial Public Class Asset
                 End If
             End If
 
-            ' Closed here on the path where Open succeeded, and again in the Finally block below.
-            ConnessioneDitta.Close()
         Else
             ' A connection failure is reported only by this message box, and no node is added to
             ' the tree.
@@ -413,8 +411,6 @@ Partial Public Class Asset
                 NodoFiglio.ImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_FLAG_VIETATO)
                 NodoFiglio.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_FLAG_VIETATO)
             End If
-
-            ConnessioneDitta.Close()
 
         Else
             MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio & ": " & Messaggio, MsgBoxStyle.OkOnly, My.Resources.Attenzione)
