@@ -365,10 +365,6 @@ Partial Public Class Asset
                 End If
 
             End If
-
-            ' The connection is closed here on the path where it was opened, and again in the
-            ' Finally below. Both readers have already been closed by this point.
-            Connessioneb2b.Close()
         Else
             MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio & ": " & DescrizioneErrore, MsgBoxStyle.OkOnly, My.Resources.Attenzione)
         End If
