@@ -210,7 +210,6 @@ Partial Public Class Asset
                     Nodo.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_QG_FLAG_VIETATO)
                 End If
             End If
-            ConnessioneDB.Close()
         Else
             ' Only a failed Open reaches this message. Query failures are shown in the tree as
             ' access-denied nodes.
