@@ -689,10 +689,6 @@ Partial Public Class Asset
 
             End If
 
-            ' Reached only when the connection opened; every reader has been closed before this
-            ' point.
-            MySQLConnection.Close()
-
             'Non sono riuscito a creare la connessione al server di database.
         Else
             'E' avvenuto un'errore di connessione al Database. Il sistema ha risposto con il seguente messaggio:
