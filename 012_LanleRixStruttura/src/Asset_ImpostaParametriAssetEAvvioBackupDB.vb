@@ -249,9 +249,6 @@ Partial Public Class Asset
                                             StringaAnno = Strings.Right("0000" & DataIniziale.Year, 4)
                                             StringaMese = Strings.Right("00" & DataIniziale.Month, 2)
                                             StringaGiorno = Strings.Right("00" & DataIniziale.Day, 2)
-                                            StringaOra = Strings.Right("00" & DataIniziale.Hour, 2)
-                                            StringaMinuti = Strings.Right("00" & DataIniziale.Minute, 2)
-                                            StringaSecondi = Strings.Right("00" & DataIniziale.Second, 2)
                                             ' QueryEsterna exposes the day produced by the cast,
                                             ' and a date compared with this timestamp literal
                                             ' counts as midnight of that day. So the start bound
@@ -390,9 +387,6 @@ Partial Public Class Asset
                                             StringaAnno = Strings.Right("0000" & DataIniziale.Year, 4)
                                             StringaMese = Strings.Right("00" & DataIniziale.Month, 2)
                                             StringaGiorno = Strings.Right("00" & DataIniziale.Day, 2)
-                                            StringaOra = Strings.Right("00" & DataIniziale.Hour, 2)
-                                            StringaMinuti = Strings.Right("00" & DataIniziale.Minute, 2)
-                                            StringaSecondi = Strings.Right("00" & DataIniziale.Second, 2)
                                             Query1 = Query1 & " and DataPrimaLavorazione >= { ts '" & StringaAnno _
                                                      & "-" & StringaMese _
                                                      & "-" & StringaGiorno & " 00:00:00' }"
@@ -512,9 +506,6 @@ Partial Public Class Asset
                                             StringaAnno = Strings.Right("0000" & DataIniziale.Year, 4)
                                             StringaMese = Strings.Right("00" & DataIniziale.Month, 2)
                                             StringaGiorno = Strings.Right("00" & DataIniziale.Day, 2)
-                                            StringaOra = Strings.Right("00" & DataIniziale.Hour, 2)
-                                            StringaMinuti = Strings.Right("00" & DataIniziale.Minute, 2)
-                                            StringaSecondi = Strings.Right("00" & DataIniziale.Second, 2)
                                             Query1 = Query1 & " and DataChiusura >= { ts '" & StringaAnno _
                                                      & "-" & StringaMese _
                                                      & "-" & StringaGiorno & " 00:00:00' }"
@@ -677,9 +668,6 @@ Partial Public Class Asset
                                             StringaAnno = Strings.Right("0000" & DataIniziale.Year, 4)
                                             StringaMese = Strings.Right("00" & DataIniziale.Month, 2)
                                             StringaGiorno = Strings.Right("00" & DataIniziale.Day, 2)
-                                            StringaOra = Strings.Right("00" & DataIniziale.Hour, 2)
-                                            StringaMinuti = Strings.Right("00" & DataIniziale.Minute, 2)
-                                            StringaSecondi = Strings.Right("00" & DataIniziale.Second, 2)
                                             Query1 = Query1 & " and DataPrimaAssegnazione >= { ts '" & StringaAnno _
                                                      & "-" & StringaMese _
                                                      & "-" & StringaGiorno & " 00:00:00' }"
@@ -796,9 +784,6 @@ Partial Public Class Asset
                                             StringaAnno = Strings.Right("0000" & DataIniziale.Year, 4)
                                             StringaMese = Strings.Right("00" & DataIniziale.Month, 2)
                                             StringaGiorno = Strings.Right("00" & DataIniziale.Day, 2)
-                                            StringaOra = Strings.Right("00" & DataIniziale.Hour, 2)
-                                            StringaMinuti = Strings.Right("00" & DataIniziale.Minute, 2)
-                                            StringaSecondi = Strings.Right("00" & DataIniziale.Second, 2)
                                             Query1 = Query1 & " and DataPrimaLavorazione >= { ts '" & StringaAnno _
                                                      & "-" & StringaMese _
                                                      & "-" & StringaGiorno & " 00:00:00' }"
@@ -909,9 +894,6 @@ Partial Public Class Asset
                                             StringaAnno = Strings.Right("0000" & DataIniziale.Year, 4)
                                             StringaMese = Strings.Right("00" & DataIniziale.Month, 2)
                                             StringaGiorno = Strings.Right("00" & DataIniziale.Day, 2)
-                                            StringaOra = Strings.Right("00" & DataIniziale.Hour, 2)
-                                            StringaMinuti = Strings.Right("00" & DataIniziale.Minute, 2)
-                                            StringaSecondi = Strings.Right("00" & DataIniziale.Second, 2)
                                             Query1 = Query1 & " and DataChiusura >= { ts '" & StringaAnno _
                                                      & "-" & StringaMese _
                                                      & "-" & StringaGiorno & " 00:00:00' }"
@@ -1067,9 +1049,6 @@ Partial Public Class Asset
                                             StringaAnno = Strings.Right("0000" & DataIniziale.Year, 4)
                                             StringaMese = Strings.Right("00" & DataIniziale.Month, 2)
                                             StringaGiorno = Strings.Right("00" & DataIniziale.Day, 2)
-                                            StringaOra = Strings.Right("00" & DataIniziale.Hour, 2)
-                                            StringaMinuti = Strings.Right("00" & DataIniziale.Minute, 2)
-                                            StringaSecondi = Strings.Right("00" & DataIniziale.Second, 2)
                                             Query1 = Query1 & " and DataPrimaAssegnazione >= { ts '" & StringaAnno _
                                                      & "-" & StringaMese _
                                                      & "-" & StringaGiorno & " 00:00:00' }"
@@ -1186,9 +1165,6 @@ Partial Public Class Asset
                                             StringaAnno = Strings.Right("0000" & DataIniziale.Year, 4)
                                             StringaMese = Strings.Right("00" & DataIniziale.Month, 2)
                                             StringaGiorno = Strings.Right("00" & DataIniziale.Day, 2)
-                                            StringaOra = Strings.Right("00" & DataIniziale.Hour, 2)
-                                            StringaMinuti = Strings.Right("00" & DataIniziale.Minute, 2)
-                                            StringaSecondi = Strings.Right("00" & DataIniziale.Second, 2)
                                             Query1 = Query1 & " and DataPrimaLavorazione >= { ts '" & StringaAnno _
                                                      & "-" & StringaMese _
                                                      & "-" & StringaGiorno & " 00:00:00' }"
@@ -1304,9 +1280,6 @@ Partial Public Class Asset
                                             StringaAnno = Strings.Right("0000" & DataIniziale.Year, 4)
                                             StringaMese = Strings.Right("00" & DataIniziale.Month, 2)
                                             StringaGiorno = Strings.Right("00" & DataIniziale.Day, 2)
-                                            StringaOra = Strings.Right("00" & DataIniziale.Hour, 2)
-                                            StringaMinuti = Strings.Right("00" & DataIniziale.Minute, 2)
-                                            StringaSecondi = Strings.Right("00" & DataIniziale.Second, 2)
                                             Query1 = Query1 & " and DataChiusura >= { ts '" & StringaAnno _
                                                      & "-" & StringaMese _
                                                      & "-" & StringaGiorno & " 00:00:00' }"
@@ -1452,9 +1425,6 @@ Partial Public Class Asset
                                             StringaAnno = Strings.Right("0000" & DataIniziale.Year, 4)
                                             StringaMese = Strings.Right("00" & DataIniziale.Month, 2)
                                             StringaGiorno = Strings.Right("00" & DataIniziale.Day, 2)
-                                            StringaOra = Strings.Right("00" & DataIniziale.Hour, 2)
-                                            StringaMinuti = Strings.Right("00" & DataIniziale.Minute, 2)
-                                            StringaSecondi = Strings.Right("00" & DataIniziale.Second, 2)
                                             Query1 = Query1 & " and DataPrimaAssegnazione >= { ts '" & StringaAnno _
                                                      & "-" & StringaMese _
                                                      & "-" & StringaGiorno & " 00:00:00' }"
@@ -1566,9 +1536,6 @@ Partial Public Class Asset
                                             StringaAnno = Strings.Right("0000" & DataIniziale.Year, 4)
                                             StringaMese = Strings.Right("00" & DataIniziale.Month, 2)
                                             StringaGiorno = Strings.Right("00" & DataIniziale.Day, 2)
-                                            StringaOra = Strings.Right("00" & DataIniziale.Hour, 2)
-                                            StringaMinuti = Strings.Right("00" & DataIniziale.Minute, 2)
-                                            StringaSecondi = Strings.Right("00" & DataIniziale.Second, 2)
                                             Query1 = Query1 & " and DataPrimaLavorazione >= { ts '" & StringaAnno _
                                                      & "-" & StringaMese _
                                                      & "-" & StringaGiorno & " 00:00:00' }"
@@ -1680,9 +1647,6 @@ Partial Public Class Asset
                                             StringaAnno = Strings.Right("0000" & DataIniziale.Year, 4)
                                             StringaMese = Strings.Right("00" & DataIniziale.Month, 2)
                                             StringaGiorno = Strings.Right("00" & DataIniziale.Day, 2)
-                                            StringaOra = Strings.Right("00" & DataIniziale.Hour, 2)
-                                            StringaMinuti = Strings.Right("00" & DataIniziale.Minute, 2)
-                                            StringaSecondi = Strings.Right("00" & DataIniziale.Second, 2)
                                             Query1 = Query1 & " and DataChiusura >= { ts '" & StringaAnno _
                                                      & "-" & StringaMese _
                                                      & "-" & StringaGiorno & " 00:00:00' }"
@@ -1834,9 +1798,6 @@ Partial Public Class Asset
                                             StringaAnno = Strings.Right("0000" & DataIniziale.Year, 4)
                                             StringaMese = Strings.Right("00" & DataIniziale.Month, 2)
                                             StringaGiorno = Strings.Right("00" & DataIniziale.Day, 2)
-                                            StringaOra = Strings.Right("00" & DataIniziale.Hour, 2)
-                                            StringaMinuti = Strings.Right("00" & DataIniziale.Minute, 2)
-                                            StringaSecondi = Strings.Right("00" & DataIniziale.Second, 2)
                                             Query1 = Query1 & " and DataPrimaAssegnazione >= { ts '" & StringaAnno _
                                                      & "-" & StringaMese _
                                                      & "-" & StringaGiorno & " 00:00:00' }"
@@ -1953,9 +1914,6 @@ Partial Public Class Asset
                                             StringaAnno = Strings.Right("0000" & DataIniziale.Year, 4)
                                             StringaMese = Strings.Right("00" & DataIniziale.Month, 2)
                                             StringaGiorno = Strings.Right("00" & DataIniziale.Day, 2)
-                                            StringaOra = Strings.Right("00" & DataIniziale.Hour, 2)
-                                            StringaMinuti = Strings.Right("00" & DataIniziale.Minute, 2)
-                                            StringaSecondi = Strings.Right("00" & DataIniziale.Second, 2)
                                             Query1 = Query1 & " and DataPrimaLavorazione >= { ts '" & StringaAnno _
                                                      & "-" & StringaMese _
                                                      & "-" & StringaGiorno & " 00:00:00' }"
@@ -2072,9 +2030,6 @@ Partial Public Class Asset
                                             StringaAnno = Strings.Right("0000" & DataIniziale.Year, 4)
                                             StringaMese = Strings.Right("00" & DataIniziale.Month, 2)
                                             StringaGiorno = Strings.Right("00" & DataIniziale.Day, 2)
-                                            StringaOra = Strings.Right("00" & DataIniziale.Hour, 2)
-                                            StringaMinuti = Strings.Right("00" & DataIniziale.Minute, 2)
-                                            StringaSecondi = Strings.Right("00" & DataIniziale.Second, 2)
                                             Query1 = Query1 & " and DataChiusura >= { ts '" & StringaAnno _
                                                      & "-" & StringaMese _
                                                      & "-" & StringaGiorno & " 00:00:00' }"
@@ -2237,9 +2192,6 @@ Partial Public Class Asset
                                             StringaAnno = Strings.Right("0000" & DataIniziale.Year, 4)
                                             StringaMese = Strings.Right("00" & DataIniziale.Month, 2)
                                             StringaGiorno = Strings.Right("00" & DataIniziale.Day, 2)
-                                            StringaOra = Strings.Right("00" & DataIniziale.Hour, 2)
-                                            StringaMinuti = Strings.Right("00" & DataIniziale.Minute, 2)
-                                            StringaSecondi = Strings.Right("00" & DataIniziale.Second, 2)
                                             Query1 = Query1 & " and DataPrimaAssegnazione >= { ts '" & StringaAnno _
                                                      & "-" & StringaMese _
                                                      & "-" & StringaGiorno & " 00:00:00' }"
@@ -2361,9 +2313,6 @@ Partial Public Class Asset
                                             StringaAnno = Strings.Right("0000" & DataIniziale.Year, 4)
                                             StringaMese = Strings.Right("00" & DataIniziale.Month, 2)
                                             StringaGiorno = Strings.Right("00" & DataIniziale.Day, 2)
-                                            StringaOra = Strings.Right("00" & DataIniziale.Hour, 2)
-                                            StringaMinuti = Strings.Right("00" & DataIniziale.Minute, 2)
-                                            StringaSecondi = Strings.Right("00" & DataIniziale.Second, 2)
                                             Query1 = Query1 & " and DataPrimaLavorazione >= { ts '" & StringaAnno _
                                                      & "-" & StringaMese _
                                                      & "-" & StringaGiorno & " 00:00:00' }"
@@ -2485,9 +2434,6 @@ Partial Public Class Asset
                                             StringaAnno = Strings.Right("0000" & DataIniziale.Year, 4)
                                             StringaMese = Strings.Right("00" & DataIniziale.Month, 2)
                                             StringaGiorno = Strings.Right("00" & DataIniziale.Day, 2)
-                                            StringaOra = Strings.Right("00" & DataIniziale.Hour, 2)
-                                            StringaMinuti = Strings.Right("00" & DataIniziale.Minute, 2)
-                                            StringaSecondi = Strings.Right("00" & DataIniziale.Second, 2)
                                             Query1 = Query1 & " and DataChiusura >= { ts '" & StringaAnno _
                                                      & "-" & StringaMese _
                                                      & "-" & StringaGiorno & " 00:00:00' }"
@@ -2695,9 +2641,6 @@ Partial Public Class Asset
                                             StringaAnno = Strings.Right("0000" & DataIniziale.Year, 4)
                                             StringaMese = Strings.Right("00" & DataIniziale.Month, 2)
                                             StringaGiorno = Strings.Right("00" & DataIniziale.Day, 2)
-                                            StringaOra = Strings.Right("00" & DataIniziale.Hour, 2)
-                                            StringaMinuti = Strings.Right("00" & DataIniziale.Minute, 2)
-                                            StringaSecondi = Strings.Right("00" & DataIniziale.Second, 2)
                                             Query1 = Query1 & " and DataPrimaAssegnazione >= { ts '" & StringaAnno _
                                                      & "-" & StringaMese _
                                                      & "-" & StringaGiorno & " 00:00:00' }"
@@ -2841,9 +2784,6 @@ Partial Public Class Asset
                                             StringaAnno = Strings.Right("0000" & DataIniziale.Year, 4)
                                             StringaMese = Strings.Right("00" & DataIniziale.Month, 2)
                                             StringaGiorno = Strings.Right("00" & DataIniziale.Day, 2)
-                                            StringaOra = Strings.Right("00" & DataIniziale.Hour, 2)
-                                            StringaMinuti = Strings.Right("00" & DataIniziale.Minute, 2)
-                                            StringaSecondi = Strings.Right("00" & DataIniziale.Second, 2)
                                             Query1 = Query1 & " and DataPrimaLavorazione >= { ts '" & StringaAnno _
                                                      & "-" & StringaMese _
                                                      & "-" & StringaGiorno & " 00:00:00' }"
@@ -2983,9 +2923,6 @@ Partial Public Class Asset
                                             StringaAnno = Strings.Right("0000" & DataIniziale.Year, 4)
                                             StringaMese = Strings.Right("00" & DataIniziale.Month, 2)
                                             StringaGiorno = Strings.Right("00" & DataIniziale.Day, 2)
-                                            StringaOra = Strings.Right("00" & DataIniziale.Hour, 2)
-                                            StringaMinuti = Strings.Right("00" & DataIniziale.Minute, 2)
-                                            StringaSecondi = Strings.Right("00" & DataIniziale.Second, 2)
                                             Query1 = Query1 & " and DataChiusura >= { ts '" & StringaAnno _
                                                      & "-" & StringaMese _
                                                      & "-" & StringaGiorno & " 00:00:00' }"
@@ -3160,9 +3097,6 @@ Partial Public Class Asset
                                             StringaAnno = Strings.Right("0000" & DataIniziale.Year, 4)
                                             StringaMese = Strings.Right("00" & DataIniziale.Month, 2)
                                             StringaGiorno = Strings.Right("00" & DataIniziale.Day, 2)
-                                            StringaOra = Strings.Right("00" & DataIniziale.Hour, 2)
-                                            StringaMinuti = Strings.Right("00" & DataIniziale.Minute, 2)
-                                            StringaSecondi = Strings.Right("00" & DataIniziale.Second, 2)
                                             Query1 = Query1 & " and DataPrimaAssegnazione >= { ts '" & StringaAnno _
                                                      & "-" & StringaMese _
                                                      & "-" & StringaGiorno & " 00:00:00' }"
@@ -3280,9 +3214,6 @@ Partial Public Class Asset
                                             StringaAnno = Strings.Right("0000" & DataIniziale.Year, 4)
                                             StringaMese = Strings.Right("00" & DataIniziale.Month, 2)
                                             StringaGiorno = Strings.Right("00" & DataIniziale.Day, 2)
-                                            StringaOra = Strings.Right("00" & DataIniziale.Hour, 2)
-                                            StringaMinuti = Strings.Right("00" & DataIniziale.Minute, 2)
-                                            StringaSecondi = Strings.Right("00" & DataIniziale.Second, 2)
                                             Query1 = Query1 & " and DataPrimaLavorazione >= { ts '" & StringaAnno _
                                                      & "-" & StringaMese _
                                                      & "-" & StringaGiorno & " 00:00:00' }"
@@ -3399,9 +3330,6 @@ Partial Public Class Asset
                                             StringaAnno = Strings.Right("0000" & DataIniziale.Year, 4)
                                             StringaMese = Strings.Right("00" & DataIniziale.Month, 2)
                                             StringaGiorno = Strings.Right("00" & DataIniziale.Day, 2)
-                                            StringaOra = Strings.Right("00" & DataIniziale.Hour, 2)
-                                            StringaMinuti = Strings.Right("00" & DataIniziale.Minute, 2)
-                                            StringaSecondi = Strings.Right("00" & DataIniziale.Second, 2)
                                             Query1 = Query1 & " and DataChiusura >= { ts '" & StringaAnno _
                                                      & "-" & StringaMese _
                                                      & "-" & StringaGiorno & " 00:00:00' }"
