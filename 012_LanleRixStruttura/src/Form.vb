@@ -124,8 +124,6 @@ Public Class FormProprietàTipoHardwareModello
                             PictureBoxIcona.Image = Image.FromStream(ms)
                         End If
                     End If
-
-                    .Close()
                 End With
                 Finally
                     DbReader.Close()
@@ -208,8 +206,6 @@ Public Class FormProprietàTipoHardwareModello
                         PartNumber = ""
                         NoteModello = ""
                     End If
-
-                    .Close()
                 End With
                 Finally
                     DbReader.Close()
