@@ -583,8 +583,6 @@ Partial Public Class FormQueryRentadorNuovoComponente
 
             End If
 
-            Connessione.Close()
-
         Else
 
             MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio & ": " & MessaggioErrore, MsgBoxStyle.OkOnly, My.Resources.Attenzione)
