@@ -373,7 +373,6 @@ Partial Public Class FormQueryRentadorNuovoComponente
                 End If
 
             End If
-            ConnDB.Close()
         Else
             MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio & ": " & MessaggioErrore, MsgBoxStyle.OkOnly, My.Resources.Attenzione)
         End If
