@@ -306,7 +306,6 @@ Partial Public Class FormQueryRentadorNuovoComponente
                 End If
             End If
 
-            ConnessioneLocale.Close()
         Else
             ' Only a failure to open the connection is shown as a message box. Query failures
             ' appear as a node in the tree instead.
