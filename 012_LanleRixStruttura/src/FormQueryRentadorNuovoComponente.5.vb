@@ -218,7 +218,6 @@ Partial Public Class FormQueryRentadorNuovoComponente
                 End If
             End If
 
-            ConnessioneDB.Close()
         Else
             ' A failed connection is reported in a message box and adds no node. Permission errors
             ' on the queries add a red child instead.
