@@ -282,10 +282,6 @@ Partial Public Class FormQueryRentadorNuovoComponente
 
             End If
 
-            ' This is reached only when Open succeeded. A failed Open leaves nothing to close and
-            ' shows the message below instead.
-            SocDB.Close()
-
 
         Else
             MsgBox(My.Resources.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio & ": " & MsgBoxStr, MsgBoxStyle.OkOnly, My.Resources.Resources.Attenzione)
