@@ -406,9 +406,6 @@ Partial Public Class FormQueryRentadorNuovoComponente
 
             End If
 
-            'Chiude il database
-            Connessione.Close()
-
         Else
 
             ' Shown only when the connection cannot be opened. In that case no access-denied node
