@@ -495,8 +495,6 @@ Partial Public Class Asset
                 End If
             End If
 
-            ' Reached only on the path where Open succeeded.
-            Connessione.Close()
         Else
             ' The server's own error text is appended to the message.
             MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio & ": " & MessaggioErrore, MsgBoxStyle.OkOnly, My.Resources.Attenzione)
