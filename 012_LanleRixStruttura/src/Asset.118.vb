@@ -193,9 +193,6 @@ Partial Public Class Asset
                 NodoAppoggio.SelectedImageIndex = Me.Icone_internal.ImageListDinamica.Images.IndexOfKey(Me.Icone_internal.IMMAGINE_TIPO_PIANO_OPERATIVO1_VIETATO)
             End If
 
-            ' Closed only when Open succeeded; on failure the connection never opened.
-            SC.Close()
-
         Else
 
             MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio & ": " & MessaggioErrore, MsgBoxStyle.OkOnly, My.Resources.Attenzione)
@@ -547,9 +544,6 @@ Partial Public Class Asset
                 End If
 
             End If
-
-            ' Closed only on the path where Open succeeded.
-            SC.Close()
 
         Else
 
