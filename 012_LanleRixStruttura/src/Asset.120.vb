@@ -206,9 +206,9 @@ Partial Public Class Asset
 				Nodo.Tag = New TipoNodo(TipoNodoAlberoStruttura.AccessoNegato)
 				Nodo.ImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_TIPO_PIANO_OPERATIVO3_VIETATO)
 				Nodo.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_TIPO_PIANO_OPERATIVO3_VIETATO)
+				' The query failed; on the other branch the Finally above closes the connection.
+				Conn.Close()
 			End If
-			' Closed only on the branch where Open succeeded.
-			Conn.Close()
 		Else
 			MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio & ": " & Messaggio, MsgBoxStyle.OkOnly, My.Resources.Attenzione)
 		End If
