@@ -357,9 +357,6 @@ Inseriscichiave:
                 End If
 
             End If
-            ' Reached on every path after a successful open, whether or not the queries
-            ' succeeded.
-            Call CNDB.Close()
 
         Else
             MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio & ": " & MessaggioErrore, MsgBoxStyle.OkOnly, My.Resources.Attenzione)
