@@ -201,8 +201,6 @@ Partial Public Class Asset
                 Nodo.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_VERSIONE_TIPO_PIANO_OPERATIVO_VIETATA)
             End If
 
-            Connessione.Close()
-
         Else
             ' A failed Open shows a message box and adds no node.
             MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio & ": " & MessaggioErrore, _
@@ -494,9 +492,6 @@ Partial Public Class Asset
 
                 End If
             End If
-
-            ' Reached only when Open succeeded. Each reader that was opened has been closed above.
-            Connessione.Close()
 
         Else
             MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio & ": " & MessaggioErrore, _
