@@ -168,9 +168,6 @@ Partial Public Class Asset
                 NodoFiglio.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_QG_REGIONE_VIETATA)
             End If
 
-            ' Chiusura della connessione
-            ObjCon.Close()
-
         Else
             ' Only a failed Open reaches here. The user gets a message box and no node is
             ' added.
@@ -418,9 +415,6 @@ Partial Public Class Asset
 
             End If
 
-            ' Chiusura della connessione
-            ObjCon.Close()
-
         Else
             MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio + ": " + Errore_Descrizione, MsgBoxStyle.OkOnly, My.Resources.Attenzione)
         End If
@@ -575,9 +569,6 @@ Partial Public Class Asset
                 NodoFiglio.ImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_ORGANIZZAZIONE_VIETATA)
                 NodoFiglio.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_ORGANIZZAZIONE_VIETATA)
             End If
-
-            ' Chiusura della connessione
-            ObjCon.Close()
 
         Else
             MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio + ": " + Errore_Descrizione, MsgBoxStyle.OkOnly, My.Resources.Attenzione)
