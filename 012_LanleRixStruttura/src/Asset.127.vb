@@ -224,9 +224,6 @@ Partial Public Class Asset
                         OGGETTO.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_QG_TECNICO_VIETATO)
                     End If
                 End If
-                ' The readers have been closed by this point. This Close runs only when Open
-                ' succeeded.
-                gbConnessione.Close()
             Else
                 MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio & ": " & MessaggioErrore, MsgBoxStyle.OkOnly, My.Resources.Attenzione)
             End If
@@ -371,7 +368,6 @@ Partial Public Class Asset
                     OGGETTO.ImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_ORGANIZZAZIONE_VIETATA)
                     OGGETTO.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_ORGANIZZAZIONE_VIETATA)
                 End If
-                gbConnessione.Close()
             Else
                 ' This method runs once per technician row. A server that stops answering can
                 ' therefore raise this box once for each remaining row.
