@@ -385,8 +385,6 @@ Partial Public Class Asset
 
             End If
 
-            CNSQL.Close()
-
         Else
 
             MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio & ": " & ErroreDescrizione, MsgBoxStyle.OkOnly, My.Resources.Attenzione)
@@ -741,8 +739,6 @@ Partial Public Class Asset
                 End If
 
             End If
-
-            CNSQL.Close()
 
         Else
 
