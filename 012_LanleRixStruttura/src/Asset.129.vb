@@ -280,8 +280,6 @@ Partial Public Class Asset
 
             End If
 
-            Connessione.Close()
-
         Else
 
             ' When the connection cannot be opened, the tree is left as it is after the
@@ -453,8 +451,6 @@ Partial Public Class Asset
                 Nodo.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_TIPO_GRUPPOSUPPORTO1_VIETATO)
 
             End If
-
-            Connessione.Close()
 
         Else
 
