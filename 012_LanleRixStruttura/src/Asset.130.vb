@@ -351,8 +351,6 @@ Partial Public Class Asset
 
             End If
 
-            ' The connection is closed here on the path where Open succeeded, and again below on every path.
-            ConnessioneDB.Close()
         Else
             ' On a connection failure no placeholder node is added, only the message box with
             ' the driver's error text.
@@ -548,7 +546,6 @@ Partial Public Class Asset
                 NodoFiglio.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_TIPO_GRUPPOSUPPORTO2_VIETATO)
             End If
 
-            ConnessioneDB.Close()
         Else
             ' An open failure shows the message and adds no child, so the parent stays without
             ' an expander.
