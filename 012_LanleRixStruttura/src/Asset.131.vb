@@ -150,8 +150,6 @@ Partial Public Class Asset
                 Nodo.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_GRUPPOSUPPORTO_VIETATO)
             End If
 
-            ConnessioneLanleRix.Close()
-
         Else
             MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio & ": " & ErroreDB, vbOKOnly, My.Resources.Attenzione)
         End If
@@ -403,9 +401,6 @@ Partial Public Class Asset
 
                 End If
             End If
-            ' Reached on every path where the connection was opened. This includes query failures,
-            ' since those only set the flag.
-            ConnessioneLanleRix.Close()
 
         Else
             MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio & ": " & ErroreDB, vbOKOnly, My.Resources.Attenzione)
