@@ -287,8 +287,6 @@ Partial Public Class Asset
                     NodoFiglio.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_OPERATORE_VIETATO)
                 End If
             End If
-            ' The connection is closed here on the path where Open succeeded, and again below on every path.
-            Vero.Close()
         Else
             MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio & ": " & DescrizioneErroreConnessione, MsgBoxStyle.OkOnly, My.Resources.Attenzione)
         End If
