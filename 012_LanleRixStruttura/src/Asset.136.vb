@@ -371,9 +371,6 @@ Partial Public Class Asset
 
          End If
 
-         'Chiusura della connessione
-         Connessione.Close()
-
       Else
 
          ' Only a failure to open the connection shows a message. Query failures add an
@@ -539,9 +536,6 @@ Partial Public Class Asset
             NodoCorrente.ImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_QG_FLAG_VIETATO)
             NodoCorrente.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_QG_FLAG_VIETATO)
          End If
-
-         'Chiusura della connessione
-         Connessione.Close()
 
       Else
 
