@@ -267,9 +267,6 @@ Partial Public Class Asset
                 End If
             End If
 
-            'Chiudo la connessione al database
-            Conn.Close()
-
         Else
             ' Only a connection failure shows a message. Query failures appear as a red node in
             ' the tree.
