@@ -255,9 +255,6 @@ Partial Public Class Asset
                     Nodo.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_FLAG_VIETATO)
                 End If
             End If
-            ' Reached after both a successful read and a failed query. The open-failure branch
-            ' never opened the connection.
-            SQLConnection.Close()
         Else
             ' A failed connection only shows a message with an OK button (style 0). No node is
             ' added and the parent keeps its current children.
