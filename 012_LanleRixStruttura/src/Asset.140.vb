@@ -268,10 +268,6 @@ Partial Public Class Asset
                 End If
             End If
 
-            ' The connection is closed here when Open succeeded, and again below on every path.
-            ' Each reader is closed before this point.
-            Cnn1.Close()
-
         Else
             ' Only a failed connection shows a message box. A failed command shows a red
             ' denied node instead.
@@ -399,7 +395,6 @@ Partial Public Class Asset
                 itemAttuale.ImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_QG_FLAG_VIETATO)
                 itemAttuale.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_QG_FLAG_VIETATO)
             End If
-            Cnn1.Close()
         Else
             MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio & ": " & MsgErrore, MsgBoxStyle.OkOnly, My.Resources.Attenzione)
         End If
