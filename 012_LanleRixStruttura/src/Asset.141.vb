@@ -238,8 +238,6 @@ Partial Public Class Asset
                 End If
             End If
 
-            Connessione.Close()
-
         Else
             ' Reached only when the connection cannot be opened; query failures produce the red
             ' node instead.
