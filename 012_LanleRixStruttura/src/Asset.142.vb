@@ -267,9 +267,6 @@ Partial Public Class Asset
                     Nodo.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_FLAG_VIETATO)
                 End If
             End If
-            ' This is reached after both query outcomes, so the connection opened in this call is
-            ' also closed in it.
-            ConnessioneLanleRix.Close()
         Else
             'Carica - Mostra il messaggio
             MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio & ": " & DescrizioneErrore, MsgBoxStyle.OkOnly, My.Resources.Attenzione)
@@ -386,7 +383,6 @@ Partial Public Class Asset
                     .Close()
                 End With
             End If
-            ConnessioneLanleRix.Close()
         End If
         Finally
             If Not DataReader Is Nothing Then DataReader.Close()
@@ -478,7 +474,6 @@ Partial Public Class Asset
                 Nodo.ImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_GRUPPOSUPPORTO_VIETATO)
                 Nodo.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_GRUPPOSUPPORTO_VIETATO)
             End If
-            ConnessioneLanleRix.Close()
         Else
             'Carica - Mostra il messaggio
             MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio & ": " & DescrizioneErrore, MsgBoxStyle.OkOnly, My.Resources.Attenzione)
