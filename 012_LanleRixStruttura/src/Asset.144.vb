@@ -282,9 +282,6 @@ Partial Public Class Asset
                 End If
             End If
 
-            ' Reached only on the path where Open succeeded.
-            ConnessioneDB.Close()
-
         Else
             ' Only a failed connection raises a message box. A failed query is shown as a red node
             ' in the tree instead.
@@ -422,8 +419,6 @@ Partial Public Class Asset
                 Figlio.ImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_GRUPPO_SERVIZI_VIETATO)
                 Figlio.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_GRUPPO_SERVIZI_VIETATO)
             End If
-            ' Reached only on the path where Open succeeded.
-            ConnessioneDB.Close()
         Else
             MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio & ": " & MessaggioErrore, MsgBoxStyle.OkOnly, My.Resources.Attenzione)
         End If
