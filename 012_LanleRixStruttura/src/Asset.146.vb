@@ -637,9 +637,6 @@ Partial Public Class Asset
                     End With
                 End If
             End If
-            ' This is reached only when Open succeeded; after a failed Open there is no connection
-            ' to close.
-            ConnessioneDati.Close()
         Else
             MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio _
                    & ": " & Messaggio, , My.Resources.Attenzione)
