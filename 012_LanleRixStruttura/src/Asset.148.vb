@@ -406,9 +406,6 @@ Partial Public Class Asset
             End If 'If FlagErrore = False
 
 
-            'If riservato alla chiusura connessione
-            cn.Close()
-
 
         Else
 
