@@ -229,10 +229,9 @@ Partial Public Class Asset
                 Nodo.Tag = New TipoNodo(TipoNodoAlberoStruttura.TNAS_NonValorizzabile)
                 Nodo.ImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_ICONA_IGNOTO_VIETATO)
                 Nodo.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_ICONA_IGNOTO_VIETATO)
+                ' The query failed; on the other branch the Finally above closes the connection.
+                ConnessioneSQL.Close()
             End If
-
-            ' The connection is closed after both outcomes of the query.
-            ConnessioneSQL.Close()
 
         Else
             ' A failed connection adds no node to the tree. It only shows the message.
