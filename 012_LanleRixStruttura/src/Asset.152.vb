@@ -171,8 +171,6 @@ Partial Public Class Asset
 
             End If
 
-            Co.Close()
-
         Else
 
             ' Connection failure is reported by message box only. The tree is left unchanged.
@@ -462,8 +460,6 @@ Partial Public Class Asset
 
                 End If
             End If
-
-            Co.Close()
 
         Else
 
