@@ -299,9 +299,6 @@ Partial Public Class Asset
                     SubNodo.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.DOCUMENTO_VIETATO)
                 End If
             End If
-            ' The connection is closed here on the normal path. Close is safe to repeat, and the
-            ' Finally block below also runs it, closing any open reader with it.
-            ConnessioneDB.Close()
         Else
             ' A connection failure shows a message box, and no placeholder node is added, so the
             ' parent's children stay as they were after the cleanup above.
@@ -489,7 +486,6 @@ Partial Public Class Asset
                 SubNodo.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.DOCUMENTO_VIETATO)
             End If
 
-            ConnessioneDB.Close()
         Else
             MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio & ": " & DescErr, MsgBoxStyle.OkOnly, My.Resources.Attenzione)
         End If
