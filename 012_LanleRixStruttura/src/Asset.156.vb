@@ -292,7 +292,6 @@ Partial Public Class Asset
 					NodoInAttesa.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_AREA_VIETATA)
 				End If
 			End If
-			Connessione.Close()
 		Else
 			' A connection failure only shows a message. No placeholder is added, and existing
 			' children are left as they are.
@@ -451,7 +450,6 @@ Partial Public Class Asset
 				NodoInAttesa.ImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_SITO_VIETATO)
 				NodoInAttesa.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_SITO_VIETATO)
 			End If
-			Connessione.Close()
 		Else
 			' CaricaAree calls this once per area, so an unreachable server shows one message for
 			' each area.
