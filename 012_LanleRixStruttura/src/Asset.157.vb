@@ -245,9 +245,6 @@ Partial Public Class Asset
                     Nodo.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_SITO_VIETATO)
                 End If
             End If
-            ' The connection is closed here on the normal path. Close is safe to repeat, and the
-            ' Finally block below also runs it.
-            ConnessioneSQL.Close()
         Else
             ' On a connection failure no node is added, and the error text from Open is shown
             ' instead.
@@ -400,7 +397,6 @@ Partial Public Class Asset
                 Nodo.ImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_BUILDING_VIETATO)
                 Nodo.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_BUILDING_VIETATO)
             End If
-            ConnessioneSQL.Close()
         Else
             ' This message is shown once for each site whose building connection fails.
             MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio & ": " & DescrizioneErrore, MsgBoxStyle.OkOnly, My.Resources.Attenzione)
