@@ -244,8 +244,6 @@ Partial Public Class Asset
                     Nodo.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_BUILDING_VIETATO)
                 End If
             End If
-            ' Reached only when Open succeeded. A failed Open goes to the message box instead.
-            connessione.Close()
         Else
             MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio & ": " & messaggiodierrore, MsgBoxStyle.OkOnly, My.Resources.Attenzione)
         End If
@@ -388,7 +386,6 @@ Partial Public Class Asset
                 Nodo.ImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_PIANO_VIETATO)
                 Nodo.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_PIANO_VIETATO)
             End If
-            connessione.Close()
         Else
             ' A failed Open is reported here, and this building gets no child node.
             MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio & ": " & messaggiodierrore, MsgBoxStyle.OkOnly, My.Resources.Attenzione)
