@@ -185,9 +185,6 @@ Partial Public Class Asset
 
             End If
 
-            ' The connection is closed whether the query succeeded or failed.
-            ConnectionSQL.Close()
-
         Else 'Err
 
             MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio & ": " & TestoErrore, MsgBoxStyle.OkOnly, My.Resources.Attenzione)
