@@ -294,9 +294,6 @@ Partial Public Class Asset
                     Nodo.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_POSTAZIONE_VIETATA)
                 End If
             End If
-            ' The connection is closed here on the normal path. Close is safe to repeat, and the
-            ' Finally block below also runs it.
-            ConnessioneAperta.Close()
         Else
             ' When the connection fails no node is added under the room, and only this message box
             ' reports the error.
