@@ -345,10 +345,6 @@ Partial Public Class Asset
                 End If
             End If
 
-            ' The connection is opened only on this branch and closed here on the normal path. The
-            ' readers are closed before it, and the Finally block below also runs Close, which is safe.
-            ConnessioneDatiMaestro.Close()
-
         Else
             ' This is shown only when Open failed. StringaErrore holds the exception message from
             ' the server.
