@@ -440,9 +440,6 @@ Partial Public Class Asset
 
             End If 'Not ErroreLetturaDatabase
 
-            ' This is reached both after a successful load and after a failed query. Every reader
-            ' opened on Cn is closed before this point.
-            Cn.Close()
         Else 'Non riesce a connettersi al database
             ' Only a failed Open shows a message box. Query failures are reported inside the tree
             ' as red ACCESSO_NEGATO nodes.
