@@ -473,9 +473,6 @@ Partial Public Class Asset
 
             End If
 
-            ' Chiudo la connessione e rendo disponibili le risorse
-            Connessione_.Close()
-
         Else
             ' Visualizzo l'errore di connessione
             MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio + ": " + ErroreConnessioneMessaggio_, MsgBoxStyle.OkOnly, My.Resources.Attenzione)
