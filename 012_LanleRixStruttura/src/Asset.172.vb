@@ -179,7 +179,6 @@ Partial Public Class Asset
                 NodoFiglio.ImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_ICONA_IGNOTO_VIETATO)
                 NodoFiglio.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_ICONA_IGNOTO_VIETATO)
             End If
-            cn.Close()
         Else
             ' A failed connection adds no node, only a message box. The tree keeps its existing
             ' children, minus the message nodes already removed.
@@ -413,7 +412,6 @@ Partial Public Class Asset
                     NodoFiglio.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_ICONA_IGNOTO_VIETATO)
                 End If
             End If
-            cn.Close()
         Else
             MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio & ": " & Message, MsgBoxStyle.OkOnly, My.Resources.Attenzione)
         End If
