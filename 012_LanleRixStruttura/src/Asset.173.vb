@@ -243,7 +243,6 @@ Partial Public Class Asset
                     NuovoNodo.SelectedImageIndex = NodoPadre.Tag.TipoIcona
                 End If
             End If
-            cn.Close()
         Else
             MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio & ": " & sDescrizioneErrore, MsgBoxStyle.OkOnly, My.Resources.Attenzione)
         End If
