@@ -277,8 +277,6 @@ Partial Public Class Asset
                     NodoFiglio.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_ICONA_IGNOTO_VIETATO)
                 End If
             End If
-            ' Reached only when the connection opened. Both readers are closed before this point.
-            Connessione.Close()
         Else
             ' A connection failure shows a message and adds no access-denied node, so any children
             ' already present stay as they are.
