@@ -200,8 +200,6 @@ Partial Public Class Asset
                 Figlio.ImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_GUASTO_VIETATO)
                 Figlio.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_GUASTO_VIETATO)
             End If
-            ' The connection is closed here on the normal path; the Finally block below also closes it.
-            Connessione.Close()        'Chiusura della connessione al database
         Else
             MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio & ": " & DescrizioneErrore, _
                    MsgBoxStyle.OkOnly, _
@@ -462,9 +460,6 @@ Partial Public Class Asset
                     Figlio.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_GUASTO_VIETATO)
                 End If
             End If
-            ' The connection is closed here on the normal path; the Finally block below also closes
-            ' it, which is safe when Open failed.
-            Connessione.Close()        'Chiusura della connessione al database
         Else
             MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio & ": " & DescrizioneErrore, _
                    MsgBoxStyle.OkOnly, _
