@@ -184,7 +184,6 @@ Partial Public Class Asset
                 Nodo.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_TIPO_PROBLEMA1_VIETATO)
             End If
 
-            ConnessioneDatabase.Close()
         Else
             ' When the connection fails, no node is added and the user only gets this message.
             MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio & ": " & MessaggioErrore, MsgBoxStyle.OkOnly, My.Resources.Attenzione)
@@ -489,9 +488,6 @@ Partial Public Class Asset
 
             End If
 
-            ' ********************************************************************************
-            ' *** Chiudo la connessione al database
-            ConnessioneDatabase.Close()
         Else
             ' When the connection fails, the children are left as the cleanup pass left them, and
             ' only this message is shown.
