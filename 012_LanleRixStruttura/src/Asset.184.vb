@@ -257,9 +257,6 @@ Partial Public Class Asset
 
             End If
 
-            ' The connection is closed here on the normal path; the Finally block below also closes it.
-            cn.Close()
-
         Else
             ' A failed connection shows a message box only. No node is added, and the
             ' Messaggio nodes removed above are not restored.
@@ -407,8 +404,6 @@ Partial Public Class Asset
                 NodoTmp.ImageIndex = Me.Icone_internal.ImageListDinamica.Images.IndexOfKey(Me.Icone_internal.IMMAGINE_RIPARAZIONE_VIETATA)
                 NodoTmp.SelectedImageIndex = Me.Icone_internal.ImageListDinamica.Images.IndexOfKey(Me.Icone_internal.IMMAGINE_RIPARAZIONE_VIETATA)
             End If
-
-            cn.Close()
 
         Else
             ' A failed connection is reported only through a message box.
