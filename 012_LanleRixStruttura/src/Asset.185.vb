@@ -180,8 +180,6 @@ Partial Public Class Asset
                 Nodo.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_TIPO_SOLUZIONE1_VIETATO)
             End If
 
-            'CHIUSURA DELLA CONNESSIONE
-            ConnessioneDB.Close()
         Else
             MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio + ": " + MessaggioErrore, MsgBoxStyle.OkOnly, My.Resources.Attenzione)
         End If
@@ -442,8 +440,6 @@ Partial Public Class Asset
                 End If
             End If
 
-            'CHIUSURA DELLA CONNESSIONE
-            ConnessioneDB.Close()
         Else
             MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio + ": " + MessaggioErrore, MsgBoxStyle.OkOnly, My.Resources.Attenzione)
         End If
