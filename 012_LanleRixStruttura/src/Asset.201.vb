@@ -351,8 +351,6 @@ Partial Public Class Asset
 
             End If
 
-            ' The connection is closed here on the path where it was opened.
-            ConnAziende1.Close()
         Else
             ' Only a failed Open reaches the message box. Query failures are shown as Vietato
             ' nodes in the tree.
