@@ -238,9 +238,6 @@ Partial Public Class Asset
                 End If
             End If
 
-            'Chiudo la connessione
-            Connessione.Close()
-
         Else
             'La connessione non è stata aperta correttamente
             MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio & ": " & MessaggioErrore, MsgBoxStyle.OkOnly, My.Resources.Attenzione)
