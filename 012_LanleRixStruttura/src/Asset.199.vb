@@ -447,8 +447,6 @@ Partial Public Class Asset
 
             End If
 
-            MySqlConnection.Close()
-
         Else
 
             MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio & ": " & DescrizioneErroreMSSQL, MsgBoxStyle.OkOnly, My.Resources.Attenzione)
