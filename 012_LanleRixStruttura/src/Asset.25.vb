@@ -416,9 +416,6 @@ Partial Public Class Asset
                 End If
 
             End If
-            ' This is reached on every path where the open succeeded, including a failed query, so
-            ' the connection is closed whether or not years were loaded.
-            ConnessioneDB.Close()
         Else
             ' Only a failed connection shows a message box. A failed query is reported by the
             ' access-denied entry in the tree instead.
