@@ -148,10 +148,10 @@ Partial Public Class Asset
                 NodoTemp.Tag = New TipoNodo(LanleRix.StoredProcedures.TipoNodoAlberoStruttura.LanleRix_Accesso_negato)
                 NodoTemp.ImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_SOSPENSIONE_VIETATA)
                 NodoTemp.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_SOSPENSIONE_VIETATA)
+                ' The success path closes the connection in the Finally above; this one runs only
+                ' after Open succeeded.
+                ConnessioneClient.Close()
             End If
-            ' Reached on both the success and the query-failure paths. Both only run after Open
-            ' succeeded.
-            ConnessioneClient.Close()
         Else
             ' A connection failure adds no node, so the parent keeps its current children.
             MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio & ": " & MessaggioErrore, MsgBoxStyle.OkOnly, My.Resources.Attenzione)
@@ -295,8 +295,8 @@ Partial Public Class Asset
                 NodoTemp.Tag = New TipoNodo(LanleRix.StoredProcedures.TipoNodoAlberoStruttura.LanleRix_Accesso_negato)
                 NodoTemp.ImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_SOSPENSIONE_VIETATA)
                 NodoTemp.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_SOSPENSIONE_VIETATA)
+                ConnessioneClient.Close()
             End If
-            ConnessioneClient.Close()
         Else
             MsgBox(My.Resources.Errore_connessione_al_database_Il_sistema_ha_risposto_con_il_seguente_messaggio & ": " & MessaggioErrore, MsgBoxStyle.OkOnly, My.Resources.Attenzione)
         End If
