@@ -173,9 +173,8 @@ Partial Public Class Asset
                 TN.Tag = New TipoNodo(LanleRix.StoredProcedures.TipoNodoAlberoStruttura.AccessoNegato)
                 TN.ImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_FLAG_HARDWARE_VIETATO)
                 TN.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_FLAG_HARDWARE_VIETATO)
+                m_SQLDati.Close()
             End If
-
-            m_SQLDati.Close()
 
         Else
             Dim MsgErroreAccessoAlDataBase As String
