@@ -213,10 +213,9 @@ Partial Public Class Asset
                 Nodo.Tag = New TipoNodo(TipoNodoAlberoStruttura.NessunTipoNodo)
                 Nodo.ImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_FLAG_POSTAZIONE_VIETATO)
                 Nodo.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_FLAG_POSTAZIONE_VIETATO)
+                ConnessioneAlServer.Close()
 
             End If
-
-            ConnessioneAlServer.Close()
 
         Else
 
