@@ -227,17 +227,13 @@ Partial Public Class Asset
                                         If DataInizio <> DATA_DUMMY Then
                                             ' Each part is padded and then cut to a fixed width,
                                             ' so the literal always has the same year-month-day
-                                            ' hour:minute:second shape, whatever the client's
-                                            ' regional settings. Year 7 gives "00007" and then
-                                            ' "0007"; hour 9 gives "009" and then "09".
-                                            ' Milliseconds are not written, so the bound is
-                                            ' truncated to the whole second.
+                                            ' shape, whatever the client's regional settings.
+                                            ' Year 7 gives "00007" and then "0007"; month 9
+                                            ' gives "009" and then "09". The time part is
+                                            ' written as midnight.
                                             ParteAnnoComune = Strings.Right("0000" & DataInizio.Year, 4)
                                             ParteMeseComune = Strings.Right("00" & DataInizio.Month, 2)
                                             ParteGiornoComune = Strings.Right("00" & DataInizio.Day, 2)
-                                            ParteOraComune = Strings.Right("00" & DataInizio.Hour, 2)
-                                            ParteMinutiComune = Strings.Right("00" & DataInizio.Minute, 2)
-                                            ParteSecondiComune = Strings.Right("00" & DataInizio.Second, 2)
                                             ' The ODBC { ts '...' } escape is read by SQL Server
                                             ' as a datetime literal. It is compared with the day
                                             ' key from cast(... as date), which is midnight, not
@@ -341,9 +337,6 @@ Partial Public Class Asset
                                             ParteAnnoComune = Strings.Right("0000" & DataInizio.Year, 4)
                                             ParteMeseComune = Strings.Right("00" & DataInizio.Month, 2)
                                             ParteGiornoComune = Strings.Right("00" & DataInizio.Day, 2)
-                                            ParteOraComune = Strings.Right("00" & DataInizio.Hour, 2)
-                                            ParteMinutiComune = Strings.Right("00" & DataInizio.Minute, 2)
-                                            ParteSecondiComune = Strings.Right("00" & DataInizio.Second, 2)
                                             ' Compared against the day key, so the start bound
                                             ' uses midnight and keeps the tickets closed on that
                                             ' day.
@@ -477,9 +470,6 @@ Partial Public Class Asset
                                             ParteAnnoComune = Strings.Right("0000" & DataInizio.Year, 4)
                                             ParteMeseComune = Strings.Right("00" & DataInizio.Month, 2)
                                             ParteGiornoComune = Strings.Right("00" & DataInizio.Day, 2)
-                                            ParteOraComune = Strings.Right("00" & DataInizio.Hour, 2)
-                                            ParteMinutiComune = Strings.Right("00" & DataInizio.Minute, 2)
-                                            ParteSecondiComune = Strings.Right("00" & DataInizio.Second, 2)
                                             ' Same day-key rule as the organisation case: the
                                             ' start bound is midnight, so its own day is kept.
                                             Filtro = Filtro & " and DataAssegnazione >= { ts '" & ParteAnnoComune & "-" & ParteMeseComune & "-" & ParteGiornoComune & " 00:00:00' }"
@@ -567,9 +557,6 @@ Partial Public Class Asset
                                             ParteAnnoComune = Strings.Right("0000" & DataInizio.Year, 4)
                                             ParteMeseComune = Strings.Right("00" & DataInizio.Month, 2)
                                             ParteGiornoComune = Strings.Right("00" & DataInizio.Day, 2)
-                                            ParteOraComune = Strings.Right("00" & DataInizio.Hour, 2)
-                                            ParteMinutiComune = Strings.Right("00" & DataInizio.Minute, 2)
-                                            ParteSecondiComune = Strings.Right("00" & DataInizio.Second, 2)
                                             ' The start bound compares with the closing day key,
                                             ' so it uses midnight and includes its own day.
                                             Filtro = Filtro & " and DataChiusura >= { ts '" & ParteAnnoComune & "-" & ParteMeseComune & "-" & ParteGiornoComune & " 00:00:00' }"
@@ -685,9 +672,6 @@ Partial Public Class Asset
                                             ParteAnnoComune = Strings.Right("0000" & DataInizio.Year, 4)
                                             ParteMeseComune = Strings.Right("00" & DataInizio.Month, 2)
                                             ParteGiornoComune = Strings.Right("00" & DataInizio.Day, 2)
-                                            ParteOraComune = Strings.Right("00" & DataInizio.Hour, 2)
-                                            ParteMinutiComune = Strings.Right("00" & DataInizio.Minute, 2)
-                                            ParteSecondiComune = Strings.Right("00" & DataInizio.Second, 2)
                                             ' The start bound compares against the day key, so it
                                             ' uses midnight and keeps its own day.
                                             Filtro = Filtro & " and DataAssegnazione >= { ts '" & ParteAnnoComune & "-" & ParteMeseComune & "-" & ParteGiornoComune & " 00:00:00' }"
@@ -773,9 +757,6 @@ Partial Public Class Asset
                                             ParteAnnoComune = Strings.Right("0000" & DataInizio.Year, 4)
                                             ParteMeseComune = Strings.Right("00" & DataInizio.Month, 2)
                                             ParteGiornoComune = Strings.Right("00" & DataInizio.Day, 2)
-                                            ParteOraComune = Strings.Right("00" & DataInizio.Hour, 2)
-                                            ParteMinutiComune = Strings.Right("00" & DataInizio.Minute, 2)
-                                            ParteSecondiComune = Strings.Right("00" & DataInizio.Second, 2)
                                             Filtro = Filtro & " and DataChiusura >= { ts '" & ParteAnnoComune & "-" & ParteMeseComune & "-" & ParteGiornoComune & " 00:00:00' }"
                                         End If
                                         If DataFine <> DATA_DUMMY Then
@@ -916,9 +897,6 @@ Partial Public Class Asset
                                             ParteAnnoComune = Strings.Right("0000" & DataInizio.Year, 4)
                                             ParteMeseComune = Strings.Right("00" & DataInizio.Month, 2)
                                             ParteGiornoComune = Strings.Right("00" & DataInizio.Day, 2)
-                                            ParteOraComune = Strings.Right("00" & DataInizio.Hour, 2)
-                                            ParteMinutiComune = Strings.Right("00" & DataInizio.Minute, 2)
-                                            ParteSecondiComune = Strings.Right("00" & DataInizio.Second, 2)
                                             ' The start bound compares against the day key of
                                             ' QueryEsterna, so the start-of-day rule of the
                                             ' other cases applies here too.
@@ -1016,9 +994,6 @@ Partial Public Class Asset
                                             ParteAnnoComune = Strings.Right("0000" & DataInizio.Year, 4)
                                             ParteMeseComune = Strings.Right("00" & DataInizio.Month, 2)
                                             ParteGiornoComune = Strings.Right("00" & DataInizio.Day, 2)
-                                            ParteOraComune = Strings.Right("00" & DataInizio.Hour, 2)
-                                            ParteMinutiComune = Strings.Right("00" & DataInizio.Minute, 2)
-                                            ParteSecondiComune = Strings.Right("00" & DataInizio.Second, 2)
                                             Filtro = Filtro & " and DataChiusura >= { ts '" & ParteAnnoComune & "-" & ParteMeseComune & "-" & ParteGiornoComune & " 00:00:00' }"
                                         End If
                                         If DataFine <> DATA_DUMMY Then
@@ -1150,9 +1125,6 @@ Partial Public Class Asset
                                             ParteAnnoComune = Strings.Right("0000" & DataInizio.Year, 4)
                                             ParteMeseComune = Strings.Right("00" & DataInizio.Month, 2)
                                             ParteGiornoComune = Strings.Right("00" & DataInizio.Day, 2)
-                                            ParteOraComune = Strings.Right("00" & DataInizio.Hour, 2)
-                                            ParteMinutiComune = Strings.Right("00" & DataInizio.Minute, 2)
-                                            ParteSecondiComune = Strings.Right("00" & DataInizio.Second, 2)
                                             Filtro = Filtro & " and DataAssegnazione >= { ts '" & ParteAnnoComune & "-" & ParteMeseComune & "-" & ParteGiornoComune & " 00:00:00' }"
                                         End If
                                         If DataFine <> DATA_DUMMY Then
@@ -1242,9 +1214,6 @@ Partial Public Class Asset
                                             ParteAnnoComune = Strings.Right("0000" & DataInizio.Year, 4)
                                             ParteMeseComune = Strings.Right("00" & DataInizio.Month, 2)
                                             ParteGiornoComune = Strings.Right("00" & DataInizio.Day, 2)
-                                            ParteOraComune = Strings.Right("00" & DataInizio.Hour, 2)
-                                            ParteMinutiComune = Strings.Right("00" & DataInizio.Minute, 2)
-                                            ParteSecondiComune = Strings.Right("00" & DataInizio.Second, 2)
                                             Filtro = Filtro & " and DataChiusura >= { ts '" & ParteAnnoComune & "-" & ParteMeseComune & "-" & ParteGiornoComune & " 00:00:00' }"
                                         End If
                                         If DataFine <> DATA_DUMMY Then
