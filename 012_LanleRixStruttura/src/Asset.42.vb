@@ -203,13 +203,10 @@ Partial Public Class Asset
                                             ' Each part is left-padded and then cut to a fixed
                                             ' width. Month 3 becomes "03" and year 987 becomes
                                             ' "0987", so the literal always has the shape
-                                            ' yyyy-mm-dd hh:mi:ss. Milliseconds are dropped.
+                                            ' yyyy-mm-dd, followed here by midnight.
                                             Anno = Strings.Right("0000" & DataScelta1.Year, 4)
                                             Mese = Strings.Right("00" & DataScelta1.Month, 2)
                                             Giorno = Strings.Right("00" & DataScelta1.Day, 2)
-                                            Ora = Strings.Right("00" & DataScelta1.Hour, 2)
-                                            Minuti = Strings.Right("00" & DataScelta1.Minute, 2)
-                                            Secondi = Strings.Right("00" & DataScelta1.Second, 2)
                                             ' The chosen start day is compared with
                                             ' DataAssegnazione in QueryEsterna. That column was
                                             ' already cast to date inside the subquery, so it
@@ -312,9 +309,6 @@ Partial Public Class Asset
                                             Anno = Strings.Right("0000" & DataScelta1.Year, 4)
                                             Mese = Strings.Right("00" & DataScelta1.Month, 2)
                                             Giorno = Strings.Right("00" & DataScelta1.Day, 2)
-                                            Ora = Strings.Right("00" & DataScelta1.Hour, 2)
-                                            Minuti = Strings.Right("00" & DataScelta1.Minute, 2)
-                                            Secondi = Strings.Right("00" & DataScelta1.Second, 2)
                                             ' This start bound compares with DataChiusura, which
                                             ' was cast to date, so it uses midnight of the chosen
                                             ' day and keeps the whole first day.
@@ -439,9 +433,6 @@ Partial Public Class Asset
                                             Anno = Strings.Right("0000" & DataScelta1.Year, 4)
                                             Mese = Strings.Right("00" & DataScelta1.Month, 2)
                                             Giorno = Strings.Right("00" & DataScelta1.Day, 2)
-                                            Ora = Strings.Right("00" & DataScelta1.Hour, 2)
-                                            Minuti = Strings.Right("00" & DataScelta1.Minute, 2)
-                                            Secondi = Strings.Right("00" & DataScelta1.Second, 2)
                                             WhereData = WhereData & " and DataAssegnazione >= { ts '" & Anno & "-" & _
                                                 Mese & "-" & Giorno & " 00:00:00' }"
                                         End If
@@ -527,9 +518,6 @@ Partial Public Class Asset
                                             Anno = Strings.Right("0000" & DataScelta1.Year, 4)
                                             Mese = Strings.Right("00" & DataScelta1.Month, 2)
                                             Giorno = Strings.Right("00" & DataScelta1.Day, 2)
-                                            Ora = Strings.Right("00" & DataScelta1.Hour, 2)
-                                            Minuti = Strings.Right("00" & DataScelta1.Minute, 2)
-                                            Secondi = Strings.Right("00" & DataScelta1.Second, 2)
                                             WhereData = WhereData & " and DataChiusura >= { ts '" & Anno & "-" & _
                                                 Mese & "-" & Giorno & " 00:00:00' }"
                                         End If
@@ -640,9 +628,6 @@ Partial Public Class Asset
                                             Anno = Strings.Right("0000" & DataScelta1.Year, 4)
                                             Mese = Strings.Right("00" & DataScelta1.Month, 2)
                                             Giorno = Strings.Right("00" & DataScelta1.Day, 2)
-                                            Ora = Strings.Right("00" & DataScelta1.Hour, 2)
-                                            Minuti = Strings.Right("00" & DataScelta1.Minute, 2)
-                                            Secondi = Strings.Right("00" & DataScelta1.Second, 2)
                                             WhereData = WhereData & " and DataAssegnazione >= { ts '" & Anno & "-" & _
                                                 Mese & "-" & Giorno & " 00:00:00' }"
                                         End If
@@ -728,9 +713,6 @@ Partial Public Class Asset
                                             Anno = Strings.Right("0000" & DataScelta1.Year, 4)
                                             Mese = Strings.Right("00" & DataScelta1.Month, 2)
                                             Giorno = Strings.Right("00" & DataScelta1.Day, 2)
-                                            Ora = Strings.Right("00" & DataScelta1.Hour, 2)
-                                            Minuti = Strings.Right("00" & DataScelta1.Minute, 2)
-                                            Secondi = Strings.Right("00" & DataScelta1.Second, 2)
                                             WhereData = WhereData & " and DataChiusura >= { ts '" & Anno & "-" & _
                                                 Mese & "-" & Giorno & " 00:00:00' }"
                                         End If
@@ -865,9 +847,6 @@ Partial Public Class Asset
                                             Anno = Strings.Right("0000" & DataScelta1.Year, 4)
                                             Mese = Strings.Right("00" & DataScelta1.Month, 2)
                                             Giorno = Strings.Right("00" & DataScelta1.Day, 2)
-                                            Ora = Strings.Right("00" & DataScelta1.Hour, 2)
-                                            Minuti = Strings.Right("00" & DataScelta1.Minute, 2)
-                                            Secondi = Strings.Right("00" & DataScelta1.Second, 2)
                                             WhereData = WhereData & " and DataAssegnazione >= { ts '" & Anno & "-" & _
                                                 Mese & "-" & Giorno & " 00:00:00' }"
                                         End If
@@ -967,9 +946,6 @@ Partial Public Class Asset
                                             Anno = Strings.Right("0000" & DataScelta1.Year, 4)
                                             Mese = Strings.Right("00" & DataScelta1.Month, 2)
                                             Giorno = Strings.Right("00" & DataScelta1.Day, 2)
-                                            Ora = Strings.Right("00" & DataScelta1.Hour, 2)
-                                            Minuti = Strings.Right("00" & DataScelta1.Minute, 2)
-                                            Secondi = Strings.Right("00" & DataScelta1.Second, 2)
                                             WhereData = WhereData & " and DataChiusura >= { ts '" & Anno & "-" & _
                                                 Mese & "-" & Giorno & " 00:00:00' }"
                                         End If
@@ -1096,9 +1072,6 @@ Partial Public Class Asset
                                             Anno = Strings.Right("0000" & DataScelta1.Year, 4)
                                             Mese = Strings.Right("00" & DataScelta1.Month, 2)
                                             Giorno = Strings.Right("00" & DataScelta1.Day, 2)
-                                            Ora = Strings.Right("00" & DataScelta1.Hour, 2)
-                                            Minuti = Strings.Right("00" & DataScelta1.Minute, 2)
-                                            Secondi = Strings.Right("00" & DataScelta1.Second, 2)
                                             WhereData = WhereData & " and DataAssegnazione >= { ts '" & Anno & "-" & _
                                                 Mese & "-" & Giorno & " 00:00:00' }"
                                         End If
@@ -1192,9 +1165,6 @@ Partial Public Class Asset
                                             Anno = Strings.Right("0000" & DataScelta1.Year, 4)
                                             Mese = Strings.Right("00" & DataScelta1.Month, 2)
                                             Giorno = Strings.Right("00" & DataScelta1.Day, 2)
-                                            Ora = Strings.Right("00" & DataScelta1.Hour, 2)
-                                            Minuti = Strings.Right("00" & DataScelta1.Minute, 2)
-                                            Secondi = Strings.Right("00" & DataScelta1.Second, 2)
                                             WhereData = WhereData & " and DataChiusura >= { ts '" & Anno & "-" & _
                                                 Mese & "-" & Giorno & " 00:00:00' }"
                                         End If
