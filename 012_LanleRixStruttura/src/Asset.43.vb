@@ -367,9 +367,6 @@ Partial Public Class Asset
                                 StrAnno = Strings.Right("0000" & DataInizio.Year, 4)
                                 StrMese = Strings.Right("00" & DataInizio.Month, 2)
                                 StrGiorno = Strings.Right("00" & DataInizio.Day, 2)
-                                StrOre = Strings.Right("00" & DataInizio.Hour, 2)
-                                StrMinuti = Strings.Right("00" & DataInizio.Minute, 2)
-                                StrSecondi = Strings.Right("00" & DataInizio.Second, 2)
                                 ' The date conditions start with " and", so StrFiltroData is
                                 ' only valid after the where clause built below. They test
                                 ' QueryEsterna.DataValutazione, which holds the day only. The
@@ -645,9 +642,6 @@ Partial Public Class Asset
                                 StrAnno = Strings.Right("0000" & DataInizio.Year, 4)
                                 StrMese = Strings.Right("00" & DataInizio.Month, 2)
                                 StrGiorno = Strings.Right("00" & DataInizio.Day, 2)
-                                StrOre = Strings.Right("00" & DataInizio.Hour, 2)
-                                StrMinuti = Strings.Right("00" & DataInizio.Minute, 2)
-                                StrSecondi = Strings.Right("00" & DataInizio.Second, 2)
                                 StrFiltroData = StrFiltroData & " and DataValutazione >= { ts '" & StrAnno & "-" & StrMese & "-" & StrGiorno & " 00:00:00' }"
                             End If
 
@@ -923,9 +917,6 @@ Partial Public Class Asset
                                 StrAnno = Strings.Right("0000" & DataInizio.Year, 4)
                                 StrMese = Strings.Right("00" & DataInizio.Month, 2)
                                 StrGiorno = Strings.Right("00" & DataInizio.Day, 2)
-                                StrOre = Strings.Right("00" & DataInizio.Hour, 2)
-                                StrMinuti = Strings.Right("00" & DataInizio.Minute, 2)
-                                StrSecondi = Strings.Right("00" & DataInizio.Second, 2)
                                 StrFiltroData = StrFiltroData & " and DataValutazione >= { ts '" & StrAnno & "-" & StrMese & "-" & StrGiorno & " 00:00:00' }"
                             End If
 
@@ -1184,9 +1175,6 @@ Partial Public Class Asset
                                 StrAnno = Strings.Right("0000" & DataInizio.Year, 4)
                                 StrMese = Strings.Right("00" & DataInizio.Month, 2)
                                 StrGiorno = Strings.Right("00" & DataInizio.Day, 2)
-                                StrOre = Strings.Right("00" & DataInizio.Hour, 2)
-                                StrMinuti = Strings.Right("00" & DataInizio.Minute, 2)
-                                StrSecondi = Strings.Right("00" & DataInizio.Second, 2)
                                 StrFiltroData = StrFiltroData & " and DataValutazione >= { ts '" & StrAnno & "-" & StrMese & "-" & StrGiorno & " 00:00:00' }"
                             End If
 
@@ -1458,9 +1446,6 @@ Partial Public Class Asset
                                 StrAnno = Strings.Right("0000" & DataInizio.Year, 4)
                                 StrMese = Strings.Right("00" & DataInizio.Month, 2)
                                 StrGiorno = Strings.Right("00" & DataInizio.Day, 2)
-                                StrOre = Strings.Right("00" & DataInizio.Hour, 2)
-                                StrMinuti = Strings.Right("00" & DataInizio.Minute, 2)
-                                StrSecondi = Strings.Right("00" & DataInizio.Second, 2)
                                 StrFiltroData = StrFiltroData & " and DataValutazione >= { ts '" & StrAnno & "-" & StrMese & "-" & StrGiorno & " 00:00:00' }"
                             End If
 
@@ -1747,9 +1732,6 @@ Partial Public Class Asset
                                 StrAnno = Strings.Right("0000" & DataInizio.Year, 4)
                                 StrMese = Strings.Right("00" & DataInizio.Month, 2)
                                 StrGiorno = Strings.Right("00" & DataInizio.Day, 2)
-                                StrOre = Strings.Right("00" & DataInizio.Hour, 2)
-                                StrMinuti = Strings.Right("00" & DataInizio.Minute, 2)
-                                StrSecondi = Strings.Right("00" & DataInizio.Second, 2)
                                 StrFiltroData = StrFiltroData & " and DataValutazione >= { ts '" & StrAnno & "-" & StrMese & "-" & StrGiorno & " 00:00:00' }"
                             End If
 
@@ -2074,9 +2056,6 @@ Partial Public Class Asset
                                 StrAnno = Strings.Right("0000" & DataInizio.Year, 4)
                                 StrMese = Strings.Right("00" & DataInizio.Month, 2)
                                 StrGiorno = Strings.Right("00" & DataInizio.Day, 2)
-                                StrOre = Strings.Right("00" & DataInizio.Hour, 2)
-                                StrMinuti = Strings.Right("00" & DataInizio.Minute, 2)
-                                StrSecondi = Strings.Right("00" & DataInizio.Second, 2)
                                 StrFiltroData = StrFiltroData & " and DataValutazione >= { ts '" & StrAnno & "-" & StrMese & "-" & StrGiorno & " 00:00:00' }"
                             End If
 
@@ -2358,9 +2337,6 @@ Partial Public Class Asset
                                 StrAnno = Strings.Right("0000" & DataInizio.Year, 4)
                                 StrMese = Strings.Right("00" & DataInizio.Month, 2)
                                 StrGiorno = Strings.Right("00" & DataInizio.Day, 2)
-                                StrOre = Strings.Right("00" & DataInizio.Hour, 2)
-                                StrMinuti = Strings.Right("00" & DataInizio.Minute, 2)
-                                StrSecondi = Strings.Right("00" & DataInizio.Second, 2)
                                 StrFiltroData = StrFiltroData & " and DataValutazione >= { ts '" & StrAnno & "-" & StrMese & "-" & StrGiorno & " 00:00:00' }"
                             End If
 
