@@ -161,7 +161,6 @@ Partial Public Class Asset
                     Dim FormCerca As New FormCercaElementi
                     BoolResisenzaDaElencoContenitori = True
                     BoolEffettuaRicerca = FormCerca.ShowDialogConDati(DatoQuery, BoolResisenzaDaElencoContenitori)
-                    FormCerca.Dispose()
                 Else
                     ' Only No excludes discarded elements. The box offers Yes and No only, so the
                     ' other answer includes them.
@@ -287,7 +286,6 @@ Partial Public Class Asset
                     Dim FormCerca As New FormCercaElementi
                     BoolResisenzaDaElencoContenitori = False
                     BoolEffettuaRicerca = FormCerca.ShowDialogConDati(DatoQuery, BoolResisenzaDaElencoContenitori)
-                    FormCerca.Dispose()
                 End If
 
                 ' When the dialog returns False, nothing is built and no event is raised.
@@ -380,7 +378,6 @@ Partial Public Class Asset
                     Dim FormCerca As New FormCercaElementi
                     BoolResisenzaDaElencoContenitori = False
                     BoolEffettuaRicerca = FormCerca.ShowDialogConDati(DatoQuery, BoolResisenzaDaElencoContenitori)
-                    FormCerca.Dispose()
                 End If
 
                 ' When the dialog returns False, the method leaves without raising the event.
@@ -474,7 +471,6 @@ Partial Public Class Asset
                     Dim FormCerca As New FormCercaElementi
                     BoolResisenzaDaElencoContenitori = False
                     BoolEffettuaRicerca = FormCerca.ShowDialogConDati(DatoQuery, BoolResisenzaDaElencoContenitori)
-                    FormCerca.Dispose()
                 End If
 
                 ' When the dialog returns False, no event is raised.
@@ -574,7 +570,6 @@ Partial Public Class Asset
                     Dim FormCerca As New FormCercaElementi
                     BoolResisenzaDaElencoContenitori = False
                     BoolEffettuaRicerca = FormCerca.ShowDialogConDati(DatoQuery, BoolResisenzaDaElencoContenitori)
-                    FormCerca.Dispose()
                 End If
 
                 ' When the dialog returns False, no event is raised.
@@ -679,7 +674,6 @@ Partial Public Class Asset
                     Dim FormCerca As New FormCercaElementi
                     BoolResisenzaDaElencoContenitori = False
                     BoolEffettuaRicerca = FormCerca.ShowDialogConDati(DatoQuery, BoolResisenzaDaElencoContenitori)
-                    FormCerca.Dispose()
                 End If
 
                 ' When the dialog returns False, no event is raised.
@@ -789,7 +783,6 @@ Partial Public Class Asset
                     Dim FormCerca As New FormCercaElementi
                     BoolResisenzaDaElencoContenitori = False
                     BoolEffettuaRicerca = FormCerca.ShowDialogConDati(DatoQuery, BoolResisenzaDaElencoContenitori)
-                    FormCerca.Dispose()
                 End If
 
                 ' When the dialog returns False, no event is raised.
@@ -890,7 +883,6 @@ Partial Public Class Asset
                     Dim FormCerca As New FormCercaElementi
                     BoolResisenzaDaElencoContenitori = False
                     BoolEffettuaRicerca = FormCerca.ShowDialogConDati(DatoQuery, BoolResisenzaDaElencoContenitori)
-                    FormCerca.Dispose()
                 End If
 
                 ' When the dialog returns False, no event is raised.
@@ -977,7 +969,6 @@ Partial Public Class Asset
                     Dim FormCerca As New FormCercaElementi
                     BoolResisenzaDaElencoContenitori = True
                     BoolEffettuaRicerca = FormCerca.ShowDialogConDati(DatoQuery, BoolResisenzaDaElencoContenitori)
-                    FormCerca.Dispose()
                 Else
                     ' Only No excludes discarded elements.
                     If MsgBox(My.Resources.Vuoi_includere_anche_gli_elementi_scaricati_nell_elenco, buttons:=MsgBoxStyle.YesNo Or MsgBoxStyle.Question, _
@@ -1113,7 +1104,6 @@ Partial Public Class Asset
                     Dim FormCerca As New FormCercaElementi
                     BoolResisenzaDaElencoContenitori = True
                     BoolEffettuaRicerca = FormCerca.ShowDialogConDati(DatoQuery, BoolResisenzaDaElencoContenitori)
-                    FormCerca.Dispose()
                 Else
                     ' Only No excludes discarded elements.
                     If MsgBox(My.Resources.Vuoi_includere_anche_gli_elementi_scaricati_nell_elenco, buttons:=MsgBoxStyle.YesNo Or MsgBoxStyle.Question, _
@@ -1226,7 +1216,6 @@ Partial Public Class Asset
                     Dim FormCerca As New FormCercaElementi
                     BoolResisenzaDaElencoContenitori = True
                     BoolEffettuaRicerca = FormCerca.ShowDialogConDati(DatoQuery, BoolResisenzaDaElencoContenitori)
-                    FormCerca.Dispose()
                 Else
                     ' Only No excludes discarded elements.
                     If MsgBox(My.Resources.Vuoi_includere_anche_gli_elementi_scaricati_nell_elenco, buttons:=MsgBoxStyle.YesNo Or MsgBoxStyle.Question, _
@@ -1340,7 +1329,6 @@ Partial Public Class Asset
                     Dim FormCerca As New FormCercaElementi
                     BoolResisenzaDaElencoContenitori = True
                     BoolEffettuaRicerca = FormCerca.ShowDialogConDati(DatoQuery, BoolResisenzaDaElencoContenitori)
-                    FormCerca.Dispose()
                 Else
                     ' Only No excludes discarded elements.
                     If MsgBox(My.Resources.Vuoi_includere_anche_gli_elementi_scaricati_nell_elenco, buttons:=MsgBoxStyle.YesNo Or MsgBoxStyle.Question, _
@@ -1440,7 +1428,6 @@ Partial Public Class Asset
                     Dim FormCerca As New FormCercaElementi
                     BoolResisenzaDaElencoContenitori = True
                     BoolEffettuaRicerca = FormCerca.ShowDialogConDati(DatoQuery, BoolResisenzaDaElencoContenitori)
-                    FormCerca.Dispose()
                 Else
                     If MsgBox(My.Resources.Vuoi_includere_anche_gli_elementi_scaricati_nell_elenco, buttons:=MsgBoxStyle.YesNo Or MsgBoxStyle.Question, _
                                 title:=My.Resources.Attenzione) = vbNo Then
@@ -1541,7 +1528,6 @@ Partial Public Class Asset
                     Dim FormCerca As New FormCercaElementi
                     BoolResisenzaDaElencoContenitori = True
                     BoolEffettuaRicerca = FormCerca.ShowDialogConDati(DatoQuery, BoolResisenzaDaElencoContenitori)
-                    FormCerca.Dispose()
                 Else
                     If MsgBox(My.Resources.Vuoi_includere_anche_gli_elementi_scaricati_nell_elenco, buttons:=MsgBoxStyle.YesNo Or MsgBoxStyle.Question, _
                                 title:=My.Resources.Attenzione) = vbNo Then
@@ -1647,7 +1633,6 @@ Partial Public Class Asset
                     Dim FormCerca As New FormCercaElementi
                     BoolResisenzaDaElencoContenitori = True
                     BoolEffettuaRicerca = FormCerca.ShowDialogConDati(DatoQuery, BoolResisenzaDaElencoContenitori)
-                    FormCerca.Dispose()
                 Else
                     If MsgBox(My.Resources.Vuoi_includere_anche_gli_elementi_scaricati_nell_elenco, buttons:=MsgBoxStyle.YesNo Or MsgBoxStyle.Question, _
                                 title:=My.Resources.Attenzione) = vbNo Then
@@ -1743,7 +1728,6 @@ Partial Public Class Asset
                     Dim FormCerca As New FormCercaElementi
                     BoolResisenzaDaElencoContenitori = True
                     BoolEffettuaRicerca = FormCerca.ShowDialogConDati(DatoQuery, BoolResisenzaDaElencoContenitori)
-                    FormCerca.Dispose()
                 Else
                     If MsgBox(My.Resources.Vuoi_includere_anche_gli_elementi_scaricati_nell_elenco, buttons:=MsgBoxStyle.YesNo Or MsgBoxStyle.Question, _
                                 title:=My.Resources.Attenzione) = vbNo Then
@@ -1836,7 +1820,6 @@ Partial Public Class Asset
                     Dim FormCerca As New FormCercaElementi
                     BoolResisenzaDaElencoContenitori = True
                     BoolEffettuaRicerca = FormCerca.ShowDialogConDati(DatoQuery, BoolResisenzaDaElencoContenitori)
-                    FormCerca.Dispose()
                 Else
                     If MsgBox(My.Resources.Vuoi_includere_anche_gli_elementi_scaricati_nell_elenco, buttons:=MsgBoxStyle.YesNo Or MsgBoxStyle.Question, _
                                 title:=My.Resources.Attenzione) = vbNo Then
@@ -1936,7 +1919,6 @@ Partial Public Class Asset
                     Dim FormCerca As New FormCercaElementi
                     BoolResisenzaDaElencoContenitori = True
                     BoolEffettuaRicerca = FormCerca.ShowDialogConDati(DatoQuery, BoolResisenzaDaElencoContenitori)
-                    FormCerca.Dispose()
                 Else
                     If MsgBox(My.Resources.Vuoi_includere_anche_gli_elementi_scaricati_nell_elenco, buttons:=MsgBoxStyle.YesNo Or MsgBoxStyle.Question, _
                                 title:=My.Resources.Attenzione) = vbNo Then
@@ -2043,7 +2025,6 @@ Partial Public Class Asset
                     Dim FormCerca As New FormCercaElementi
                     BoolResisenzaDaElencoContenitori = True
                     BoolEffettuaRicerca = FormCerca.ShowDialogConDati(DatoQuery, BoolResisenzaDaElencoContenitori)
-                    FormCerca.Dispose()
                 Else
                     If MsgBox(My.Resources.Vuoi_includere_anche_gli_elementi_scaricati_nell_elenco, buttons:=MsgBoxStyle.YesNo Or MsgBoxStyle.Question, _
                                 title:=My.Resources.Attenzione) = vbNo Then
@@ -2138,7 +2119,6 @@ Partial Public Class Asset
                     Dim FormCerca As New FormCercaElementi
                     BoolResisenzaDaElencoContenitori = True
                     BoolEffettuaRicerca = FormCerca.ShowDialogConDati(DatoQuery, BoolResisenzaDaElencoContenitori)
-                    FormCerca.Dispose()
                 Else
                     If MsgBox(My.Resources.Vuoi_includere_anche_gli_elementi_scaricati_nell_elenco, buttons:=MsgBoxStyle.YesNo Or MsgBoxStyle.Question, _
                                 title:=My.Resources.Attenzione) = vbNo Then
@@ -2231,7 +2211,6 @@ Partial Public Class Asset
                     Dim FormCerca As New FormCercaElementi
                     BoolResisenzaDaElencoContenitori = True
                     BoolEffettuaRicerca = FormCerca.ShowDialogConDati(DatoQuery, BoolResisenzaDaElencoContenitori)
-                    FormCerca.Dispose()
                 Else
                     If MsgBox(My.Resources.Vuoi_includere_anche_gli_elementi_scaricati_nell_elenco, buttons:=MsgBoxStyle.YesNo Or MsgBoxStyle.Question, _
                                 title:=My.Resources.Attenzione) = vbNo Then

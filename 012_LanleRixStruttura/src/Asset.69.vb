@@ -86,7 +86,6 @@ Partial Public Class Asset
                     ' the method without raising the event. The filter text and flag are handed to
                     ' the dialog, and the clauses below read them after the call.
                     SwSelezionata = ScegliFiltriDialog.ShowDialogConDati(ElementoDaCercareAggiuntivo, SwCercaAggiuntiva)
-                    ScegliFiltriDialog.Dispose()
                 Else
 
 
@@ -219,7 +218,6 @@ Partial Public Class Asset
                     Dim ScegliFiltriDialog As New FormCercaElementi
                     SwCercaAggiuntiva = True
                     SwSelezionata = ScegliFiltriDialog.ShowDialogConDati(ElementoDaCercareAggiuntivo, SwCercaAggiuntiva)
-                    ScegliFiltriDialog.Dispose()
                 Else
 
 
@@ -318,7 +316,6 @@ Partial Public Class Asset
                     Dim ScegliFiltriDialog As New FormCercaElementi
                     SwCercaAggiuntiva = True
                     SwSelezionata = ScegliFiltriDialog.ShowDialogConDati(ElementoDaCercareAggiuntivo, SwCercaAggiuntiva)
-                    ScegliFiltriDialog.Dispose()
                 Else
 
 
@@ -421,7 +418,6 @@ Partial Public Class Asset
                     Dim ScegliFiltriDialog As New FormCercaElementi
                     SwCercaAggiuntiva = True
                     SwSelezionata = ScegliFiltriDialog.ShowDialogConDati(ElementoDaCercareAggiuntivo, SwCercaAggiuntiva)
-                    ScegliFiltriDialog.Dispose()
                 Else
 
 
@@ -520,7 +516,6 @@ Partial Public Class Asset
                     Dim ScegliFiltriDialog As New FormCercaElementi
                     SwCercaAggiuntiva = True
                     SwSelezionata = ScegliFiltriDialog.ShowDialogConDati(ElementoDaCercareAggiuntivo, SwCercaAggiuntiva)
-                    ScegliFiltriDialog.Dispose()
                 Else
 
 
@@ -614,7 +609,6 @@ Partial Public Class Asset
                     Dim ScegliFiltriDialog As New FormCercaElementi
                     SwCercaAggiuntiva = True
                     SwSelezionata = ScegliFiltriDialog.ShowDialogConDati(ElementoDaCercareAggiuntivo, SwCercaAggiuntiva)
-                    ScegliFiltriDialog.Dispose()
                 Else
 
 
@@ -715,7 +709,6 @@ Partial Public Class Asset
                     Dim ScegliFiltriDialog As New FormCercaElementi
                     SwCercaAggiuntiva = True
                     SwSelezionata = ScegliFiltriDialog.ShowDialogConDati(ElementoDaCercareAggiuntivo, SwCercaAggiuntiva)
-                    ScegliFiltriDialog.Dispose()
                 Else
 
 
@@ -810,7 +803,6 @@ Partial Public Class Asset
                     Dim ScegliFiltriDialog As New FormCercaElementi
                     SwCercaAggiuntiva = False
                     SwSelezionata = ScegliFiltriDialog.ShowDialogConDati(ElementoDaCercareAggiuntivo, SwCercaAggiuntiva)
-                    ScegliFiltriDialog.Dispose()
 
                 End If
 
@@ -893,7 +885,6 @@ Partial Public Class Asset
                     Dim ScegliFiltriDialog As New FormCercaElementi
                     SwCercaAggiuntiva = False
                     SwSelezionata = ScegliFiltriDialog.ShowDialogConDati(ElementoDaCercareAggiuntivo, SwCercaAggiuntiva)
-                    ScegliFiltriDialog.Dispose()
 
                 End If
 
@@ -978,7 +969,6 @@ Partial Public Class Asset
                     Dim ScegliFiltriDialog As New FormCercaElementi
                     SwCercaAggiuntiva = False
                     SwSelezionata = ScegliFiltriDialog.ShowDialogConDati(ElementoDaCercareAggiuntivo, SwCercaAggiuntiva)
-                    ScegliFiltriDialog.Dispose()
 
                 End If
 
@@ -1069,7 +1059,6 @@ Partial Public Class Asset
                     Dim ScegliFiltriDialog As New FormCercaElementi
                     SwCercaAggiuntiva = False
                     SwSelezionata = ScegliFiltriDialog.ShowDialogConDati(ElementoDaCercareAggiuntivo, SwCercaAggiuntiva)
-                    ScegliFiltriDialog.Dispose()
 
                 End If
 
@@ -1166,7 +1155,6 @@ Partial Public Class Asset
                     Dim ScegliFiltriDialog As New FormCercaElementi
                     SwCercaAggiuntiva = False
                     SwSelezionata = ScegliFiltriDialog.ShowDialogConDati(ElementoDaCercareAggiuntivo, SwCercaAggiuntiva)
-                    ScegliFiltriDialog.Dispose()
 
                 End If
 
@@ -1267,7 +1255,6 @@ Partial Public Class Asset
                     Dim ScegliFiltriDialog As New FormCercaElementi
                     SwCercaAggiuntiva = False
                     SwSelezionata = ScegliFiltriDialog.ShowDialogConDati(ElementoDaCercareAggiuntivo, SwCercaAggiuntiva)
-                    ScegliFiltriDialog.Dispose()
 
                 End If
 
@@ -1351,7 +1338,6 @@ Partial Public Class Asset
                     Dim ScegliFiltriDialog As New FormCercaElementi
                     SwCercaAggiuntiva = False
                     SwSelezionata = ScegliFiltriDialog.ShowDialogConDati(ElementoDaCercareAggiuntivo, SwCercaAggiuntiva)
-                    ScegliFiltriDialog.Dispose()
 
                 End If
 
@@ -1434,7 +1420,6 @@ Partial Public Class Asset
                     Dim ScegliFiltriDialog As New FormCercaElementi
                     SwCercaAggiuntiva = True
                     SwSelezionata = ScegliFiltriDialog.ShowDialogConDati(ElementoDaCercareAggiuntivo, SwCercaAggiuntiva)
-                    ScegliFiltriDialog.Dispose()
                 Else
 
 
@@ -1571,7 +1556,6 @@ Partial Public Class Asset
                     Dim ScegliFiltriDialog As New FormCercaElementi
                     SwCercaAggiuntiva = True
                     SwSelezionata = ScegliFiltriDialog.ShowDialogConDati(ElementoDaCercareAggiuntivo, SwCercaAggiuntiva)
-                    ScegliFiltriDialog.Dispose()
                 Else
 
 
@@ -1693,7 +1677,6 @@ Partial Public Class Asset
                     Dim ScegliFiltriDialog As New FormCercaElementi
                     SwCercaAggiuntiva = True
                     SwSelezionata = ScegliFiltriDialog.ShowDialogConDati(ElementoDaCercareAggiuntivo, SwCercaAggiuntiva)
-                    ScegliFiltriDialog.Dispose()
                 Else
 
 
@@ -1808,7 +1791,6 @@ Partial Public Class Asset
                     Dim ScegliFiltriDialog As New FormCercaElementi
                     SwCercaAggiuntiva = True
                     SwSelezionata = ScegliFiltriDialog.ShowDialogConDati(ElementoDaCercareAggiuntivo, SwCercaAggiuntiva)
-                    ScegliFiltriDialog.Dispose()
                 Else
 
 
@@ -1906,7 +1888,6 @@ Partial Public Class Asset
                     Dim ScegliFiltriDialog As New FormCercaElementi
                     SwCercaAggiuntiva = True
                     SwSelezionata = ScegliFiltriDialog.ShowDialogConDati(ElementoDaCercareAggiuntivo, SwCercaAggiuntiva)
-                    ScegliFiltriDialog.Dispose()
                 Else
 
 
@@ -2010,7 +1991,6 @@ Partial Public Class Asset
                     Dim ScegliFiltriDialog As New FormCercaElementi
                     SwCercaAggiuntiva = True
                     SwSelezionata = ScegliFiltriDialog.ShowDialogConDati(ElementoDaCercareAggiuntivo, SwCercaAggiuntiva)
-                    ScegliFiltriDialog.Dispose()
                 Else
 
 
@@ -2111,7 +2091,6 @@ Partial Public Class Asset
                     Dim ScegliFiltriDialog As New FormCercaElementi
                     SwCercaAggiuntiva = True
                     SwSelezionata = ScegliFiltriDialog.ShowDialogConDati(ElementoDaCercareAggiuntivo, SwCercaAggiuntiva)
-                    ScegliFiltriDialog.Dispose()
                 Else
 
 

@@ -86,7 +86,6 @@ Partial Public Class Asset
                     ' location branches below hand it False.
                     IncludeElementiScaricati = True
                     RisultatoOk = FormCerca.ShowDialogConDati(StringaDaCercare, IncludeElementiScaricati)
-                    FormCerca.Dispose()
                 Else
                     ' Asked only when no search dialog is shown. Any answer other than No includes
                     ' disposed items.
@@ -202,7 +201,6 @@ Partial Public Class Asset
                     ' organisation branch and the non-location branches hand it True.
                     IncludeElementiScaricati = False
                     RisultatoOk = FormCerca.ShowDialogConDati(StringaDaCercare, IncludeElementiScaricati)
-                    FormCerca.Dispose()
                 End If
                 If RisultatoOk = False Then Exit Sub
                 ' Hardware installati su componenti dell'area
@@ -268,7 +266,6 @@ Partial Public Class Asset
                     Dim FormCerca As New FormCercaElementi
                     IncludeElementiScaricati = False
                     RisultatoOk = FormCerca.ShowDialogConDati(StringaDaCercare, IncludeElementiScaricati)
-                    FormCerca.Dispose()
                 End If
                 If RisultatoOk = False Then Exit Sub
                 ' Hardware installati su componenti del sito
@@ -335,7 +332,6 @@ Partial Public Class Asset
                     Dim FormCerca As New FormCercaElementi
                     IncludeElementiScaricati = False
                     RisultatoOk = FormCerca.ShowDialogConDati(StringaDaCercare, IncludeElementiScaricati)
-                    FormCerca.Dispose()
                 End If
                 If RisultatoOk = False Then Exit Sub
                 ' Hardware installati su componenti del building
@@ -405,7 +401,6 @@ Partial Public Class Asset
                     Dim FormCerca As New FormCercaElementi
                     IncludeElementiScaricati = False
                     RisultatoOk = FormCerca.ShowDialogConDati(StringaDaCercare, IncludeElementiScaricati)
-                    FormCerca.Dispose()
                 End If
                 If RisultatoOk = False Then Exit Sub
                 ' Hardware installati su componenti del piano
@@ -481,7 +476,6 @@ Partial Public Class Asset
                     Dim FormCerca As New FormCercaElementi
                     IncludeElementiScaricati = False
                     RisultatoOk = FormCerca.ShowDialogConDati(StringaDaCercare, IncludeElementiScaricati)
-                    FormCerca.Dispose()
                 End If
                 If RisultatoOk = False Then Exit Sub
                 ' Hardware installati su componenti della room
@@ -563,7 +557,6 @@ Partial Public Class Asset
                     Dim FormCerca As New FormCercaElementi
                     IncludeElementiScaricati = False
                     RisultatoOk = FormCerca.ShowDialogConDati(StringaDaCercare, IncludeElementiScaricati)
-                    FormCerca.Dispose()
                 End If
                 If RisultatoOk = False Then Exit Sub
                 ' Hardware installati su componenti della postazione
@@ -634,7 +627,6 @@ Partial Public Class Asset
                     Dim FormCerca As New FormCercaElementi
                     IncludeElementiScaricati = False
                     RisultatoOk = FormCerca.ShowDialogConDati(StringaDaCercare, IncludeElementiScaricati)
-                    FormCerca.Dispose()
                 End If
                 If RisultatoOk = False Then Exit Sub
                 ' Componenti hardware del sistema
@@ -703,7 +695,6 @@ Partial Public Class Asset
                     Dim FormCerca As New FormCercaElementi
                     IncludeElementiScaricati = True
                     RisultatoOk = FormCerca.ShowDialogConDati(StringaDaCercare, IncludeElementiScaricati)
-                    FormCerca.Dispose()
                 Else
                     If MsgBox(My.Resources.Vuoi_includere_anche_gli_elementi_scaricati_nell_elenco, MsgBoxStyle.Question + MsgBoxStyle.YesNo, My.Resources.Attenzione) = MsgBoxResult.No Then
                         IncludeElementiScaricati = False
@@ -804,7 +795,6 @@ Partial Public Class Asset
                     Dim FormCerca As New FormCercaElementi
                     IncludeElementiScaricati = True
                     RisultatoOk = FormCerca.ShowDialogConDati(StringaDaCercare, IncludeElementiScaricati)
-                    FormCerca.Dispose()
                 Else
                     If MsgBox(My.Resources.Vuoi_includere_anche_gli_elementi_scaricati_nell_elenco, MsgBoxStyle.Question + MsgBoxStyle.YesNo, My.Resources.Attenzione) = MsgBoxResult.No Then
                         IncludeElementiScaricati = False
@@ -887,7 +877,6 @@ Partial Public Class Asset
                     Dim FormCerca As New FormCercaElementi
                     IncludeElementiScaricati = True
                     RisultatoOk = FormCerca.ShowDialogConDati(StringaDaCercare, IncludeElementiScaricati)
-                    FormCerca.Dispose()
                 Else
                     If MsgBox(My.Resources.Vuoi_includere_anche_gli_elementi_scaricati_nell_elenco, MsgBoxStyle.Question + MsgBoxStyle.YesNo, My.Resources.Attenzione) = MsgBoxResult.No Then
                         IncludeElementiScaricati = False
@@ -971,7 +960,6 @@ Partial Public Class Asset
                     Dim FormCerca As New FormCercaElementi
                     IncludeElementiScaricati = True
                     RisultatoOk = FormCerca.ShowDialogConDati(StringaDaCercare, IncludeElementiScaricati)
-                    FormCerca.Dispose()
                 Else
                     If MsgBox(My.Resources.Vuoi_includere_anche_gli_elementi_scaricati_nell_elenco, MsgBoxStyle.Question + MsgBoxStyle.YesNo, My.Resources.Attenzione) = MsgBoxResult.No Then
                         IncludeElementiScaricati = False
@@ -1041,7 +1029,6 @@ Partial Public Class Asset
                     Dim FormCerca As New FormCercaElementi
                     IncludeElementiScaricati = True
                     RisultatoOk = FormCerca.ShowDialogConDati(StringaDaCercare, IncludeElementiScaricati)
-                    FormCerca.Dispose()
                 Else
                     If MsgBox(My.Resources.Vuoi_includere_anche_gli_elementi_scaricati_nell_elenco, MsgBoxStyle.Question + MsgBoxStyle.YesNo, My.Resources.Attenzione) = MsgBoxResult.No Then
                         IncludeElementiScaricati = False
@@ -1115,7 +1102,6 @@ Partial Public Class Asset
                     Dim FormCerca As New FormCercaElementi
                     IncludeElementiScaricati = True
                     RisultatoOk = FormCerca.ShowDialogConDati(StringaDaCercare, IncludeElementiScaricati)
-                    FormCerca.Dispose()
                 Else
                     If MsgBox(My.Resources.Vuoi_includere_anche_gli_elementi_scaricati_nell_elenco, MsgBoxStyle.Question + MsgBoxStyle.YesNo, My.Resources.Attenzione) = MsgBoxResult.No Then
                         IncludeElementiScaricati = False
@@ -1195,7 +1181,6 @@ Partial Public Class Asset
                     Dim FormCerca As New FormCercaElementi
                     IncludeElementiScaricati = True
                     RisultatoOk = FormCerca.ShowDialogConDati(StringaDaCercare, IncludeElementiScaricati)
-                    FormCerca.Dispose()
                 Else
                     If MsgBox(My.Resources.Vuoi_includere_anche_gli_elementi_scaricati_nell_elenco, MsgBoxStyle.Question + MsgBoxStyle.YesNo, My.Resources.Attenzione) = MsgBoxResult.No Then
                         IncludeElementiScaricati = False
@@ -1264,7 +1249,6 @@ Partial Public Class Asset
                     Dim FormCerca As New FormCercaElementi
                     IncludeElementiScaricati = True
                     RisultatoOk = FormCerca.ShowDialogConDati(StringaDaCercare, IncludeElementiScaricati)
-                    FormCerca.Dispose()
                 Else
                     If MsgBox(My.Resources.Vuoi_includere_anche_gli_elementi_scaricati_nell_elenco, MsgBoxStyle.Question + MsgBoxStyle.YesNo, My.Resources.Attenzione) = MsgBoxResult.No Then
                         IncludeElementiScaricati = False
@@ -1333,7 +1317,6 @@ Partial Public Class Asset
                     Dim FormCerca As New FormCercaElementi
                     IncludeElementiScaricati = True
                     RisultatoOk = FormCerca.ShowDialogConDati(StringaDaCercare, IncludeElementiScaricati)
-                    FormCerca.Dispose()
                 Else
                     If MsgBox(My.Resources.Vuoi_includere_anche_gli_elementi_scaricati_nell_elenco, MsgBoxStyle.Question + MsgBoxStyle.YesNo, My.Resources.Attenzione) = MsgBoxResult.No Then
                         IncludeElementiScaricati = False
@@ -1406,7 +1389,6 @@ Partial Public Class Asset
                     Dim FormCerca As New FormCercaElementi
                     IncludeElementiScaricati = True
                     RisultatoOk = FormCerca.ShowDialogConDati(StringaDaCercare, IncludeElementiScaricati)
-                    FormCerca.Dispose()
                 Else
                     If MsgBox(My.Resources.Vuoi_includere_anche_gli_elementi_scaricati_nell_elenco, MsgBoxStyle.Question + MsgBoxStyle.YesNo, My.Resources.Attenzione) = MsgBoxResult.No Then
                         IncludeElementiScaricati = False
@@ -1485,7 +1467,6 @@ Partial Public Class Asset
                     Dim FormCerca As New FormCercaElementi
                     IncludeElementiScaricati = True
                     RisultatoOk = FormCerca.ShowDialogConDati(StringaDaCercare, IncludeElementiScaricati)
-                    FormCerca.Dispose()
                 Else
                     If MsgBox(My.Resources.Vuoi_includere_anche_gli_elementi_scaricati_nell_elenco, MsgBoxStyle.Question + MsgBoxStyle.YesNo, My.Resources.Attenzione) = MsgBoxResult.No Then
                         IncludeElementiScaricati = False
@@ -1559,7 +1540,6 @@ Partial Public Class Asset
                     Dim FormCerca As New FormCercaElementi
                     IncludeElementiScaricati = True
                     RisultatoOk = FormCerca.ShowDialogConDati(StringaDaCercare, IncludeElementiScaricati)
-                    FormCerca.Dispose()
                 Else
                     If MsgBox(My.Resources.Vuoi_includere_anche_gli_elementi_scaricati_nell_elenco, MsgBoxStyle.Question + MsgBoxStyle.YesNo, My.Resources.Attenzione) = MsgBoxResult.No Then
                         IncludeElementiScaricati = False
@@ -1627,7 +1607,6 @@ Partial Public Class Asset
                     Dim FormCerca As New FormCercaElementi
                     IncludeElementiScaricati = True
                     RisultatoOk = FormCerca.ShowDialogConDati(StringaDaCercare, IncludeElementiScaricati)
-                    FormCerca.Dispose()
                 Else
                     If MsgBox(My.Resources.Vuoi_includere_anche_gli_elementi_scaricati_nell_elenco, MsgBoxStyle.Question + MsgBoxStyle.YesNo, My.Resources.Attenzione) = MsgBoxResult.No Then
                         IncludeElementiScaricati = False

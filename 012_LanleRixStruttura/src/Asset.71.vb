@@ -99,7 +99,6 @@ Partial Public Class Asset
                     ' exclusion clause is built below.
                     Scarico = True
                     SwContinua = FrmCerca.ShowDialogConDati(StringaRicerca, Scarico)
-                    FrmCerca.Dispose()
                 Else
                     ' No keeps decommissioned equipment out and Yes lets it in. The box offers
                     ' only these two answers, so this path always goes on to build the query.
@@ -208,7 +207,6 @@ Partial Public Class Asset
                     ' not change the query text built here.
                     Scarico = False
                     SwContinua = FrmCerca.ShowDialogConDati(StringaRicerca, Scarico)
-                    FrmCerca.Dispose()
                 End If
 
                 If SwContinua = False Then Exit Sub
@@ -279,7 +277,6 @@ Partial Public Class Asset
                     Dim FrmCerca As New FormCercaElementi
                     Scarico = False
                     SwContinua = FrmCerca.ShowDialogConDati(StringaRicerca, Scarico)
-                    FrmCerca.Dispose()
                 End If
 
                 If SwContinua = False Then Exit Sub
@@ -350,7 +347,6 @@ Partial Public Class Asset
                     Dim FrmCerca As New FormCercaElementi
                     Scarico = False
                     SwContinua = FrmCerca.ShowDialogConDati(StringaRicerca, Scarico)
-                    FrmCerca.Dispose()
                 End If
 
                 If SwContinua = False Then Exit Sub
@@ -424,7 +420,6 @@ Partial Public Class Asset
                     Dim FrmCerca As New FormCercaElementi
                     Scarico = False
                     SwContinua = FrmCerca.ShowDialogConDati(StringaRicerca, Scarico)
-                    FrmCerca.Dispose()
                 End If
 
                 If SwContinua = False Then Exit Sub
@@ -502,7 +497,6 @@ Partial Public Class Asset
                     Dim FrmCerca As New FormCercaElementi
                     Scarico = False
                     SwContinua = FrmCerca.ShowDialogConDati(StringaRicerca, Scarico)
-                    FrmCerca.Dispose()
                 End If
 
                 If SwContinua = False Then Exit Sub
@@ -585,7 +579,6 @@ Partial Public Class Asset
                     Dim FrmCerca As New FormCercaElementi
                     Scarico = False
                     SwContinua = FrmCerca.ShowDialogConDati(StringaRicerca, Scarico)
-                    FrmCerca.Dispose()
                 End If
 
                 If SwContinua = False Then Exit Sub
@@ -658,7 +651,6 @@ Partial Public Class Asset
                     Dim FrmCerca As New FormCercaElementi
                     Scarico = False
                     SwContinua = FrmCerca.ShowDialogConDati(StringaRicerca, Scarico)
-                    FrmCerca.Dispose()
                 End If
 
                 If SwContinua = False Then Exit Sub
@@ -734,7 +726,6 @@ Partial Public Class Asset
                     Dim FrmCerca As New FormCercaElementi
                     Scarico = True
                     SwContinua = FrmCerca.ShowDialogConDati(StringaRicerca, Scarico)
-                    FrmCerca.Dispose()
                 Else
                     If MsgBox(My.Resources.Vuoi_includere_anche_gli_elementi_scaricati_nell_elenco, _
                             MsgBoxStyle.YesNo + MsgBoxStyle.Question, My.Resources.Attenzione) = MsgBoxResult.No Then
@@ -847,7 +838,6 @@ Partial Public Class Asset
                     Dim FrmCerca As New FormCercaElementi
                     Scarico = True
                     SwContinua = FrmCerca.ShowDialogConDati(StringaRicerca, Scarico)
-                    FrmCerca.Dispose()
                 Else
                     If MsgBox(My.Resources.Vuoi_includere_anche_gli_elementi_scaricati_nell_elenco, _
                             MsgBoxStyle.YesNo + MsgBoxStyle.Question, My.Resources.Attenzione) = MsgBoxResult.No Then
@@ -943,7 +933,6 @@ Partial Public Class Asset
                     Dim FrmCerca As New FormCercaElementi
                     Scarico = True
                     SwContinua = FrmCerca.ShowDialogConDati(StringaRicerca, Scarico)
-                    FrmCerca.Dispose()
                 Else
                     If MsgBox(My.Resources.Vuoi_includere_anche_gli_elementi_scaricati_nell_elenco, _
                             MsgBoxStyle.YesNo + MsgBoxStyle.Question, My.Resources.Attenzione) = MsgBoxResult.No Then
@@ -1040,7 +1029,6 @@ Partial Public Class Asset
                     Dim FrmCerca As New FormCercaElementi
                     Scarico = True
                     SwContinua = FrmCerca.ShowDialogConDati(StringaRicerca, Scarico)
-                    FrmCerca.Dispose()
                 Else
                     If MsgBox(My.Resources.Vuoi_includere_anche_gli_elementi_scaricati_nell_elenco, _
                             MsgBoxStyle.YesNo + MsgBoxStyle.Question, My.Resources.Attenzione) = MsgBoxResult.No Then
@@ -1117,7 +1105,6 @@ Partial Public Class Asset
                     Dim FrmCerca As New FormCercaElementi
                     Scarico = True
                     SwContinua = FrmCerca.ShowDialogConDati(StringaRicerca, Scarico)
-                    FrmCerca.Dispose()
                 Else
                     If MsgBox(My.Resources.Vuoi_includere_anche_gli_elementi_scaricati_nell_elenco, _
                             MsgBoxStyle.YesNo + MsgBoxStyle.Question, My.Resources.Attenzione) = MsgBoxResult.No Then
@@ -1195,7 +1182,6 @@ Partial Public Class Asset
                     Dim FrmCerca As New FormCercaElementi
                     Scarico = True
                     SwContinua = FrmCerca.ShowDialogConDati(StringaRicerca, Scarico)
-                    FrmCerca.Dispose()
                 Else
                     If MsgBox(My.Resources.Vuoi_includere_anche_gli_elementi_scaricati_nell_elenco, _
                             MsgBoxStyle.YesNo + MsgBoxStyle.Question, My.Resources.Attenzione) = MsgBoxResult.No Then
@@ -1275,7 +1261,6 @@ Partial Public Class Asset
                     Dim FrmCerca As New FormCercaElementi
                     Scarico = True
                     SwContinua = FrmCerca.ShowDialogConDati(StringaRicerca, Scarico)
-                    FrmCerca.Dispose()
                 Else
                     If MsgBox(My.Resources.Vuoi_includere_anche_gli_elementi_scaricati_nell_elenco, _
                             MsgBoxStyle.YesNo + MsgBoxStyle.Question, My.Resources.Attenzione) = MsgBoxResult.No Then
@@ -1349,7 +1334,6 @@ Partial Public Class Asset
                     Dim FrmCerca As New FormCercaElementi
                     Scarico = True
                     SwContinua = FrmCerca.ShowDialogConDati(StringaRicerca, Scarico)
-                    FrmCerca.Dispose()
                 Else
                     If MsgBox(My.Resources.Vuoi_includere_anche_gli_elementi_scaricati_nell_elenco, _
                             MsgBoxStyle.YesNo + MsgBoxStyle.Question, My.Resources.Attenzione) = MsgBoxResult.No Then
@@ -1424,7 +1408,6 @@ Partial Public Class Asset
                     Dim FrmCerca As New FormCercaElementi
                     Scarico = True
                     SwContinua = FrmCerca.ShowDialogConDati(StringaRicerca, Scarico)
-                    FrmCerca.Dispose()
                 Else
                     If MsgBox(My.Resources.Vuoi_includere_anche_gli_elementi_scaricati_nell_elenco, _
                             MsgBoxStyle.YesNo + MsgBoxStyle.Question, My.Resources.Attenzione) = MsgBoxResult.No Then
@@ -1503,7 +1486,6 @@ Partial Public Class Asset
                     Dim FrmCerca As New FormCercaElementi
                     Scarico = True
                     SwContinua = FrmCerca.ShowDialogConDati(StringaRicerca, Scarico)
-                    FrmCerca.Dispose()
                 Else
                     If MsgBox(My.Resources.Vuoi_includere_anche_gli_elementi_scaricati_nell_elenco, _
                             MsgBoxStyle.YesNo + MsgBoxStyle.Question, My.Resources.Attenzione) = MsgBoxResult.No Then
@@ -1583,7 +1565,6 @@ Partial Public Class Asset
                     Dim FrmCerca As New FormCercaElementi
                     Scarico = True
                     SwContinua = FrmCerca.ShowDialogConDati(StringaRicerca, Scarico)
-                    FrmCerca.Dispose()
                 Else
                     If MsgBox(My.Resources.Vuoi_includere_anche_gli_elementi_scaricati_nell_elenco, _
                             MsgBoxStyle.YesNo + MsgBoxStyle.Question, My.Resources.Attenzione) = MsgBoxResult.No Then
@@ -1656,7 +1637,6 @@ Partial Public Class Asset
                     Dim FrmCerca As New FormCercaElementi
                     Scarico = True
                     SwContinua = FrmCerca.ShowDialogConDati(StringaRicerca, Scarico)
-                    FrmCerca.Dispose()
                 Else
                     If MsgBox(My.Resources.Vuoi_includere_anche_gli_elementi_scaricati_nell_elenco, _
                             MsgBoxStyle.YesNo + MsgBoxStyle.Question, My.Resources.Attenzione) = MsgBoxResult.No Then
@@ -1729,7 +1709,6 @@ Partial Public Class Asset
                     Dim FrmCerca As New FormCercaElementi
                     Scarico = True
                     SwContinua = FrmCerca.ShowDialogConDati(StringaRicerca, Scarico)
-                    FrmCerca.Dispose()
                 Else
                     If MsgBox(My.Resources.Vuoi_includere_anche_gli_elementi_scaricati_nell_elenco, _
                             MsgBoxStyle.YesNo + MsgBoxStyle.Question, My.Resources.Attenzione) = MsgBoxResult.No Then

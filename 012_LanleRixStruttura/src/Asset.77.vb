@@ -72,7 +72,6 @@ Partial Public Class Asset
                     ' receives this value together with StringaRicerca. The value SwCercaTesto
                     ' holds after the call is what the exclusion test below reads.
                     SwProsegui = FormCerca.ShowDialogConDati(StringaRicerca, SwCercaTesto)
-                    FormCerca.Dispose()
                 Else
                     ' Without a text search, the user is asked whether retired items should be
                     ' listed. No sets SwCercaTesto to False, which later excludes hardware on the
@@ -153,7 +152,6 @@ Partial Public Class Asset
                     ' it, and no retired-workstation clause is built for these node types.
                     SwCercaTesto = False
                     SwProsegui = FormCerca.ShowDialogConDati(StringaRicerca, SwCercaTesto)
-                    FormCerca.Dispose()
                 End If
                 If SwProsegui = False Then Exit Sub
                 TipoQuery = StoredProcedures.TipoQueryHardwareSoftwareServizi.QueryStandard
@@ -201,7 +199,6 @@ Partial Public Class Asset
                     Dim FormCerca As New FormCercaElementi
                     SwCercaTesto = False
                     SwProsegui = FormCerca.ShowDialogConDati(StringaRicerca, SwCercaTesto)
-                    FormCerca.Dispose()
                 End If
                 If SwProsegui = False Then Exit Sub
                 TipoQuery = StoredProcedures.TipoQueryHardwareSoftwareServizi.QueryStandard
@@ -250,7 +247,6 @@ Partial Public Class Asset
                     Dim FormCerca As New FormCercaElementi
                     SwCercaTesto = False
                     SwProsegui = FormCerca.ShowDialogConDati(StringaRicerca, SwCercaTesto)
-                    FormCerca.Dispose()
                 End If
                 If SwProsegui = False Then Exit Sub
                 TipoQuery = StoredProcedures.TipoQueryHardwareSoftwareServizi.QueryStandard
@@ -304,7 +300,6 @@ Partial Public Class Asset
                     Dim FormCerca As New FormCercaElementi
                     SwCercaTesto = False
                     SwProsegui = FormCerca.ShowDialogConDati(StringaRicerca, SwCercaTesto)
-                    FormCerca.Dispose()
                 End If
                 If SwProsegui = False Then Exit Sub
                 TipoQuery = StoredProcedures.TipoQueryHardwareSoftwareServizi.QueryStandard
@@ -362,7 +357,6 @@ Partial Public Class Asset
                     Dim FormCerca As New FormCercaElementi
                     SwCercaTesto = False
                     SwProsegui = FormCerca.ShowDialogConDati(StringaRicerca, SwCercaTesto)
-                    FormCerca.Dispose()
                 End If
                 If SwProsegui = False Then Exit Sub
                 TipoQuery = StoredProcedures.TipoQueryHardwareSoftwareServizi.QueryStandard
@@ -424,7 +418,6 @@ Partial Public Class Asset
                     Dim FormCerca As New FormCercaElementi
                     SwCercaTesto = False
                     SwProsegui = FormCerca.ShowDialogConDati(StringaRicerca, SwCercaTesto)
-                    FormCerca.Dispose()
                 End If
                 If SwProsegui = False Then Exit Sub
                 TipoQuery = StoredProcedures.TipoQueryHardwareSoftwareServizi.QueryStandard
@@ -480,7 +473,6 @@ Partial Public Class Asset
                     Dim FormCerca As New FormCercaElementi
                     SwCercaTesto = False
                     SwProsegui = FormCerca.ShowDialogConDati(StringaRicerca, SwCercaTesto)
-                    FormCerca.Dispose()
                 End If
                 If SwProsegui = False Then Exit Sub
                 TipoQuery = StoredProcedures.TipoQueryHardwareSoftwareServizi.QueryStandard
@@ -526,7 +518,6 @@ Partial Public Class Asset
                     Dim FormCerca As New FormCercaElementi
                     SwCercaTesto = True
                     SwProsegui = FormCerca.ShowDialogConDati(StringaRicerca, SwCercaTesto)
-                    FormCerca.Dispose()
                 Else
                     If MsgBox(My.Resources.Resources.Vuoi_includere_anche_gli_elementi_scaricati_nell_elenco, MsgBoxStyle.YesNo + MsgBoxStyle.Question, My.Resources.Resources.Attenzione) = MsgBoxResult.No Then
                         SwCercaTesto = False
@@ -628,7 +619,6 @@ Partial Public Class Asset
                     Dim FormCerca As New FormCercaElementi
                     SwCercaTesto = True
                     SwProsegui = FormCerca.ShowDialogConDati(StringaRicerca, SwCercaTesto)
-                    FormCerca.Dispose()
                 Else
                     If MsgBox(My.Resources.Resources.Vuoi_includere_anche_gli_elementi_scaricati_nell_elenco, MsgBoxStyle.YesNo + MsgBoxStyle.Question, My.Resources.Resources.Attenzione) = MsgBoxResult.No Then
                         SwCercaTesto = False
@@ -703,7 +693,6 @@ Partial Public Class Asset
                     Dim FormCerca As New FormCercaElementi
                     SwCercaTesto = True
                     SwProsegui = FormCerca.ShowDialogConDati(StringaRicerca, SwCercaTesto)
-                    FormCerca.Dispose()
                 Else
                     If MsgBox(My.Resources.Resources.Vuoi_includere_anche_gli_elementi_scaricati_nell_elenco, MsgBoxStyle.YesNo + MsgBoxStyle.Question, My.Resources.Resources.Attenzione) = MsgBoxResult.No Then
                         SwCercaTesto = False
@@ -776,7 +765,6 @@ Partial Public Class Asset
                     Dim FormCerca As New FormCercaElementi
                     SwCercaTesto = True
                     SwProsegui = FormCerca.ShowDialogConDati(StringaRicerca, SwCercaTesto)
-                    FormCerca.Dispose()
                 Else
                     If MsgBox(My.Resources.Resources.Vuoi_includere_anche_gli_elementi_scaricati_nell_elenco, MsgBoxStyle.YesNo + MsgBoxStyle.Question, My.Resources.Resources.Attenzione) = MsgBoxResult.No Then
                         SwCercaTesto = False
@@ -827,7 +815,6 @@ Partial Public Class Asset
                     Dim FormCerca As New FormCercaElementi
                     SwCercaTesto = True
                     SwProsegui = FormCerca.ShowDialogConDati(StringaRicerca, SwCercaTesto)
-                    FormCerca.Dispose()
                 Else
                     If MsgBox(My.Resources.Resources.Vuoi_includere_anche_gli_elementi_scaricati_nell_elenco, MsgBoxStyle.YesNo + MsgBoxStyle.Question, My.Resources.Resources.Attenzione) = MsgBoxResult.No Then
                         SwCercaTesto = False
@@ -878,7 +865,6 @@ Partial Public Class Asset
                     Dim FormCerca As New FormCercaElementi
                     SwCercaTesto = True
                     SwProsegui = FormCerca.ShowDialogConDati(StringaRicerca, SwCercaTesto)
-                    FormCerca.Dispose()
                 Else
                     If MsgBox(My.Resources.Resources.Vuoi_includere_anche_gli_elementi_scaricati_nell_elenco, MsgBoxStyle.YesNo + MsgBoxStyle.Question, My.Resources.Resources.Attenzione) = MsgBoxResult.No Then
                         SwCercaTesto = False
@@ -931,7 +917,6 @@ Partial Public Class Asset
                     Dim FormCerca As New FormCercaElementi
                     SwCercaTesto = True
                     SwProsegui = FormCerca.ShowDialogConDati(StringaRicerca, SwCercaTesto)
-                    FormCerca.Dispose()
                 Else
                     If MsgBox(My.Resources.Resources.Vuoi_includere_anche_gli_elementi_scaricati_nell_elenco, MsgBoxStyle.YesNo + MsgBoxStyle.Question, My.Resources.Resources.Attenzione) = MsgBoxResult.No Then
                         SwCercaTesto = False
@@ -981,7 +966,6 @@ Partial Public Class Asset
                     Dim FormCerca As New FormCercaElementi
                     SwCercaTesto = True
                     SwProsegui = FormCerca.ShowDialogConDati(StringaRicerca, SwCercaTesto)
-                    FormCerca.Dispose()
                 Else
                     If MsgBox(My.Resources.Resources.Vuoi_includere_anche_gli_elementi_scaricati_nell_elenco, MsgBoxStyle.YesNo + MsgBoxStyle.Question, My.Resources.Resources.Attenzione) = MsgBoxResult.No Then
                         SwCercaTesto = False
@@ -1032,7 +1016,6 @@ Partial Public Class Asset
                     Dim FormCerca As New FormCercaElementi
                     SwCercaTesto = True
                     SwProsegui = FormCerca.ShowDialogConDati(StringaRicerca, SwCercaTesto)
-                    FormCerca.Dispose()
                 Else
                     If MsgBox(My.Resources.Resources.Vuoi_includere_anche_gli_elementi_scaricati_nell_elenco, MsgBoxStyle.YesNo + MsgBoxStyle.Question, My.Resources.Resources.Attenzione) = MsgBoxResult.No Then
                         SwCercaTesto = False
@@ -1086,7 +1069,6 @@ Partial Public Class Asset
                     Dim FormCerca As New FormCercaElementi
                     SwCercaTesto = True
                     SwProsegui = FormCerca.ShowDialogConDati(StringaRicerca, SwCercaTesto)
-                    FormCerca.Dispose()
                 Else
                     If MsgBox(My.Resources.Resources.Vuoi_includere_anche_gli_elementi_scaricati_nell_elenco, MsgBoxStyle.YesNo + MsgBoxStyle.Question, My.Resources.Resources.Attenzione) = MsgBoxResult.No Then
                         SwCercaTesto = False
@@ -1141,7 +1123,6 @@ Partial Public Class Asset
                     Dim FormCerca As New FormCercaElementi
                     SwCercaTesto = True
                     SwProsegui = FormCerca.ShowDialogConDati(StringaRicerca, SwCercaTesto)
-                    FormCerca.Dispose()
                 Else
                     If MsgBox(My.Resources.Resources.Vuoi_includere_anche_gli_elementi_scaricati_nell_elenco, MsgBoxStyle.YesNo + MsgBoxStyle.Question, My.Resources.Resources.Attenzione) = MsgBoxResult.No Then
                         SwCercaTesto = False
@@ -1191,7 +1172,6 @@ Partial Public Class Asset
                     Dim FormCerca As New FormCercaElementi
                     SwCercaTesto = True
                     SwProsegui = FormCerca.ShowDialogConDati(StringaRicerca, SwCercaTesto)
-                    FormCerca.Dispose()
                 Else
                     If MsgBox(My.Resources.Resources.Vuoi_includere_anche_gli_elementi_scaricati_nell_elenco, MsgBoxStyle.YesNo + MsgBoxStyle.Question, My.Resources.Resources.Attenzione) = MsgBoxResult.No Then
                         SwCercaTesto = False
@@ -1238,7 +1218,6 @@ Partial Public Class Asset
                     Dim FormCerca As New FormCercaElementi
                     SwCercaTesto = True
                     SwProsegui = FormCerca.ShowDialogConDati(StringaRicerca, SwCercaTesto)
-                    FormCerca.Dispose()
                 Else
                     If MsgBox(My.Resources.Resources.Vuoi_includere_anche_gli_elementi_scaricati_nell_elenco, MsgBoxStyle.YesNo + MsgBoxStyle.Question, My.Resources.Resources.Attenzione) = MsgBoxResult.No Then
                         SwCercaTesto = False

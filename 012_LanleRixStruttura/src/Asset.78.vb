@@ -86,7 +86,6 @@ Partial Public Class Asset
 
                     SwCercaStringaGenerica = True
                     SwEsito = FrmCercaC.ShowDialogConDati(StrStringaGenerica, SwCercaStringaGenerica)
-                    FrmCercaC.Dispose()
                 Else
                     ' Only a No answer leads to the clause that excludes hardware whose
                     ' SIDPostazione equals GUID_POSTAZIONE_SCARICO_250. Yes leaves that column
@@ -195,7 +194,6 @@ Partial Public Class Asset
                     ' passed with the event, carrying whatever value it holds after the dialog.
                     SwCercaStringaGenerica = False
                     SwEsito = FrmCercaC.ShowDialogConDati(StrStringaGenerica, SwCercaStringaGenerica)
-                    FrmCercaC.Dispose()
                 End If
 
                 ' Stops here when the dialog returns False; otherwise SwEsito keeps its initial
@@ -265,7 +263,6 @@ Partial Public Class Asset
 
                     SwCercaStringaGenerica = False
                     SwEsito = FrmCercaC.ShowDialogConDati(StrStringaGenerica, SwCercaStringaGenerica)
-                    FrmCercaC.Dispose()
                 End If
 
                 If Not SwEsito Then Exit Select
@@ -332,7 +329,6 @@ Partial Public Class Asset
 
                     SwCercaStringaGenerica = False
                     SwEsito = FrmCercaC.ShowDialogConDati(StrStringaGenerica, SwCercaStringaGenerica)
-                    FrmCercaC.Dispose()
                 End If
 
                 If Not SwEsito Then Exit Select
@@ -401,7 +397,6 @@ Partial Public Class Asset
 
                     SwCercaStringaGenerica = False
                     SwEsito = FrmCercaC.ShowDialogConDati(StrStringaGenerica, SwCercaStringaGenerica)
-                    FrmCercaC.Dispose()
                 End If
 
                 If Not SwEsito Then Exit Select
@@ -474,7 +469,6 @@ Partial Public Class Asset
 
                     SwCercaStringaGenerica = False
                     SwEsito = FrmCercaC.ShowDialogConDati(StrStringaGenerica, SwCercaStringaGenerica)
-                    FrmCercaC.Dispose()
                 End If
 
                 If Not SwEsito Then Exit Select
@@ -552,7 +546,6 @@ Partial Public Class Asset
 
                     SwCercaStringaGenerica = False
                     SwEsito = FrmCercaC.ShowDialogConDati(StrStringaGenerica, SwCercaStringaGenerica)
-                    FrmCercaC.Dispose()
                 End If
 
                 If Not SwEsito Then Exit Select
@@ -623,7 +616,6 @@ Partial Public Class Asset
 
                     SwCercaStringaGenerica = False
                     SwEsito = FrmCercaC.ShowDialogConDati(StrStringaGenerica, SwCercaStringaGenerica)
-                    FrmCercaC.Dispose()
                 End If
 
                 If Not SwEsito Then Exit Select
@@ -687,7 +679,6 @@ Partial Public Class Asset
 
                     SwCercaStringaGenerica = True
                     SwEsito = FrmCercaC.ShowDialogConDati(StrStringaGenerica, SwCercaStringaGenerica)
-                    FrmCercaC.Dispose()
                 Else
                     If MsgBox(My.Resources.Vuoi_includere_anche_gli_elementi_scaricati_nell_elenco, MsgBoxStyle.Question + MsgBoxStyle.YesNo, My.Resources.Attenzione) = MsgBoxResult.No Then
                         SwCercaStringaGenerica = False
@@ -802,7 +793,6 @@ Partial Public Class Asset
 
                     SwCercaStringaGenerica = True
                     SwEsito = FrmCercaC.ShowDialogConDati(StrStringaGenerica, SwCercaStringaGenerica)
-                    FrmCercaC.Dispose()
                 Else
                     If MsgBox(My.Resources.Vuoi_includere_anche_gli_elementi_scaricati_nell_elenco, MsgBoxStyle.Question + MsgBoxStyle.YesNo, My.Resources.Attenzione) = MsgBoxResult.No Then
                         SwCercaStringaGenerica = False
@@ -899,7 +889,6 @@ Partial Public Class Asset
 
                     SwCercaStringaGenerica = True
                     SwEsito = FrmCercaC.ShowDialogConDati(StrStringaGenerica, SwCercaStringaGenerica)
-                    FrmCercaC.Dispose()
                 Else
                     If MsgBox(My.Resources.Vuoi_includere_anche_gli_elementi_scaricati_nell_elenco, MsgBoxStyle.Question + MsgBoxStyle.YesNo, My.Resources.Attenzione) = MsgBoxResult.No Then
                         SwCercaStringaGenerica = False
@@ -995,7 +984,6 @@ Partial Public Class Asset
 
                     SwCercaStringaGenerica = True
                     SwEsito = FrmCercaC.ShowDialogConDati(StrStringaGenerica, SwCercaStringaGenerica)
-                    FrmCercaC.Dispose()
                 Else
                     If MsgBox(My.Resources.Vuoi_includere_anche_gli_elementi_scaricati_nell_elenco, MsgBoxStyle.Question + MsgBoxStyle.YesNo, My.Resources.Attenzione) = MsgBoxResult.No Then
                         SwCercaStringaGenerica = False
@@ -1066,7 +1054,6 @@ Partial Public Class Asset
 
                     SwCercaStringaGenerica = True
                     SwEsito = FrmCercaC.ShowDialogConDati(StrStringaGenerica, SwCercaStringaGenerica)
-                    FrmCercaC.Dispose()
                 Else
                     If MsgBox(My.Resources.Vuoi_includere_anche_gli_elementi_scaricati_nell_elenco, MsgBoxStyle.Question + MsgBoxStyle.YesNo, My.Resources.Attenzione) = MsgBoxResult.No Then
                         SwCercaStringaGenerica = False
@@ -1134,7 +1121,6 @@ Partial Public Class Asset
 
                     SwCercaStringaGenerica = True
                     SwEsito = FrmCercaC.ShowDialogConDati(StrStringaGenerica, SwCercaStringaGenerica)
-                    FrmCercaC.Dispose()
                 Else
                     If MsgBox(My.Resources.Vuoi_includere_anche_gli_elementi_scaricati_nell_elenco, MsgBoxStyle.Question + MsgBoxStyle.YesNo, My.Resources.Attenzione) = MsgBoxResult.No Then
                         SwCercaStringaGenerica = False
@@ -1204,7 +1190,6 @@ Partial Public Class Asset
 
                     SwCercaStringaGenerica = True
                     SwEsito = FrmCercaC.ShowDialogConDati(StrStringaGenerica, SwCercaStringaGenerica)
-                    FrmCercaC.Dispose()
                 Else
                     If MsgBox(My.Resources.Vuoi_includere_anche_gli_elementi_scaricati_nell_elenco, MsgBoxStyle.Question + MsgBoxStyle.YesNo, My.Resources.Attenzione) = MsgBoxResult.No Then
                         SwCercaStringaGenerica = False
@@ -1275,7 +1260,6 @@ Partial Public Class Asset
 
                     SwCercaStringaGenerica = True
                     SwEsito = FrmCercaC.ShowDialogConDati(StrStringaGenerica, SwCercaStringaGenerica)
-                    FrmCercaC.Dispose()
                 Else
                     If MsgBox(My.Resources.Vuoi_includere_anche_gli_elementi_scaricati_nell_elenco, MsgBoxStyle.Question + MsgBoxStyle.YesNo, My.Resources.Attenzione) = MsgBoxResult.No Then
                         SwCercaStringaGenerica = False
@@ -1346,7 +1330,6 @@ Partial Public Class Asset
 
                     SwCercaStringaGenerica = True
                     SwEsito = FrmCercaC.ShowDialogConDati(StrStringaGenerica, SwCercaStringaGenerica)
-                    FrmCercaC.Dispose()
                 Else
                     If MsgBox(My.Resources.Vuoi_includere_anche_gli_elementi_scaricati_nell_elenco, MsgBoxStyle.Question + MsgBoxStyle.YesNo, My.Resources.Attenzione) = MsgBoxResult.No Then
                         SwCercaStringaGenerica = False
@@ -1420,7 +1403,6 @@ Partial Public Class Asset
 
                     SwCercaStringaGenerica = True
                     SwEsito = FrmCercaC.ShowDialogConDati(StrStringaGenerica, SwCercaStringaGenerica)
-                    FrmCercaC.Dispose()
                 Else
                     If MsgBox(My.Resources.Vuoi_includere_anche_gli_elementi_scaricati_nell_elenco, MsgBoxStyle.Question + MsgBoxStyle.YesNo, My.Resources.Attenzione) = MsgBoxResult.No Then
                         SwCercaStringaGenerica = False
@@ -1495,7 +1477,6 @@ Partial Public Class Asset
 
                     SwCercaStringaGenerica = True
                     SwEsito = FrmCercaC.ShowDialogConDati(StrStringaGenerica, SwCercaStringaGenerica)
-                    FrmCercaC.Dispose()
                 Else
                     If MsgBox(My.Resources.Vuoi_includere_anche_gli_elementi_scaricati_nell_elenco, MsgBoxStyle.Question + MsgBoxStyle.YesNo, My.Resources.Attenzione) = MsgBoxResult.No Then
                         SwCercaStringaGenerica = False
@@ -1565,7 +1546,6 @@ Partial Public Class Asset
 
                     SwCercaStringaGenerica = True
                     SwEsito = FrmCercaC.ShowDialogConDati(StrStringaGenerica, SwCercaStringaGenerica)
-                    FrmCercaC.Dispose()
                 Else
                     If MsgBox(My.Resources.Vuoi_includere_anche_gli_elementi_scaricati_nell_elenco, MsgBoxStyle.Question + MsgBoxStyle.YesNo, My.Resources.Attenzione) = MsgBoxResult.No Then
                         SwCercaStringaGenerica = False
@@ -1638,7 +1618,6 @@ Partial Public Class Asset
 
                     SwCercaStringaGenerica = True
                     SwEsito = FrmCercaC.ShowDialogConDati(StrStringaGenerica, SwCercaStringaGenerica)
-                    FrmCercaC.Dispose()
                 Else
                     If MsgBox(My.Resources.Vuoi_includere_anche_gli_elementi_scaricati_nell_elenco, MsgBoxStyle.Question + MsgBoxStyle.YesNo, My.Resources.Attenzione) = MsgBoxResult.No Then
                         SwCercaStringaGenerica = False

@@ -27,6 +27,8 @@ Public Class FormCercaElementi
         SwCercaScarico = CheckBoxRicercaElementiScaricati.Checked
 
         ShowDialogConDati = SwValoreRitorno_internal
+        ' Every caller makes a new form for one search and reads only what this returns.
+        Me.Dispose()
     End Function
 
     Private Sub FormCercaElementi_Load(sender As System.Object, e As System.EventArgs) Handles MyBase.Load
