@@ -1,0 +1,47 @@
+Imports System.Reflection
+Imports System.Windows.Forms
+
+''' <summary>
+''' 004 LanleRix: the update checks of the main window and of the connectors' window on an
+''' update server that refuses, and the removal of a connector's package when msiexec cannot run.
+''' </summary>
+Public Class AggiornamentiConnettoriTest
+
+    ' An update server that refuses the connection at once.
+    Private Const ServerAggiornamenti As String = "http://127.0.0.1:1"
+
+    ' Each check reports the refused download and leaves the shared update path as it was, so the next
+    ' check asks the same server again.
+    <Xunit.Fact>
+    Public Sub ControlliAggiornamentiLascianoIlPercorso()
+        Dim Percorso = GetType(LanleRix.FormMDIMain).Assembly.GetType("LanleRix.ModuloInizio").GetField("PercorsoAggiornamentiAutomatici_global")
+        Dim Prima = Percorso.GetValue(Nothing)
+        Percorso.SetValue(Nothing, ServerAggiornamenti)
+        Try
+            Using Principale As New LanleRix.FormMDIMain, Connettori As New LanleRix.FormGestioneConnettoriLegacy
+                For Each Controllo As Action In {Sub() Principale.CercaVersioniNuoveConnettoriLegacyInRete(Nothing, Nothing, Nothing, Nothing, Nothing),
+                                                 Sub() Principale.CercaVersioniNuoveConnettoriOpenInRete(Nothing),
+                                                 Sub() Connettori.GetType().GetMethod("CercaVersioniNuoveInRete").Invoke(Connettori, New Object(19) {})}
+                    Xunit.Assert.Contains("MessageBoxForm", Modali(Controllo))
+                    Xunit.Assert.Equal(ServerAggiornamenti, Percorso.GetValue(Nothing))
+                Next
+            End Using
+        Finally
+            Percorso.SetValue(Nothing, Prima)
+        End Try
+    End Sub
+
+    ' msiexec cannot be started here: removing the package reports the failure, and the removal's result is
+    ' False, so an update does not go on to install over the package still in place.
+    <Xunit.Theory>
+    <Xunit.InlineData(LanleRix.Prodotto.LanleRixWebConnector)>
+    <Xunit.InlineData(LanleRix.Prodotto.LanleRixPortalConnector)>
+    Public Sub DisinstallazioneNonRiuscitaLoRestituisce(Pacchetto As LanleRix.Prodotto)
+        Using Connettori As New LanleRix.FormGestioneConnettoriLegacy
+            Dim Esito As Boolean = True
+            Xunit.Assert.Contains("MessageBoxForm", Modali(Sub() Esito = Connettori.DisinstallaPacchetto(Pacchetto)))
+            Xunit.Assert.False(Esito)
+        End Using
+    End Sub
+
+End Class

@@ -1,0 +1,46 @@
+Imports System.Data.SqlTypes
+Imports System.Reflection
+Imports LanleRix.Database
+Imports Xunit
+
+''' <summary>
+''' 014's mail object (OggettoMail, Friend, so reached by reflection). It is built with
+''' no connection, as no SQL Server exists here: every lookup fails and takes its error path.
+''' </summary>
+Public Class OggettoMailTest
+
+    Private Shared ReadOnly Assembly014 As Assembly = GetType(UserDefinedFunctions).Assembly
+
+    Private Shared Function NuovaMail(ByVal SIDOrganizzazione As Guid) As Object
+        Return Activator.CreateInstance(Assembly014.GetType("LanleRix.Database.OggettoMail"), New Object() {Nothing, Nothing, New SqlGuid(SIDOrganizzazione)})
+    End Function
+
+    ''' <summary>
+    ''' Text after a second closing separator stays in the mail, and an organisation name that
+    ''' cannot be read shows as the key, not as the error text. {0} is the organisation key.
+    ''' </summary>
+    <Theory>
+    <InlineData("a [[GB_SIDOrganizzazione]] b ]] c", "a {0} b ]] c")>
+    <InlineData("Org: [[GB_DescrizioneOrganizzazione]]", "Org: {0}")>
+    Public Sub EspandiTemplate_Organizzazione(Modello As String, Atteso As String)
+        Dim Organizzazione = Guid.NewGuid
+        Dim Mail = NuovaMail(Organizzazione)
+        Dim Risultato = CStr(Mail.GetType().GetMethod("EspandiTemplate").Invoke(Mail, New Object() {Modello, "0", "dd/MM/yyyy", False}))
+        Assert.Equal(String.Format(Atteso, Organizzazione), Risultato)
+    End Sub
+
+    ''' <summary>
+    ''' The supplier notes and the last shared workstation's operator image and description are
+    ''' read, on first access, without a SqlNullValueException from their unloaded fields.
+    ''' </summary>
+    <Theory>
+    <InlineData("ST_NoteFornitoreSupporto")>
+    <InlineData("STS_LoginOperatoreModifica_Immagine64")>
+    <InlineData("STS_LoginOperatoreModifica_Descrizione")>
+    Public Sub PrimaLetturaNonLanciaEccezione(Proprieta As String)
+        Dim Mail = NuovaMail(Guid.NewGuid)
+        Dim Errore = Record.Exception(Function() Mail.GetType().GetProperty(Proprieta).GetValue(Mail))
+        Assert.Null(Errore)
+    End Sub
+
+End Class

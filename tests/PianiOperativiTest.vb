@@ -1,0 +1,52 @@
+Imports System.Reflection
+Imports LanleRix.Forms
+
+''' <summary>
+''' 007 Forms: the plan type and plan draft panels and the database permissions grid, with a
+''' database (here a server that fails at once) out of reach.
+''' </summary>
+Public Class PianiOperativiTest
+
+    Private Const SERVER As String = "np:nessuno"
+
+    ' Saving a plan type opened for an action the panel does not support reports a failure.
+    <Xunit.Fact>
+    Public Sub TipoPianoOperativoAzioneNonSupportataNonRisultaSalvato()
+        Using Tipo As New ProprietàTipoPianoOperativo
+            Dim Errore As Boolean, Testo As String = ""
+            Tipo.CaricaDati(TipoAzioneControllo.VISUALIZZA, SERVER, "LanleRix", 5, Guid.NewGuid, Guid.NewGuid, Guid.NewGuid, Guid.NewGuid, "G", Errore, Testo)
+            Dim Salvato As Boolean = True
+            Dim Testi = Messaggi(Sub() Salvato = Tipo.ScriviDati())
+            Xunit.Assert.Equal(1, Testi.Count)
+            Xunit.Assert.False(Salvato)
+        End Using
+    End Sub
+
+    ' When the draft name check cannot reach the database, the draft counts as existing, so saving
+    ' by name asks before overwriting.
+    <Xunit.Fact>
+    Public Sub BozzaControlloNomeFallitoChiedeConferma()
+        Using Bozza As New ProprietàBozzaOVersionePianoOperativo
+            Dim Errore As Boolean, Testo As String = ""
+            Messaggi(Sub() Bozza.CaricaDati(TipoAzioneControllo.CREA_LIVELLO_1, SERVER, "LanleRix", 5, Guid.NewGuid, Guid.NewGuid, Guid.NewGuid, Guid.NewGuid, New Version(0, 0, 0), "Bozza", "G", Errore, Testo))
+            Dim Esistente As Boolean = False
+            Messaggi(Sub() Esistente = Bozza.BozzaGiàEsistente())
+            Xunit.Assert.True(Esistente)
+        End Using
+    End Sub
+
+    ' A load stopped once (the window closed mid-load) does not stop every later load at once.
+    <Xunit.Fact>
+    Public Sub PermessiInterruzioneNonBloccaIlCaricamentoSuccessivo()
+        Using Permessi As New PermessiOggettoDatabase
+            Permessi.CaricaDati(SERVER, "LanleRix", 5, "utente", TipoOggettoDatabase.UtenteNT)
+            Dim Interruzione = GetType(PermessiOggettoDatabase).GetField("SwRichiestaInterruzioneCaricamento", BindingFlags.NonPublic Or BindingFlags.Instance)
+            For Each Carica As Action In {New Action(AddressOf Permessi.CaricaTabellaDiritti2005), New Action(AddressOf Permessi.CaricaTabellaDiritti2008)}
+                Permessi.InterrompiCaricamentoDati()
+                Messaggi(Carica)
+                Xunit.Assert.False(CBool(Interruzione.GetValue(Permessi)))
+            Next
+        End Using
+    End Sub
+
+End Class
