@@ -90,7 +90,6 @@ Module Program
         Root = Path.GetFullPath(If(args.Length > 0, args(0), Directory.GetCurrentDirectory()))
         For Each d In Directory.GetDirectories(Root).OrderBy(Function(x) x, StringComparer.Ordinal)
             Dim name = Path.GetFileName(d)
-            If Not Regex.IsMatch(name, "^\d{3}_") Then Continue For
             Dim src = Path.Combine(d, "src")
             If Not Directory.Exists(src) Then Continue For
             Dim projs = Directory.GetFiles(src, "*.vbproj")
@@ -546,7 +545,7 @@ Module Program
         WriteResx(c.Part, target, c.FullName & ".resources", sb)
     End Sub
 
-    ' X.resx beside the designer piece X.Designer.vb (or X.N.Designer.vb); where two classes would take one name,
+    ' X.resx beside the designer piece X.Designer.vb (or a piece X.<What>.Designer.vb); where two classes would take one name,
     ' the one named like the file keeps it and the other is named after its class.
     Function ResxPath(c As Cls) As String
         Dim primary = PrimarySeg(c)
@@ -562,7 +561,7 @@ Module Program
 
     Function StemOf(file As String) As String
         Dim stem = Regex.Replace(Path.GetFileName(file), "\.(designer\.)?vb$", "", RegexOptions.IgnoreCase)
-        Return Regex.Replace(stem, "\.\d+$", "")
+        Return stem.Split("."c)(0)
     End Function
 
     ' The piece whose InitializeComponent builds the class: one in the build, else any, the one with most keys.
