@@ -131,7 +131,7 @@ Public Class FormChiusuraChiamata250
                                  ByVal e As System.EventArgs) Handles ButtonHelp.Click
       Dim HD30 As New StoredProcedures.Help35
       Dim MyModuliComuni As New ModuliComuni.ModuliComuni(30)
-      Call MyModuliComuni.ShowHelp(Me, HD30.HelpFile, CStr(-2147483647), HD30.TPHelpDeskTicketChiusura)
+      Call MyModuliComuni.ShowHelp(Me, HD30.HelpFile, CStr(HelpNavigator.Topic), HD30.TPHelpDeskTicketChiusura)
    End Sub
 
 #End Region

@@ -336,7 +336,7 @@ Public Class FormModificaChiamata250
     Private Sub ButtonHelp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonHelp.Click
         Dim Help As New LanleRix.StoredProcedures.Help35
         Dim CM As New LanleRix.ModuliComuni.ModuliComuni(30)
-        CM.ShowHelp(Me, Help.HelpFile, -2147483647, Help.TPHelpDesk)
+        CM.ShowHelp(Me, Help.HelpFile, HelpNavigator.Topic, Help.TPHelpDesk)
     End Sub
 
     Private Sub ButtonStampaChiamata_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonStampaChiamata.Click

@@ -474,7 +474,7 @@ Public Class FormModificaChiamata300
     Private Sub ButtonHelp_Click(sender As Object, e As EventArgs) Handles ButtonHelp.Click
         Dim objHelp As New Help35
         Dim objModuliComuni As New ModuliComuni.ModuliComuni(30)
-        objModuliComuni.ShowHelp(Me, objHelp.HelpFile, -2147483647, objHelp.TPHelpDesk)
+        objModuliComuni.ShowHelp(Me, objHelp.HelpFile, HelpNavigator.Topic, objHelp.TPHelpDesk)
     End Sub
 
     Private Sub ButtonStampaChiamata_Click(sender As Object, e As EventArgs) Handles ButtonStampaChiamata.Click

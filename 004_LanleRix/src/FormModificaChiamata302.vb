@@ -388,7 +388,7 @@ Public Class FormModificaChiamata302
         Dim ObjHelp As New Help35
         Dim ObjModuliComuni As New ModuliComuni.ModuliComuni(30)
 
-        ObjModuliComuni.ShowHelp(Me, ObjHelp.HelpFile, -2147483647, ObjHelp.TPHelpDesk)
+        ObjModuliComuni.ShowHelp(Me, ObjHelp.HelpFile, HelpNavigator.Topic, ObjHelp.TPHelpDesk)
     End Sub
 
     Private Sub ButtonStampaChiamata_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonStampaChiamata.Click

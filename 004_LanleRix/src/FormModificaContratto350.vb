@@ -139,7 +139,7 @@ Public Class FormModificaContratto350
     Private Sub ButtonHelp_Click(sender As Object, e As EventArgs) Handles ButtonHelp.Click
         Dim Help As Help35 = New Help35
 
-        ModuliComuni_internal.ShowHelp(Me, Help.HelpFile, -2147483647, Help.TPFornitori)
+        ModuliComuni_internal.ShowHelp(Me, Help.HelpFile, HelpNavigator.Topic, Help.TPFornitori)
     End Sub
 
     Private Sub ButtonSalva_Click(sender As Object, e As EventArgs) Handles ButtonSalva.Click

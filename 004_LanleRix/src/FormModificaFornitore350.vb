@@ -163,7 +163,7 @@ Public Class FormModificaFornitore350
     Private Sub ButtonHelp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonHelp.Click
         Dim ArgomentoHelp As New LanleRix.StoredProcedures.Help35
 
-        ModuliComuni_internal.ShowHelp(Me, ArgomentoHelp.HelpFile, -2147483647, ArgomentoHelp.TPFornitori)
+        ModuliComuni_internal.ShowHelp(Me, ArgomentoHelp.HelpFile, HelpNavigator.Topic, ArgomentoHelp.TPFornitori)
     End Sub
 
     Private Sub ButtonSalva_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonSalva.Click

@@ -694,7 +694,7 @@ Public Class FormModificaHardware302
 
         Dim FileHelp30 As New Help35
         Dim oModuliComuni30 As New ModuliComuni.ModuliComuni(30)
-        oModuliComuni30.ShowHelp(Me, FileHelp30.HelpFile, CStr(-2147483647), FileHelp30.TPAssetSchedeHardwareProprietà)
+        oModuliComuni30.ShowHelp(Me, FileHelp30.HelpFile, CStr(HelpNavigator.Topic), FileHelp30.TPAssetSchedeHardwareProprietà)
 
     End Sub
 

@@ -331,7 +331,7 @@ Public Class FormModificaHardware351
         Dim NomeHelp As New LanleRix.StoredProcedures.Help35
 
         'Help
-        ModuliComuni_internal.ShowHelp(Me, NomeHelp.HelpFile, CStr(-2147483647), NomeHelp.TPAssetSchedeHardwareProprietà)
+        ModuliComuni_internal.ShowHelp(Me, NomeHelp.HelpFile, CStr(HelpNavigator.Topic), NomeHelp.TPAssetSchedeHardwareProprietà)
     End Sub
 
     'RIF.STAMPA

@@ -226,7 +226,7 @@ Public Class FormModificaPostazione250
     Private Sub ButtonHelp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonHelp.Click
         Dim NumeroFinestraHelp As New Help35
         Dim Help As New ModuliComuni.ModuliComuni(30)
-        Help.ShowHelp(Me, NumeroFinestraHelp.HelpFile, -2147483647, NumeroFinestraHelp.TPAssetSchedePostazioneProprietà)
+        Help.ShowHelp(Me, NumeroFinestraHelp.HelpFile, HelpNavigator.Topic, NumeroFinestraHelp.TPAssetSchedePostazioneProprietà)
     End Sub
 
     Private Sub ButtonIndietro_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonIndietro.Click

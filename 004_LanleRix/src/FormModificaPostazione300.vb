@@ -269,7 +269,7 @@ Public Class FormModificaPostazione300
         Dim HelpFile As New LanleRix.StoredProcedures.Help35
         Dim ModuloComuni As New LanleRix.ModuliComuni.ModuliComuni(30)
 
-        ModuloComuni.ShowHelp(Me, HelpFile.HelpFile, -2147483647, HelpFile.TPAssetSchedePostazioneProprietà)
+        ModuloComuni.ShowHelp(Me, HelpFile.HelpFile, HelpNavigator.Topic, HelpFile.TPAssetSchedePostazioneProprietà)
     End Sub
 
     ''' <summary>

@@ -280,7 +280,7 @@ Public Class FormModificaPostazione301
 
         FunzioniComuni.ShowHelp(Me, _
                                PuntatoreHelp.HelpFile, _
-                               CStr(-2147483647), _
+                               CStr(HelpNavigator.Topic), _
                                PuntatoreHelp.TPAssetSchedePostazioneProprietà)
 
     End Sub

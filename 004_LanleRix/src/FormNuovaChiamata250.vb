@@ -301,7 +301,7 @@ Public Class FormNuovaChiamata250
 
         Dim Help As New Help35
         Dim ModuloComune As New ModuliComuni.ModuliComuni(30)
-        ModuloComune.ShowHelp(Me, Help.HelpFile, CStr(-2147483647), Help.TPHelpDeskTicketApertura)
+        ModuloComune.ShowHelp(Me, Help.HelpFile, CStr(HelpNavigator.Topic), Help.TPHelpDeskTicketApertura)
 
     End Sub
 

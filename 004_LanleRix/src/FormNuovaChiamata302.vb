@@ -270,6 +270,6 @@ Public Class FormNuovaChiamata302
     Dim Help As New StoredProcedures.Help35
     Dim ModuliComuni As New ModuliComuni.ModuliComuni(30)
 
-    ModuliComuni.ShowHelp(Me, Help.HelpFile, CStr(-2147483647), Help.TPHelpDeskTicketApertura)
+    ModuliComuni.ShowHelp(Me, Help.HelpFile, CStr(HelpNavigator.Topic), Help.TPHelpDeskTicketApertura)
   End Sub
 End Class

@@ -23,7 +23,7 @@ Partial Public Class FormRicercaElementi300
         Dim HelpConstants300 As New Help35
         Dim ModuliComuniX As New LanleRix.ModuliComuni.ModuliComuni(30)
         '-----------------------------------------------------------------------------------------------------
-        ModuliComuniX.ShowHelp(Me, HelpConstants300.HelpFile, CStr(-2147483647), HelpConstants300.TPConsoleRicerca)
+        ModuliComuniX.ShowHelp(Me, HelpConstants300.HelpFile, CStr(HelpNavigator.Topic), HelpConstants300.TPConsoleRicerca)
     End Sub
 
     ''' <summary>

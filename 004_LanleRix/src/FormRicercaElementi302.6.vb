@@ -49,7 +49,7 @@ Partial Public Class FormRicercaElementi302
         Dim HP030 As New Help35
         Dim HF030 As New ModuliComuni.ModuliComuni(30)
         ' The numeric argument is passed as a string through CStr, as ShowHelp takes it here.
-        HF030.ShowHelp(Me, HP030.HelpFile, CStr(-2147483647), HP030.TPConsoleRicerca)
+        HF030.ShowHelp(Me, HP030.HelpFile, CStr(HelpNavigator.Topic), HP030.TPConsoleRicerca)
     End Sub
 
     Private Sub TabControlRicerca_SelectedIndexChanged(sender As Object, e As EventArgs) Handles TabControlRicerca.SelectedIndexChanged

@@ -30,7 +30,7 @@ Partial Public Class FormRicercaElementi350
         Dim ModuloComuneHelp As New ModuliComuni.ModuliComuni(30)
         ' The numeric arguments are passed through exactly as written. Changing them changes what
         ' ShowHelp receives.
-        ModuloComuneHelp.ShowHelp(Me, Help.HelpFile, CStr(-2147483647), Parametro)
+        ModuloComuneHelp.ShowHelp(Me, Help.HelpFile, CStr(HelpNavigator.Topic), Parametro)
     End Sub
 
     ''' <summary>

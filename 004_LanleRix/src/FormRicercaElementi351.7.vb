@@ -23,7 +23,7 @@ Partial Public Class FormRicercaElementi351
     Private Sub ButtonHelp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonHelp.Click
         Dim HelpFileid As New LanleRix.StoredProcedures.Help35()
         Dim MCGen As LanleRix.ModuliComuni.ModuliComuni = New LanleRix.ModuliComuni.ModuliComuni(ConnectionTimeOut_internal)
-        MCGen.ShowHelp(Me, HelpFileid.HelpFile, CStr(-2147483647), HelpFileid.TPConsoleRicerca)
+        MCGen.ShowHelp(Me, HelpFileid.HelpFile, CStr(HelpNavigator.Topic), HelpFileid.TPConsoleRicerca)
     End Sub
 
     ''' <summary>

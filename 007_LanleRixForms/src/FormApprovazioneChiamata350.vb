@@ -116,6 +116,6 @@ Public Class FormApprovazioneChiamata350
         Dim Help As New LanleRix.StoredProcedures.Help35
         Dim ToolBox As New LanleRix.ModuliComuni.ModuliComuni(30)
 
-        ToolBox.ShowHelp(Me, Help.HelpFile, CStr(-2147483647), Help.TPHelpDeskTicketApprovazione)
+        ToolBox.ShowHelp(Me, Help.HelpFile, CStr(HelpNavigator.Topic), Help.TPHelpDeskTicketApprovazione)
     End Sub
 End Class

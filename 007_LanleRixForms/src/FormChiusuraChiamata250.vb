@@ -129,7 +129,7 @@ Public Class FormChiusuraChiamata250
         'Visualizza l'help
         obj.ShowHelp(Me, _
                      SPHelp.HelpFile, _
-                     -2147483647, _
+                     HelpNavigator.Topic, _
                      SPHelp.TPHelpDeskTicketChiusura)
     End Sub
 

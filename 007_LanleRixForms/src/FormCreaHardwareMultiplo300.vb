@@ -282,7 +282,7 @@ Public Class FormCreaHardwareMultiplo300
         Dim LogiXHE As New StoredProcedures.Help35
         Dim LogiXML As New ModuliComuni.ModuliComuni(30)
 
-        LogiXML.ShowHelp(Me, LogiXHE.HelpFile, -2147483647, LogiXHE.TPAssetSchedeHardwareCreazione)
+        LogiXML.ShowHelp(Me, LogiXHE.HelpFile, HelpNavigator.Topic, LogiXHE.TPAssetSchedeHardwareCreazione)
     End Sub
 
     ''' <summary>

@@ -265,7 +265,7 @@ Public Class FormCreaHardwareMultiplo350
 
         Dim AssetHelp As New Help35
         Dim Moduli As New ModuliComuni.ModuliComuni(30)
-        Moduli.ShowHelp(Me, AssetHelp.HelpFile, CStr(-2147483647), AssetHelp.TPAssetSchedeHardwareCreazione)
+        Moduli.ShowHelp(Me, AssetHelp.HelpFile, CStr(HelpNavigator.Topic), AssetHelp.TPAssetSchedeHardwareCreazione)
     End Sub
 
     Private Sub ButtonAnnulla_Click(ByVal sender As System.Object, _

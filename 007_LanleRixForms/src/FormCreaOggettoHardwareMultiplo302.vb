@@ -337,7 +337,7 @@ Public Class FormCreaOggettoHardwareMultiplo302
         Dim Help30 As New Help35
         Dim ModuliCondivisi As New LanleRix.ModuliComuni.ModuliComuni(30)
 
-        ModuliCondivisi.ShowHelp(Me, Help30.HelpFile, -2147483647, Help30.TPAssetSchedeHardwareCreazione)
+        ModuliCondivisi.ShowHelp(Me, Help30.HelpFile, HelpNavigator.Topic, Help30.TPAssetSchedeHardwareCreazione)
     End Sub
 
     ''' <summary>

@@ -139,7 +139,7 @@ Public Class FormDirittiDiAccessoOggettoDataBase
         Dim HelpMapID As New LanleRix.StoredProcedures.Help35
         Dim m_comune As LanleRix.ModuliComuni.ModuliComuni = New LanleRix.ModuliComuni.ModuliComuni(30)
 
-        m_comune.ShowHelp(Me, HelpMapID.HelpFile, CStr(-2147483647), HelpMapID.TPSicurezza)
+        m_comune.ShowHelp(Me, HelpMapID.HelpFile, CStr(HelpNavigator.Topic), HelpMapID.TPSicurezza)
     End Sub
 
     Private Sub ButtonAnnulla_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonAnnulla.Click

@@ -173,7 +173,7 @@ Public Class FormInserimentoValutazione350
 
     ModuliComuni.ShowHelp(Me,
       Help35.HelpFile,
-      CStr(-2147483647), _
+      CStr(HelpNavigator.Topic), _
       Help35.TPHelpDeskTicketValutazione)
 
   End Sub

@@ -659,7 +659,7 @@ Public Class FormSchedaHardware250
         Dim Modulo As New LanleRix.ModuliComuni.ModuliComuni(30)
 
         'Visualizza l'help dedicato a questa pagina
-        Modulo.ShowHelp(Me, LanleRixHelp.HelpFile, CStr(-2147483647), LanleRixHelp.TPAssetSchedeHardwareProprietà)
+        Modulo.ShowHelp(Me, LanleRixHelp.HelpFile, CStr(HelpNavigator.Topic), LanleRixHelp.TPAssetSchedeHardwareProprietà)
     End Sub
 
     ''' <summary>

@@ -272,7 +272,7 @@ Public Class FormSchedaHardware302
     Private Sub ButtonHelp_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ButtonHelp.Click
         Dim LH As New StoredProcedures.Help35
         Dim MC As New ModuliComuni.ModuliComuni(30)
-        MC.ShowHelp(Me, LH.HelpFile, -2147483647, LH.TPAssetSchedeHardwareProprietà)
+        MC.ShowHelp(Me, LH.HelpFile, HelpNavigator.Topic, LH.TPAssetSchedeHardwareProprietà)
     End Sub
     Private Sub ButtonStampa_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ButtonStampa.Click
 

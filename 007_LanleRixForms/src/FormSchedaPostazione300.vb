@@ -309,7 +309,7 @@ Public Class FormSchedaPostazione300
     Private Sub ButtonHelp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonHelp.Click
         Dim Help As New Help35
         Dim Modulo As New ModuliComuni.ModuliComuni(30)
-        Modulo.ShowHelp(Me, Help.HelpFile, CType(-2147483647, String), Help.TPAssetSchedePostazioneProprietà)
+        Modulo.ShowHelp(Me, Help.HelpFile, CType(HelpNavigator.Topic, String), Help.TPAssetSchedePostazioneProprietà)
     End Sub
 
     Private Sub ButtonSalva_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonSalva.Click

@@ -94,7 +94,7 @@ Public Class FormSospensioneChiamata250
         Dim HP30 As New Help35
         Dim ModComWin As New Global.LanleRix.ModuliComuni.ModuliComuni(30)
 
-        ModComWin.ShowHelp(Me, HP30.HelpFile, CStr(-2147483647), HP30.TPHelpDeskTicketSospensione)
+        ModComWin.ShowHelp(Me, HP30.HelpFile, CStr(HelpNavigator.Topic), HP30.TPHelpDeskTicketSospensione)
     End Sub
 
     Private Sub FormSospensioneChiamata_Load(sender As Object, e As EventArgs) Handles MyBase.Load

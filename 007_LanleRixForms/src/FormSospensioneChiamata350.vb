@@ -79,7 +79,7 @@ Public Class FormSospensioneChiamata350
     Private Sub ButtonHelp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonHelp.Click
         Dim HelpFile As New LanleRix.StoredProcedures.Help35
         Dim ModuliLanleRix As New LanleRix.ModuliComuni.ModuliComuni(30)
-        ModuliLanleRix.ShowHelp(Me, HelpFile.HelpFile, CStr(-2147483647), HelpFile.TPHelpDeskTicketSospensione)
+        ModuliLanleRix.ShowHelp(Me, HelpFile.HelpFile, CStr(HelpNavigator.Topic), HelpFile.TPHelpDeskTicketSospensione)
 
     End Sub
     Private Sub FormSospensioneChiamata_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load

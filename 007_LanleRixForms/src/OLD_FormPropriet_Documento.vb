@@ -2475,7 +2475,7 @@ Public Class OLD_FormProprietàDocumento
         Dim HelpFileLink As New Help35
         Dim ModuloComune As New LanleRix.ModuliComuni.ModuliComuni(30)
 
-        ModuloComune.ShowHelp(Me, HelpFileLink.HelpFile, CStr(-2147483647), HelpFileLink.TPDocumenti)
+        ModuloComune.ShowHelp(Me, HelpFileLink.HelpFile, CStr(HelpNavigator.Topic), HelpFileLink.TPDocumenti)
 
     End Sub
 

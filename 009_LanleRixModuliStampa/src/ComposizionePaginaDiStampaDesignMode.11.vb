@@ -223,9 +223,9 @@ Partial Public Class ComposizionePaginaDiStampaDesignMode
         ' nothing.
         Select Case Me.TipoModulo_internal
             Case TipoModulo.MODULO_STAMPA_TICKET_OGGETTO_HARDWARE
-                ML.ShowHelp(Me, H30.HelpFile, -2147483647, H30.TPStrumentiModuliDiStampaTicket)
+                ML.ShowHelp(Me, H30.HelpFile, HelpNavigator.Topic, H30.TPStrumentiModuliDiStampaTicket)
             Case TipoModulo.MODULO_STAMPA_OGGETTO_HARDWARE
-                ML.ShowHelp(Me, H30.HelpFile, -2147483647, H30.TPStrumentiModuliDiStampaOggettiHardware)
+                ML.ShowHelp(Me, H30.HelpFile, HelpNavigator.Topic, H30.TPStrumentiModuliDiStampaOggettiHardware)
         End Select
     End Sub
 

@@ -280,7 +280,7 @@ Public Class FormProprietàTipoHardwareModello
         Dim ModuloCom As New ModuliComuni.ModuliComuni(30)
 
         ' Visualizza l'help in linea
-        ModuloCom.ShowHelp(Me, HelpFunct.HelpFile, -2147483647, HelpFunct.TPAssetSchedeModelliHardware)
+        ModuloCom.ShowHelp(Me, HelpFunct.HelpFile, HelpNavigator.Topic, HelpFunct.TPAssetSchedeModelliHardware)
     End Sub
 
     Private Sub ButtonOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonOK.Click

@@ -131,7 +131,7 @@ Public Class FormCreaOggettoHardware350
 
         Dim Help As New Help35
         Dim MC As New ModuliComuni.ModuliComuni(ConnectionTimeOut_internal)
-        MC.ShowHelp(Me, Help.HelpFile, -2147483647, Help.TPAssetSchedeHardwareCreazione)
+        MC.ShowHelp(Me, Help.HelpFile, HelpNavigator.Topic, Help.TPAssetSchedeHardwareCreazione)
 
     End Sub
 

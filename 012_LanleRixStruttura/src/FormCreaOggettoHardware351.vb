@@ -167,7 +167,7 @@ Public Class FormCreaOggettoHardware351
 
         Dim Help As New LanleRix.StoredProcedures.Help35
         Dim ModuliComuni As New LanleRix.ModuliComuni.ModuliComuni(30)
-        ModuliComuni.ShowHelp(Me, Help.HelpFile, -2147483647, Help.TPAssetSchedeHardwareCreazione)
+        ModuliComuni.ShowHelp(Me, Help.HelpFile, HelpNavigator.Topic, Help.TPAssetSchedeHardwareCreazione)
 
     End Sub
 

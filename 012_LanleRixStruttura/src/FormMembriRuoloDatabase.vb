@@ -85,7 +85,7 @@ Public Class FormMembriRuoloDataBase
 
         Dim ClHelp35 As New LanleRix.StoredProcedures.Help35
         Dim AppModuliComuni As New LanleRix.ModuliComuni.ModuliComuni(ConnectionTimeOut)
-        AppModuliComuni.ShowHelp(Me, ClHelp35.HelpFile, CStr(-2147483647), _
+        AppModuliComuni.ShowHelp(Me, ClHelp35.HelpFile, CStr(HelpNavigator.Topic), _
                                  ClHelp35.TPSicurezza)
     
     End Sub

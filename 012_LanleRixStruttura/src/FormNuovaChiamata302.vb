@@ -314,7 +314,7 @@ Public Class FormNuovaChiamata302
     Private Sub ButtonHelp_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ButtonHelp.Click
         Dim Help30 As New LanleRix.StoredProcedures.Help35
         Dim ModuliCom As New LanleRix.ModuliComuni.ModuliComuni(CShort(30))
-        ModuliCom.ShowHelp(Me, Help30.HelpFile, CStr(-2147483647), Help30.TPHelpDeskTicketApertura)
+        ModuliCom.ShowHelp(Me, Help30.HelpFile, CStr(HelpNavigator.Topic), Help30.TPHelpDeskTicketApertura)
     End Sub
 
 End Class

@@ -168,7 +168,7 @@ Partial Public Class FormNuovaLoginSistema
         Help35 = New Help35
         '
         LanleRixModuloComuni = New LanleRix.ModuliComuni.ModuliComuni(30)
-        LanleRixModuloComuni.ShowHelp(Me, Help35.HelpFile, CStr(-2147483647), Help35.TPSicurezzaUtentiEGruppiMicrosoft)
+        LanleRixModuloComuni.ShowHelp(Me, Help35.HelpFile, CStr(HelpNavigator.Topic), Help35.TPSicurezzaUtentiEGruppiMicrosoft)
 
     End Sub
 

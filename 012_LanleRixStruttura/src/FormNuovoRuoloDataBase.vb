@@ -134,7 +134,7 @@ Partial Public Class FormNuovoRuoloDataBase
         Help35 = New Help35
         '
         LanleRixModuloComuni = New LanleRix.ModuliComuni.ModuliComuni(30)
-        LanleRixModuloComuni.ShowHelp(Me, Help35.HelpFile, CStr(-2147483647), Help35.TPSicurezzaRuoliSQL)
+        LanleRixModuloComuni.ShowHelp(Me, Help35.HelpFile, CStr(HelpNavigator.Topic), Help35.TPSicurezzaRuoliSQL)
 
     End Sub
 

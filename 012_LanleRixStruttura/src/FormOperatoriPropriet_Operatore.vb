@@ -185,7 +185,7 @@ Public Class FormOperatoriProprietàOperatore250
         Dim H As New Help35
         Dim MC As New ModuliComuni.ModuliComuni(30)
         '
-        MC.ShowHelp(Me, H.HelpFile, CStr(-2147483647), H.TPHelpDeskRuoliGruppiSupportoEOperatori)
+        MC.ShowHelp(Me, H.HelpFile, CStr(HelpNavigator.Topic), H.TPHelpDeskRuoliGruppiSupportoEOperatori)
         '
     End Sub
 #End Region

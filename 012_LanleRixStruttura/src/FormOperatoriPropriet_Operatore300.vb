@@ -208,7 +208,7 @@ Public Class FormOperatoriProprietàOperatore300
         Dim VariabiliHelp As New Help35()
         Dim FunzioniComuni As New ModuliComuni.ModuliComuni(30)
 
-        FunzioniComuni.ShowHelp(CType(Me, Control), VariabiliHelp.HelpFile, CStr(-2147483647), VariabiliHelp.TPHelpDeskRuoliGruppiSupportoEOperatori)
+        FunzioniComuni.ShowHelp(CType(Me, Control), VariabiliHelp.HelpFile, CStr(HelpNavigator.Topic), VariabiliHelp.TPHelpDeskRuoliGruppiSupportoEOperatori)
 
     End Sub
 

@@ -288,7 +288,7 @@ Public Class FormProprietàChiamata300
 
         Dim MC_Help As New ModuliComuni.ModuliComuni(30)
 
-        MC_Help.ShowHelp(Me, SP.HelpFile, CStr(-2147483647), SP.TPHelpDesk)
+        MC_Help.ShowHelp(Me, SP.HelpFile, CStr(HelpNavigator.Topic), SP.TPHelpDesk)
 
     End Sub
 

@@ -228,7 +228,7 @@ Public Class FormProprietàChiamata302
         Dim StoredProcedure As New StoredProcedures.Help35()
         Dim ModuliComuni As New ModuliComuni.ModuliComuni(30)
 
-        ModuliComuni.ShowHelp(Me, StoredProcedure.HelpFile, CStr(-2147483647), StoredProcedure.TPHelpDesk)
+        ModuliComuni.ShowHelp(Me, StoredProcedure.HelpFile, CStr(HelpNavigator.Topic), StoredProcedure.TPHelpDesk)
 
     End Sub
 

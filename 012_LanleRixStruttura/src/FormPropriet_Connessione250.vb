@@ -247,7 +247,7 @@ Public Class FormProprietàConnessione250
         Dim Help As New StoredProcedures.Help35
         Dim MC As New ModuliComuni.ModuliComuni(30)
 
-        MC.ShowHelp(Me, Help.HelpFile, CStr(-2147483647), Help.TPConsoleConnessioni)
+        MC.ShowHelp(Me, Help.HelpFile, CStr(HelpNavigator.Topic), Help.TPConsoleConnessioni)
 
     End Sub
 

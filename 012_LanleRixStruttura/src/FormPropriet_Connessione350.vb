@@ -236,7 +236,7 @@ Public Class FormProprietàConnessione350
 
         HelpLink = New Help35
         ModuliComuni_ = New ModuliComuni.ModuliComuni(30)
-        ModuliComuni_.ShowHelp(Me, HelpLink.HelpFile, CStr(-2147483647), HelpLink.TPConsoleConnessioni)
+        ModuliComuni_.ShowHelp(Me, HelpLink.HelpFile, CStr(HelpNavigator.Topic), HelpLink.TPConsoleConnessioni)
     End Sub
 
     Private Sub ComboBoxVersioneApplicazione_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComboBoxVersioneApplicazione.SelectedIndexChanged

@@ -54,7 +54,7 @@ Public Class FormProprietàContratto300
 
         MC.ShowHelp(Me, _
                     SPHelp.HelpFile, _
-                    CStr(-2147483647), _
+                    CStr(HelpNavigator.Topic), _
                     SPHelp.TPFornitoriSupportoContratti)
     End Sub
     ''' <summary>

@@ -73,7 +73,7 @@ Public Class FormProprietàContratto302
         Dim oHelp30 As New LanleRix.StoredProcedures.Help35
 
         Dim oModuliComuni As New ModuliComuni.ModuliComuni(30)
-        Call oModuliComuni.ShowHelp(Me, oHelp30.HelpFile, CStr(-2147483647), oHelp30.TPFornitoriSupportoContratti)
+        Call oModuliComuni.ShowHelp(Me, oHelp30.HelpFile, CStr(HelpNavigator.Topic), oHelp30.TPFornitoriSupportoContratti)
     End Sub
 #End Region
 

@@ -190,7 +190,7 @@ Public Class FormProprietàDriverClass
         Dim H As New Help35
         Dim Mc As New LanleRix.ModuliComuni.ModuliComuni(30)
 
-        Mc.ShowHelp(Me, H.HelpFile, -2147483647, H.TPStrumentiClassiDriver)
+        Mc.ShowHelp(Me, H.HelpFile, HelpNavigator.Topic, H.TPStrumentiClassiDriver)
     End Sub
 
     Private Sub ButtonSfoglia_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonSfoglia.Click

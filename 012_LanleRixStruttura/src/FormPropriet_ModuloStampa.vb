@@ -240,7 +240,7 @@ Public Class FormProprietàModuloStampa
 
         Helpfile = New Help35
         Dim ModuliComuni As New ModuliComuni.ModuliComuni(30)
-        ModuliComuni.ShowHelp(Me, Helpfile.HelpFile, -2147483647, Helpfile.TPStrumentiModuliDiStampa)
+        ModuliComuni.ShowHelp(Me, Helpfile.HelpFile, HelpNavigator.Topic, Helpfile.TPStrumentiModuliDiStampa)
     End Sub
 
 End Class

@@ -142,7 +142,7 @@ Public Class FormProprietàOggettoHardware350
         Dim SPHelp35 As New LanleRix.StoredProcedures.Help35
         Dim SST As New LanleRix.ModuliComuni.ModuliComuni(30)
         ' Uses its own ModuliComuni with a fixed timeout of 30 instead of ModuliComuni_internal.
-        SST.ShowHelp(Me, SPHelp35.HelpFile, -2147483647, SPHelp35.TPAssetSchedePostazioneProprietà)
+        SST.ShowHelp(Me, SPHelp35.HelpFile, HelpNavigator.Topic, SPHelp35.TPAssetSchedePostazioneProprietà)
     End Sub
 
     Private Sub ButtonSalva_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonSalva.Click

@@ -1215,7 +1215,7 @@ Public Class FormProprietàOrganizzazione300
         Dim Help As New LanleRix.StoredProcedures.Help35
 
         Dim ModuliComuni As New LanleRix.ModuliComuni.ModuliComuni(30)
-        ModuliComuni.ShowHelp(Me, Help.HelpFile, CStr(-2147483647), Help.TPAssetSchedeOrganizzazione)
+        ModuliComuni.ShowHelp(Me, Help.HelpFile, CStr(HelpNavigator.Topic), Help.TPAssetSchedeOrganizzazione)
 
     End Sub
 

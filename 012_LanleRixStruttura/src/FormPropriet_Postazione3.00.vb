@@ -335,7 +335,7 @@ Public Class FormProprietàPostazione300
         HelpIncapsulato = New Help35
         Dim ModuliComuni As LanleRix.ModuliComuni.ModuliComuni
         ModuliComuni = New LanleRix.ModuliComuni.ModuliComuni(30)
-        ModuliComuni.ShowHelp(Me, HelpIncapsulato.HelpFile, -2147483647, HelpIncapsulato.TPAssetSchedePostazioneProprietà)
+        ModuliComuni.ShowHelp(Me, HelpIncapsulato.HelpFile, HelpNavigator.Topic, HelpIncapsulato.TPAssetSchedePostazioneProprietà)
     End Sub
 
     ''' <summary>

@@ -164,7 +164,7 @@ Public Class FormProprietàPostazione350
 
     Private Sub ButtonHelp_Click(sender As Object, e As EventArgs) Handles ButtonHelp.Click
         Dim frmHelp35 As New StoredProcedures.Help35
-        ModuliComuni_internal.ShowHelp(Me, frmHelp35.HelpFile, -2147483647, frmHelp35.TPAssetSchedePostazioneProprietà)
+        ModuliComuni_internal.ShowHelp(Me, frmHelp35.HelpFile, HelpNavigator.Topic, frmHelp35.TPAssetSchedePostazioneProprietà)
     End Sub
 
     Private Sub ButtonSalva_Click(sender As Object, e As EventArgs) Handles ButtonSalva.Click

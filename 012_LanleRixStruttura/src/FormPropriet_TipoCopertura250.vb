@@ -563,7 +563,7 @@ Public Class FormProprietàTipoCopertura250
         Dim oHelp As New StoredProcedures.Help35
         Dim ModuliComuni As New ModuliComuni.ModuliComuni(30)
 
-        ModuliComuni.ShowHelp(Me, oHelp.HelpFile, -2147483647, oHelp.TPFornitoriSupportoContrattiTipiCopertura)
+        ModuliComuni.ShowHelp(Me, oHelp.HelpFile, HelpNavigator.Topic, oHelp.TPFornitoriSupportoContrattiTipiCopertura)
 
     End Sub
 

@@ -216,7 +216,7 @@ Public Class FormProprietàTipoHardware
         LanleRixComune = New ModuliComuni.ModuliComuni(30)
 
         Tabella = LanleRixHelp.TPAssetSchedeModelliHardware
-        LanleRixComune.ShowHelp(Me, LanleRixHelp.HelpFile, -2147483647, Tabella)
+        LanleRixComune.ShowHelp(Me, LanleRixHelp.HelpFile, HelpNavigator.Topic, Tabella)
 
     End Sub
 

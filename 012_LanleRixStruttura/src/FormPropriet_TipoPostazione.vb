@@ -260,7 +260,7 @@ Public Class FormProprietàTipoPostazione
     Private Sub ButtonHelp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonHelp.Click
         Dim Help35 As New LanleRix.StoredProcedures.Help35
         Dim ModuliComuni As New LanleRix.ModuliComuni.ModuliComuni(30)
-        ModuliComuni.ShowHelp(Me, Help35.HelpFile, -2147483647, Help35.TPAssetSchedePostazione)
+        ModuliComuni.ShowHelp(Me, Help35.HelpFile, HelpNavigator.Topic, Help35.TPAssetSchedePostazione)
     End Sub
 
     '**************************************************************************************************************

@@ -354,7 +354,7 @@ Public Class FormOperatoriProprietàOperatore350
         Dim SP As New LanleRix.StoredProcedures.Help35()
         Dim MCom As New LanleRix.ModuliComuni.ModuliComuni(30)
         MCom.ShowHelp(Me, SP.HelpFile, _
-                      CStr(-2147483647), _
+                      CStr(HelpNavigator.Topic), _
                       SP.TPHelpDeskRuoliGruppiSupportoEOperatori)
 
     End Sub
