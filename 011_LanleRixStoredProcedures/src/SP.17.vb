@@ -26,7 +26,7 @@ Partial Public Class SP
             ' on this instance therefore decide the version for every later call, even one that
             ' passes other names.
             Me.VersioneCompletaDataBase_internal = VersioneCompletaDatabase(Server, DataBase)
-            Me.VersioneRidottaDataBase_internal = New Version(CType(VersioneCompletaDataBase_internal.Major, Integer), CType(VersioneCompletaDataBase_internal.Minor, Integer), CType(VersioneCompletaDataBase_internal.Build, Integer))
+            Me.VersioneRidottaDataBase_internal = New Version(VersioneCompletaDataBase_internal.Major, VersioneCompletaDataBase_internal.Minor, VersioneCompletaDataBase_internal.Build)
         End If
 
         ' Every version reaches Case Else, so all databases go through SP35. A routine for another
@@ -66,7 +66,7 @@ Partial Public Class SP
             ' Runs only while the reduced version is still Nothing. The arguments of later calls
             ' never change the cached version.
             Me.VersioneCompletaDataBase_internal = VersioneCompletaDatabase(Server, DataBase)
-            Me.VersioneRidottaDataBase_internal = New Version(CType(VersioneCompletaDataBase_internal.Major, Integer), CType(VersioneCompletaDataBase_internal.Minor, Integer), CType(VersioneCompletaDataBase_internal.Build, Integer))
+            Me.VersioneRidottaDataBase_internal = New Version(VersioneCompletaDataBase_internal.Major, VersioneCompletaDataBase_internal.Minor, VersioneCompletaDataBase_internal.Build)
         End If
 
         ' All versions fall to Case Else. The reduced form, without Revision, is what any future
@@ -124,7 +124,7 @@ Partial Public Class SP
             Me.VersioneCompletaDataBase_internal = VersioneCompletaDatabase(NomeServer, NomeDataBase)
             ' Keeps Major, Minor and Build only. Two databases differing only in Revision are
             ' treated alike.
-            Me.VersioneRidottaDataBase_internal = New Version(CType(VersioneCompletaDataBase_internal.Major, Integer), CType(VersioneCompletaDataBase_internal.Minor, Integer), CType(VersioneCompletaDataBase_internal.Build, Integer))
+            Me.VersioneRidottaDataBase_internal = New Version(VersioneCompletaDataBase_internal.Major, VersioneCompletaDataBase_internal.Minor, VersioneCompletaDataBase_internal.Build)
         End If
 
         ' Any reduced version lands in Case Else.
@@ -178,7 +178,7 @@ Partial Public Class SP
             ' Reuses the cached version when present. Otherwise this call's server and database
             ' fix it for the instance.
             Me.VersioneCompletaDataBase_internal = VersioneCompletaDatabase(NomeServer, NomeDataBase)
-            Me.VersioneRidottaDataBase_internal = New Version(CType(VersioneCompletaDataBase_internal.Major, Integer), CType(VersioneCompletaDataBase_internal.Minor, Integer), CType(VersioneCompletaDataBase_internal.Build, Integer))
+            Me.VersioneRidottaDataBase_internal = New Version(VersioneCompletaDataBase_internal.Major, VersioneCompletaDataBase_internal.Minor, VersioneCompletaDataBase_internal.Build)
         End If
 
         ' Case Else covers every version.
@@ -233,7 +233,7 @@ Partial Public Class SP
         If VersioneRidottaDataBase_internal Is Nothing Then
             ' The first call on the instance pays for the version lookup; later ones skip it.
             Me.VersioneCompletaDataBase_internal = VersioneCompletaDatabase(NomeServer, NomeDataBase)
-            Me.VersioneRidottaDataBase_internal = New Version(CType(VersioneCompletaDataBase_internal.Major, Integer), CType(VersioneCompletaDataBase_internal.Minor, Integer), CType(VersioneCompletaDataBase_internal.Build, Integer))
+            Me.VersioneRidottaDataBase_internal = New Version(VersioneCompletaDataBase_internal.Major, VersioneCompletaDataBase_internal.Minor, VersioneCompletaDataBase_internal.Build)
         End If
 
         ' Case Else is reached for any version.
@@ -280,7 +280,7 @@ Partial Public Class SP
         If VersioneRidottaDataBase_internal Is Nothing Then
             ' Version lookup only if none is cached yet.
             Me.VersioneCompletaDataBase_internal = VersioneCompletaDatabase(NomeServer, NomeDataBase)
-            Me.VersioneRidottaDataBase_internal = New Version(CType(VersioneCompletaDataBase_internal.Major, Integer), CType(VersioneCompletaDataBase_internal.Minor, Integer), CType(VersioneCompletaDataBase_internal.Build, Integer))
+            Me.VersioneRidottaDataBase_internal = New Version(VersioneCompletaDataBase_internal.Major, VersioneCompletaDataBase_internal.Minor, VersioneCompletaDataBase_internal.Build)
         End If
 
         ' Every version takes Case Else.
@@ -330,7 +330,7 @@ Partial Public Class SP
         If VersioneRidottaDataBase_internal Is Nothing Then
             ' Filled once; later calls keep the first result.
             Me.VersioneCompletaDataBase_internal = VersioneCompletaDatabase(NomeServer, NomeDataBase)
-            Me.VersioneRidottaDataBase_internal = New Version(CType(VersioneCompletaDataBase_internal.Major, Integer), CType(VersioneCompletaDataBase_internal.Minor, Integer), CType(VersioneCompletaDataBase_internal.Build, Integer))
+            Me.VersioneRidottaDataBase_internal = New Version(VersioneCompletaDataBase_internal.Major, VersioneCompletaDataBase_internal.Minor, VersioneCompletaDataBase_internal.Build)
         End If
 
         ' All versions reach Case Else.
@@ -381,7 +381,7 @@ Partial Public Class SP
         If VersioneRidottaDataBase_internal Is Nothing Then
             ' Skipped when a version is already cached.
             Me.VersioneCompletaDataBase_internal = VersioneCompletaDatabase(NomeServer, NomeDataBase)
-            Me.VersioneRidottaDataBase_internal = New Version(CType(VersioneCompletaDataBase_internal.Major, Integer), CType(VersioneCompletaDataBase_internal.Minor, Integer), CType(VersioneCompletaDataBase_internal.Build, Integer))
+            Me.VersioneRidottaDataBase_internal = New Version(VersioneCompletaDataBase_internal.Major, VersioneCompletaDataBase_internal.Minor, VersioneCompletaDataBase_internal.Build)
         End If
 
         ' Case Else handles every version.
@@ -434,7 +434,7 @@ Partial Public Class SP
         If VersioneRidottaDataBase_internal Is Nothing Then
             ' Cached after the first successful lookup.
             Me.VersioneCompletaDataBase_internal = VersioneCompletaDatabase(NomeServer, NomeDataBase)
-            Me.VersioneRidottaDataBase_internal = New Version(CType(VersioneCompletaDataBase_internal.Major, Integer), CType(VersioneCompletaDataBase_internal.Minor, Integer), CType(VersioneCompletaDataBase_internal.Build, Integer))
+            Me.VersioneRidottaDataBase_internal = New Version(VersioneCompletaDataBase_internal.Major, VersioneCompletaDataBase_internal.Minor, VersioneCompletaDataBase_internal.Build)
         End If
 
         ' Any version falls to Case Else.
@@ -484,7 +484,7 @@ Partial Public Class SP
         If VersioneRidottaDataBase_internal Is Nothing Then
             ' Version read only if no earlier call set it.
             Me.VersioneCompletaDataBase_internal = VersioneCompletaDatabase(NomeServer, NomeDataBase)
-            Me.VersioneRidottaDataBase_internal = New Version(CType(VersioneCompletaDataBase_internal.Major, Integer), CType(VersioneCompletaDataBase_internal.Minor, Integer), CType(VersioneCompletaDataBase_internal.Build, Integer))
+            Me.VersioneRidottaDataBase_internal = New Version(VersioneCompletaDataBase_internal.Major, VersioneCompletaDataBase_internal.Minor, VersioneCompletaDataBase_internal.Build)
         End If
 
         ' Every version goes to Case Else.
@@ -538,7 +538,7 @@ Partial Public Class SP
         If VersioneRidottaDataBase_internal Is Nothing Then
             ' The first call's server and database fix the version.
             Me.VersioneCompletaDataBase_internal = VersioneCompletaDatabase(NomeServer, NomeDataBase)
-            Me.VersioneRidottaDataBase_internal = New Version(CType(VersioneCompletaDataBase_internal.Major, Integer), CType(VersioneCompletaDataBase_internal.Minor, Integer), CType(VersioneCompletaDataBase_internal.Build, Integer))
+            Me.VersioneRidottaDataBase_internal = New Version(VersioneCompletaDataBase_internal.Major, VersioneCompletaDataBase_internal.Minor, VersioneCompletaDataBase_internal.Build)
         End If
 
         ' Case Else for all versions.
@@ -584,7 +584,7 @@ Partial Public Class SP
         If VersioneRidottaDataBase_internal Is Nothing Then
             ' Lookup skipped when cached.
             Me.VersioneCompletaDataBase_internal = VersioneCompletaDatabase(NomeServer, NomeDataBase)
-            Me.VersioneRidottaDataBase_internal = New Version(CType(VersioneCompletaDataBase_internal.Major, Integer), CType(VersioneCompletaDataBase_internal.Minor, Integer), CType(VersioneCompletaDataBase_internal.Build, Integer))
+            Me.VersioneRidottaDataBase_internal = New Version(VersioneCompletaDataBase_internal.Major, VersioneCompletaDataBase_internal.Minor, VersioneCompletaDataBase_internal.Build)
         End If
 
         ' Case Else catches every version.
@@ -633,7 +633,7 @@ Partial Public Class SP
         If VersioneRidottaDataBase_internal Is Nothing Then
             ' Cached version reused when present.
             Me.VersioneCompletaDataBase_internal = VersioneCompletaDatabase(NomeServer, NomeDataBase)
-            Me.VersioneRidottaDataBase_internal = New Version(CType(VersioneCompletaDataBase_internal.Major, Integer), CType(VersioneCompletaDataBase_internal.Minor, Integer), CType(VersioneCompletaDataBase_internal.Build, Integer))
+            Me.VersioneRidottaDataBase_internal = New Version(VersioneCompletaDataBase_internal.Major, VersioneCompletaDataBase_internal.Minor, VersioneCompletaDataBase_internal.Build)
         End If
 
         ' All versions go to Case Else.
@@ -683,7 +683,7 @@ Partial Public Class SP
         If VersioneRidottaDataBase_internal Is Nothing Then
             ' Filled only on the first call.
             Me.VersioneCompletaDataBase_internal = VersioneCompletaDatabase(NomeServer, NomeDataBase)
-            Me.VersioneRidottaDataBase_internal = New Version(CType(VersioneCompletaDataBase_internal.Major, Integer), CType(VersioneCompletaDataBase_internal.Minor, Integer), CType(VersioneCompletaDataBase_internal.Build, Integer))
+            Me.VersioneRidottaDataBase_internal = New Version(VersioneCompletaDataBase_internal.Major, VersioneCompletaDataBase_internal.Minor, VersioneCompletaDataBase_internal.Build)
         End If
 
         ' Case Else covers every version.
@@ -727,7 +727,7 @@ Partial Public Class SP
         If VersioneRidottaDataBase_internal Is Nothing Then
             ' The version is looked up from Server and DataBase only when none is cached.
             Me.VersioneCompletaDataBase_internal = VersioneCompletaDatabase(Server, DataBase)
-            Me.VersioneRidottaDataBase_internal = New Version(CType(VersioneCompletaDataBase_internal.Major, Integer), CType(VersioneCompletaDataBase_internal.Minor, Integer), CType(VersioneCompletaDataBase_internal.Build, Integer))
+            Me.VersioneRidottaDataBase_internal = New Version(VersioneCompletaDataBase_internal.Major, VersioneCompletaDataBase_internal.Minor, VersioneCompletaDataBase_internal.Build)
         End If
 
         ' Every version takes Case Else.
@@ -769,7 +769,7 @@ Partial Public Class SP
         If VersioneRidottaDataBase_internal Is Nothing Then
             ' Reuses the cached version when set.
             Me.VersioneCompletaDataBase_internal = VersioneCompletaDatabase(Server, DataBase)
-            Me.VersioneRidottaDataBase_internal = New Version(CType(VersioneCompletaDataBase_internal.Major, Integer), CType(VersioneCompletaDataBase_internal.Minor, Integer), CType(VersioneCompletaDataBase_internal.Build, Integer))
+            Me.VersioneRidottaDataBase_internal = New Version(VersioneCompletaDataBase_internal.Major, VersioneCompletaDataBase_internal.Minor, VersioneCompletaDataBase_internal.Build)
         End If
 
         ' Case Else for all versions.
@@ -811,7 +811,7 @@ Partial Public Class SP
         If VersioneRidottaDataBase_internal Is Nothing Then
             ' Lookup happens only on the first call.
             Me.VersioneCompletaDataBase_internal = VersioneCompletaDatabase(Server, DataBase)
-            Me.VersioneRidottaDataBase_internal = New Version(CType(VersioneCompletaDataBase_internal.Major, Integer), CType(VersioneCompletaDataBase_internal.Minor, Integer), CType(VersioneCompletaDataBase_internal.Build, Integer))
+            Me.VersioneRidottaDataBase_internal = New Version(VersioneCompletaDataBase_internal.Major, VersioneCompletaDataBase_internal.Minor, VersioneCompletaDataBase_internal.Build)
         End If
 
         ' Any version reaches Case Else.
@@ -850,7 +850,7 @@ Partial Public Class SP
         If VersioneRidottaDataBase_internal Is Nothing Then
             ' Cached after the first call.
             Me.VersioneCompletaDataBase_internal = VersioneCompletaDatabase(Server, DataBase)
-            Me.VersioneRidottaDataBase_internal = New Version(CType(VersioneCompletaDataBase_internal.Major, Integer), CType(VersioneCompletaDataBase_internal.Minor, Integer), CType(VersioneCompletaDataBase_internal.Build, Integer))
+            Me.VersioneRidottaDataBase_internal = New Version(VersioneCompletaDataBase_internal.Major, VersioneCompletaDataBase_internal.Minor, VersioneCompletaDataBase_internal.Build)
         End If
 
         ' All versions take Case Else.
@@ -892,7 +892,7 @@ Partial Public Class SP
         If VersioneRidottaDataBase_internal Is Nothing Then
             ' Version lookup skipped once cached.
             Me.VersioneCompletaDataBase_internal = VersioneCompletaDatabase(Server, DataBase)
-            Me.VersioneRidottaDataBase_internal = New Version(CType(VersioneCompletaDataBase_internal.Major, Integer), CType(VersioneCompletaDataBase_internal.Minor, Integer), CType(VersioneCompletaDataBase_internal.Build, Integer))
+            Me.VersioneRidottaDataBase_internal = New Version(VersioneCompletaDataBase_internal.Major, VersioneCompletaDataBase_internal.Minor, VersioneCompletaDataBase_internal.Build)
         End If
 
         ' Case Else covers every version.
@@ -933,7 +933,7 @@ Partial Public Class SP
         If VersioneRidottaDataBase_internal Is Nothing Then
             ' Filled only while still Nothing.
             Me.VersioneCompletaDataBase_internal = VersioneCompletaDatabase(Server, DataBase)
-            Me.VersioneRidottaDataBase_internal = New Version(CType(VersioneCompletaDataBase_internal.Major, Integer), CType(VersioneCompletaDataBase_internal.Minor, Integer), CType(VersioneCompletaDataBase_internal.Build, Integer))
+            Me.VersioneRidottaDataBase_internal = New Version(VersioneCompletaDataBase_internal.Major, VersioneCompletaDataBase_internal.Minor, VersioneCompletaDataBase_internal.Build)
         End If
 
         ' Every version goes to Case Else.
@@ -976,7 +976,7 @@ Partial Public Class SP
         If VersioneRidottaDataBase_internal Is Nothing Then
             ' First call fixes the cached version.
             Me.VersioneCompletaDataBase_internal = VersioneCompletaDatabase(Server, DataBase)
-            Me.VersioneRidottaDataBase_internal = New Version(CType(VersioneCompletaDataBase_internal.Major, Integer), CType(VersioneCompletaDataBase_internal.Minor, Integer), CType(VersioneCompletaDataBase_internal.Build, Integer))
+            Me.VersioneRidottaDataBase_internal = New Version(VersioneCompletaDataBase_internal.Major, VersioneCompletaDataBase_internal.Minor, VersioneCompletaDataBase_internal.Build)
         End If
 
         ' Case Else for all versions.
@@ -1016,7 +1016,7 @@ Partial Public Class SP
         If VersioneRidottaDataBase_internal Is Nothing Then
             ' Skipped when a version is cached.
             Me.VersioneCompletaDataBase_internal = VersioneCompletaDatabase(Server, DataBase)
-            Me.VersioneRidottaDataBase_internal = New Version(CType(VersioneCompletaDataBase_internal.Major, Integer), CType(VersioneCompletaDataBase_internal.Minor, Integer), CType(VersioneCompletaDataBase_internal.Build, Integer))
+            Me.VersioneRidottaDataBase_internal = New Version(VersioneCompletaDataBase_internal.Major, VersioneCompletaDataBase_internal.Minor, VersioneCompletaDataBase_internal.Build)
         End If
 
         ' Every version reaches Case Else.
@@ -1057,7 +1057,7 @@ Partial Public Class SP
         If VersioneRidottaDataBase_internal Is Nothing Then
             ' Lookup only on the first call.
             Me.VersioneCompletaDataBase_internal = VersioneCompletaDatabase(Server, DataBase)
-            Me.VersioneRidottaDataBase_internal = New Version(CType(VersioneCompletaDataBase_internal.Major, Integer), CType(VersioneCompletaDataBase_internal.Minor, Integer), CType(VersioneCompletaDataBase_internal.Build, Integer))
+            Me.VersioneRidottaDataBase_internal = New Version(VersioneCompletaDataBase_internal.Major, VersioneCompletaDataBase_internal.Minor, VersioneCompletaDataBase_internal.Build)
         End If
 
         ' All versions fall to Case Else.
@@ -1096,7 +1096,7 @@ Partial Public Class SP
         If VersioneRidottaDataBase_internal Is Nothing Then
             ' Cached version reused.
             Me.VersioneCompletaDataBase_internal = VersioneCompletaDatabase(Server, DataBase)
-            Me.VersioneRidottaDataBase_internal = New Version(CType(VersioneCompletaDataBase_internal.Major, Integer), CType(VersioneCompletaDataBase_internal.Minor, Integer), CType(VersioneCompletaDataBase_internal.Build, Integer))
+            Me.VersioneRidottaDataBase_internal = New Version(VersioneCompletaDataBase_internal.Major, VersioneCompletaDataBase_internal.Minor, VersioneCompletaDataBase_internal.Build)
         End If
 
         ' Case Else covers every version.
@@ -1136,7 +1136,7 @@ Partial Public Class SP
         If VersioneRidottaDataBase_internal Is Nothing Then
             ' Lookup skipped once the reduced version is set.
             Me.VersioneCompletaDataBase_internal = VersioneCompletaDatabase(Server, DataBase)
-            Me.VersioneRidottaDataBase_internal = New Version(CType(VersioneCompletaDataBase_internal.Major, Integer), CType(VersioneCompletaDataBase_internal.Minor, Integer), CType(VersioneCompletaDataBase_internal.Build, Integer))
+            Me.VersioneRidottaDataBase_internal = New Version(VersioneCompletaDataBase_internal.Major, VersioneCompletaDataBase_internal.Minor, VersioneCompletaDataBase_internal.Build)
         End If
 
         ' Every version takes Case Else.
