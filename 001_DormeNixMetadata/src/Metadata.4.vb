@@ -207,7 +207,7 @@ Partial Public Class Metadata
         Get
             Dim TempResult As Integer = Nothing
             If ReadMetadataElement(REGISTRY_VALUE_NumberOfFolders, "", TempResult) Then
-                NumberOfFolders_internal = CInt(TempResult)
+                NumberOfFolders_internal = TempResult
             End If
             Return NumberOfFolders_internal
         End Get
@@ -237,7 +237,7 @@ Partial Public Class Metadata
         Get
             Dim TempResult As Integer = Nothing
             If ReadMetadataElement(REGISTRY_VALUE_NumberOfFoldersInSite, "", TempResult) Then
-                NumberOfFoldersInSite_internal = CInt(TempResult)
+                NumberOfFoldersInSite_internal = TempResult
             End If
             Return NumberOfFoldersInSite_internal
         End Get
@@ -257,7 +257,7 @@ Partial Public Class Metadata
         Get
             Dim TempResult As Integer = Nothing
             If ReadMetadataElement(REGISTRY_VALUE_NumberOfIPv4NetworksInSite, "", TempResult) Then
-                NumberOfIPv4NetworksInSite_internal = CInt(TempResult)
+                NumberOfIPv4NetworksInSite_internal = TempResult
             End If
             Return NumberOfIPv4NetworksInSite_internal
         End Get
@@ -277,7 +277,7 @@ Partial Public Class Metadata
         Get
             Dim TempResult As Integer = Nothing
             If ReadMetadataElement(REGISTRY_VALUE_NumberOfIPv6NetworksInSite, "", TempResult) Then
-                NumberOfIPv6NetworksInSite_internal = CInt(TempResult)
+                NumberOfIPv6NetworksInSite_internal = TempResult
             End If
             Return NumberOfIPv6NetworksInSite_internal
         End Get

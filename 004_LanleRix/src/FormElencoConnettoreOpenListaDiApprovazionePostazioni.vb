@@ -617,7 +617,7 @@ Public Class FormElencoConnettoreOpenListaDiApprovazionePostazioni
             GrigliaDatiVB(GrigliaDatiVB.Columns(NOME_COLONNA_DATA_ULTIMO_CONTATTO).Index, Indice).Value = DataOraUltimoContatto
 
             'Valorizzazione colonna STATO APPROVAZIONE
-            If CDate(DataOraApprovazione) <> DATA_DUMMY Then
+            If DataOraApprovazione <> DATA_DUMMY Then
                 ' Any date other than DATA_DUMMY shows the row as approved in bold. DATA_DUMMY,
                 ' which the loader sets for a NULL date, shows it as pending in italics.
                 With GrigliaDatiVB(GrigliaDatiVB.Columns(NOME_COLONNA_STATO_APPROVAZIONE).Index, Indice)

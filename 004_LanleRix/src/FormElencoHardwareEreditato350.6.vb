@@ -46,9 +46,9 @@ Partial Public Class FormElencoHardwareEreditato350
                         ' what header it shows or what name it was saved under. Keep this line
                         ' whenever a Case is copied to add a new column.
                         ColonnaDescrizioneOrganizzazione_internal.Tag = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
-                        ' CStr("").GetType is the String type, the same as GetType(String). It
+                        ' "".GetType is the String type, the same as GetType(String). It
                         ' marks the cells as text for formatting.
-                        ColonnaDescrizioneOrganizzazione_internal.ValueType = CStr("").GetType
+                        ColonnaDescrizioneOrganizzazione_internal.ValueType = "".GetType
                         ' Or-ing the grid font's style with Bold keeps whatever style the grid
                         ' font already has and adds bold, so an italic grid font gives bold
                         ' italic here. This organisation column is the only one in the loop
@@ -95,7 +95,7 @@ Partial Public Class FormElencoHardwareEreditato350
                         ColonnaDescrizioneArea_internal = New ImageControls.DataGridViewImageAndTextColumn
                         'nuova 13 07 2015
                         ColonnaDescrizioneArea_internal.Tag = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
-                        ColonnaDescrizioneArea_internal.ValueType = CStr("").GetType
+                        ColonnaDescrizioneArea_internal.ValueType = "".GetType
                         ' FontStyle.Regular is 0, so Style Or Regular is simply the grid
                         ' font's own style. These columns copy the grid font as it is and do
                         ' not strip bold or italic from it. A bold grid font therefore makes
@@ -121,7 +121,7 @@ Partial Public Class FormElencoHardwareEreditato350
                         ColonnaDescrizioneSito_internal = New ImageControls.DataGridViewImageAndTextColumn
                         'nuova 13 07 2015
                         ColonnaDescrizioneSito_internal.Tag = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
-                        ColonnaDescrizioneSito_internal.ValueType = CStr("").GetType
+                        ColonnaDescrizioneSito_internal.ValueType = "".GetType
                         ColonnaDescrizioneSito_internal.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
                         ColonnaDescrizioneSito_internal.DefaultCellStyle.Format = ""
                         ColonnaDescrizioneSito_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
@@ -142,7 +142,7 @@ Partial Public Class FormElencoHardwareEreditato350
                         ColonnaDescrizioneBuilding_internal = New ImageControls.DataGridViewImageAndTextColumn
                         'nuova 13 07 2015
                         ColonnaDescrizioneBuilding_internal.Tag = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
-                        ColonnaDescrizioneBuilding_internal.ValueType = CStr("").GetType
+                        ColonnaDescrizioneBuilding_internal.ValueType = "".GetType
                         ColonnaDescrizioneBuilding_internal.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
                         ColonnaDescrizioneBuilding_internal.DefaultCellStyle.Format = ""
                         ColonnaDescrizioneBuilding_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
@@ -163,7 +163,7 @@ Partial Public Class FormElencoHardwareEreditato350
                         ColonnaDescrizionePiano_internal = New ImageControls.DataGridViewImageAndTextColumn
                         'nuova 13 07 2015
                         ColonnaDescrizionePiano_internal.Tag = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
-                        ColonnaDescrizionePiano_internal.ValueType = CStr("").GetType
+                        ColonnaDescrizionePiano_internal.ValueType = "".GetType
                         ColonnaDescrizionePiano_internal.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
                         ColonnaDescrizionePiano_internal.DefaultCellStyle.Format = ""
                         ColonnaDescrizionePiano_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
@@ -184,7 +184,7 @@ Partial Public Class FormElencoHardwareEreditato350
                         ColonnaDescrizioneRoom_internal = New ImageControls.DataGridViewImageAndTextColumn
                         'nuova 23 06 2015
                         ColonnaDescrizioneRoom_internal.Tag = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
-                        ColonnaDescrizioneRoom_internal.ValueType = CStr("").GetType
+                        ColonnaDescrizioneRoom_internal.ValueType = "".GetType
                         ColonnaDescrizioneRoom_internal.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
                         ColonnaDescrizioneRoom_internal.DefaultCellStyle.Format = ""
                         ColonnaDescrizioneRoom_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
@@ -207,7 +207,7 @@ Partial Public Class FormElencoHardwareEreditato350
                         ColonnaDescrizionePostazione_internal = New ImageControls.DataGridViewImageAndTextColumn
                         'nuova 13 07 2015
                         ColonnaDescrizionePostazione_internal.Tag = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
-                        ColonnaDescrizionePostazione_internal.ValueType = CStr("").GetType
+                        ColonnaDescrizionePostazione_internal.ValueType = "".GetType
                         ColonnaDescrizionePostazione_internal.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
                         ColonnaDescrizionePostazione_internal.DefaultCellStyle.Format = ""
                         ColonnaDescrizionePostazione_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
@@ -228,7 +228,7 @@ Partial Public Class FormElencoHardwareEreditato350
                         ColonnaDescrizioneHardwareEstesa_internal = New ImageControls.DataGridViewImageAndTextColumn
                         'nuova 13 07 2015
                         ColonnaDescrizioneHardwareEstesa_internal.Tag = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
-                        ColonnaDescrizioneHardwareEstesa_internal.ValueType = CStr("").GetType
+                        ColonnaDescrizioneHardwareEstesa_internal.ValueType = "".GetType
                         ColonnaDescrizioneHardwareEstesa_internal.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
                         ColonnaDescrizioneHardwareEstesa_internal.DefaultCellStyle.Format = ""
                         ColonnaDescrizioneHardwareEstesa_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
@@ -249,7 +249,7 @@ Partial Public Class FormElencoHardwareEreditato350
                         ColonnaDescrizioneTipoHardware_internal = New ImageControls.DataGridViewImageAndTextColumn
                         'nuova 13 07 2015
                         ColonnaDescrizioneTipoHardware_internal.Tag = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
-                        ColonnaDescrizioneTipoHardware_internal.ValueType = CStr("").GetType
+                        ColonnaDescrizioneTipoHardware_internal.ValueType = "".GetType
                         ColonnaDescrizioneTipoHardware_internal.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
                         ColonnaDescrizioneTipoHardware_internal.DefaultCellStyle.Format = ""
                         ColonnaDescrizioneTipoHardware_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
@@ -270,7 +270,7 @@ Partial Public Class FormElencoHardwareEreditato350
                         ColonnaDescrizioneProduttoreHardware_internal = New ImageControls.DataGridViewImageAndTextColumn
                         'nuova 13 07 2015
                         ColonnaDescrizioneProduttoreHardware_internal.Tag = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
-                        ColonnaDescrizioneProduttoreHardware_internal.ValueType = CStr("").GetType
+                        ColonnaDescrizioneProduttoreHardware_internal.ValueType = "".GetType
                         ColonnaDescrizioneProduttoreHardware_internal.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
                         ColonnaDescrizioneProduttoreHardware_internal.DefaultCellStyle.Format = ""
                         ColonnaDescrizioneProduttoreHardware_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
@@ -291,7 +291,7 @@ Partial Public Class FormElencoHardwareEreditato350
                         ColonnaDescrizioneModelloHardware_internal = New ImageControls.DataGridViewImageAndTextColumn
                         'nuova 13 07 2015
                         ColonnaDescrizioneModelloHardware_internal.Tag = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
-                        ColonnaDescrizioneModelloHardware_internal.ValueType = CStr("").GetType
+                        ColonnaDescrizioneModelloHardware_internal.ValueType = "".GetType
                         ColonnaDescrizioneModelloHardware_internal.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
                         ColonnaDescrizioneModelloHardware_internal.DefaultCellStyle.Format = ""
                         ColonnaDescrizioneModelloHardware_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
@@ -312,7 +312,7 @@ Partial Public Class FormElencoHardwareEreditato350
                         ColonnaDescrizioneCentroCosto_internal = New ImageControls.DataGridViewImageAndTextColumn
                         'nuova 13 07 2015
                         ColonnaDescrizioneCentroCosto_internal.Tag = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
-                        ColonnaDescrizioneCentroCosto_internal.ValueType = CStr("").GetType
+                        ColonnaDescrizioneCentroCosto_internal.ValueType = "".GetType
                         ColonnaDescrizioneCentroCosto_internal.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
                         ColonnaDescrizioneCentroCosto_internal.DefaultCellStyle.Format = ""
                         ColonnaDescrizioneCentroCosto_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
@@ -333,7 +333,7 @@ Partial Public Class FormElencoHardwareEreditato350
                         ColonnaDescrizioneCentroSubCosto_internal = New ImageControls.DataGridViewImageAndTextColumn
                         'nuova 13 07 2015
                         ColonnaDescrizioneCentroSubCosto_internal.Tag = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
-                        ColonnaDescrizioneCentroSubCosto_internal.ValueType = CStr("").GetType
+                        ColonnaDescrizioneCentroSubCosto_internal.ValueType = "".GetType
                         ColonnaDescrizioneCentroSubCosto_internal.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
                         ColonnaDescrizioneCentroSubCosto_internal.DefaultCellStyle.Format = ""
                         ColonnaDescrizioneCentroSubCosto_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
@@ -354,7 +354,7 @@ Partial Public Class FormElencoHardwareEreditato350
                         ColonnaDescrizioneCentroSubSubCosto_internal = New ImageControls.DataGridViewImageAndTextColumn
                         'nuova 13 07 2015
                         ColonnaDescrizioneCentroSubSubCosto_internal.Tag = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
-                        ColonnaDescrizioneCentroSubSubCosto_internal.ValueType = CStr("").GetType
+                        ColonnaDescrizioneCentroSubSubCosto_internal.ValueType = "".GetType
                         ColonnaDescrizioneCentroSubSubCosto_internal.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
                         ColonnaDescrizioneCentroSubSubCosto_internal.DefaultCellStyle.Format = ""
                         ColonnaDescrizioneCentroSubSubCosto_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
@@ -375,7 +375,7 @@ Partial Public Class FormElencoHardwareEreditato350
                         ColonnaDescrizioneContratto_internal = New ImageControls.DataGridViewImageAndTextColumn
                         'nuova 13 07 2015
                         ColonnaDescrizioneContratto_internal.Tag = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
-                        ColonnaDescrizioneContratto_internal.ValueType = CStr("").GetType
+                        ColonnaDescrizioneContratto_internal.ValueType = "".GetType
                         ColonnaDescrizioneContratto_internal.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
                         ColonnaDescrizioneContratto_internal.DefaultCellStyle.Format = ""
                         ColonnaDescrizioneContratto_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
@@ -412,7 +412,7 @@ Partial Public Class FormElencoHardwareEreditato350
                         ColonnaDescrizionePriorità_internal = New ImageControls.DataGridViewImageAndTextColumn
                         'nuova 13 07 2015
                         ColonnaDescrizionePriorità_internal.Tag = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
-                        ColonnaDescrizionePriorità_internal.ValueType = CStr("").GetType
+                        ColonnaDescrizionePriorità_internal.ValueType = "".GetType
                         ColonnaDescrizionePriorità_internal.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
                         ColonnaDescrizionePriorità_internal.DefaultCellStyle.Format = ""
                         ColonnaDescrizionePriorità_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
@@ -439,7 +439,7 @@ Partial Public Class FormElencoHardwareEreditato350
                         ColonnaDescrizioneCopertura_internal = New ImageControls.DataGridViewImageAndTextColumn
                         'nuova 13 07 2015
                         ColonnaDescrizioneCopertura_internal.Tag = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
-                        ColonnaDescrizioneCopertura_internal.ValueType = CStr("").GetType
+                        ColonnaDescrizioneCopertura_internal.ValueType = "".GetType
                         ColonnaDescrizioneCopertura_internal.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
                         ColonnaDescrizioneCopertura_internal.DefaultCellStyle.Format = ""
                         ColonnaDescrizioneCopertura_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
@@ -467,7 +467,7 @@ Partial Public Class FormElencoHardwareEreditato350
                         ColonnaDescrizioneFornitoreAcquisto_internal = New ImageControls.DataGridViewImageAndTextColumn
                         'nuova 13 07 2015
                         ColonnaDescrizioneFornitoreAcquisto_internal.Tag = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
-                        ColonnaDescrizioneFornitoreAcquisto_internal.ValueType = CStr("").GetType
+                        ColonnaDescrizioneFornitoreAcquisto_internal.ValueType = "".GetType
                         ColonnaDescrizioneFornitoreAcquisto_internal.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
                         ColonnaDescrizioneFornitoreAcquisto_internal.DefaultCellStyle.Format = ""
                         ColonnaDescrizioneFornitoreAcquisto_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
@@ -488,7 +488,7 @@ Partial Public Class FormElencoHardwareEreditato350
                         ColonnaDescrizioneGruppoSupporto_internal = New ImageControls.DataGridViewImageAndTextColumn
                         'nuova 13 07 2015
                         ColonnaDescrizioneGruppoSupporto_internal.Tag = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
-                        ColonnaDescrizioneGruppoSupporto_internal.ValueType = CStr("").GetType
+                        ColonnaDescrizioneGruppoSupporto_internal.ValueType = "".GetType
                         ColonnaDescrizioneGruppoSupporto_internal.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
                         ColonnaDescrizioneGruppoSupporto_internal.DefaultCellStyle.Format = ""
                         ColonnaDescrizioneGruppoSupporto_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
@@ -514,7 +514,7 @@ Partial Public Class FormElencoHardwareEreditato350
                     Case IndiceColonnaTabellaHardware.NUMERO_BOLLA
                         ColonnaNumeroBolla_internal = New DataGridViewTextBoxColumn
                         ColonnaNumeroBolla_internal.Tag = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
-                        ColonnaNumeroBolla_internal.ValueType = CStr("").GetType
+                        ColonnaNumeroBolla_internal.ValueType = "".GetType
                         ColonnaNumeroBolla_internal.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
                         ColonnaNumeroBolla_internal.DefaultCellStyle.Format = ""
                         ColonnaNumeroBolla_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
@@ -625,7 +625,7 @@ Partial Public Class FormElencoHardwareEreditato350
                     Case IndiceColonnaTabellaHardware.DESCRIZIONE_HARDWARE
                         ColonnaDescrizioneHardware_internal = New DataGridViewTextBoxColumn
                         ColonnaDescrizioneHardware_internal.Tag = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
-                        ColonnaDescrizioneHardware_internal.ValueType = CStr("").GetType
+                        ColonnaDescrizioneHardware_internal.ValueType = "".GetType
                         ColonnaDescrizioneHardware_internal.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
                         ColonnaDescrizioneHardware_internal.DefaultCellStyle.Format = ""
                         ColonnaDescrizioneHardware_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
@@ -713,7 +713,7 @@ Partial Public Class FormElencoHardwareEreditato350
                     Case IndiceColonnaTabellaHardware.NOME_NETBIOS
                         ColonnaNomeNetBIOS_internal = New DataGridViewTextBoxColumn
                         ColonnaNomeNetBIOS_internal.Tag = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
-                        ColonnaNomeNetBIOS_internal.ValueType = CStr("").GetType
+                        ColonnaNomeNetBIOS_internal.ValueType = "".GetType
                         ColonnaNomeNetBIOS_internal.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
                         ColonnaNomeNetBIOS_internal.DefaultCellStyle.Format = ""
                         ColonnaNomeNetBIOS_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
@@ -753,7 +753,7 @@ Partial Public Class FormElencoHardwareEreditato350
                     Case IndiceColonnaTabellaHardware.LOGIN_UTENTE
                         ColonnaLoginUtente_internal = New DataGridViewTextBoxColumn
                         ColonnaLoginUtente_internal.Tag = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
-                        ColonnaLoginUtente_internal.ValueType = CStr("").GetType
+                        ColonnaLoginUtente_internal.ValueType = "".GetType
                         ColonnaLoginUtente_internal.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
                         ColonnaLoginUtente_internal.DefaultCellStyle.Format = ""
                         ColonnaLoginUtente_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
@@ -773,7 +773,7 @@ Partial Public Class FormElencoHardwareEreditato350
                     Case IndiceColonnaTabellaHardware.NOME_UTENTE
                         ColonnaNomeUtente_internal = New DataGridViewTextBoxColumn
                         ColonnaNomeUtente_internal.Tag = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
-                        ColonnaNomeUtente_internal.ValueType = CStr("").GetType
+                        ColonnaNomeUtente_internal.ValueType = "".GetType
                         ColonnaNomeUtente_internal.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
                         ColonnaNomeUtente_internal.DefaultCellStyle.Format = ""
                         ColonnaNomeUtente_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
@@ -793,7 +793,7 @@ Partial Public Class FormElencoHardwareEreditato350
                     Case IndiceColonnaTabellaHardware.DOMINIO_WORKGROUP
                         ColonnaDominioWorkgroup_internal = New DataGridViewTextBoxColumn
                         ColonnaDominioWorkgroup_internal.Tag = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
-                        ColonnaDominioWorkgroup_internal.ValueType = CStr("").GetType
+                        ColonnaDominioWorkgroup_internal.ValueType = "".GetType
                         ColonnaDominioWorkgroup_internal.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
                         ColonnaDominioWorkgroup_internal.DefaultCellStyle.Format = ""
                         ColonnaDominioWorkgroup_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
@@ -813,7 +813,7 @@ Partial Public Class FormElencoHardwareEreditato350
                     Case IndiceColonnaTabellaHardware.NOME_SISTEMA_OPERATIVO
                         ColonnaNomeSistemaOperativo_internal = New DataGridViewTextBoxColumn
                         ColonnaNomeSistemaOperativo_internal.Tag = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
-                        ColonnaNomeSistemaOperativo_internal.ValueType = CStr("").GetType
+                        ColonnaNomeSistemaOperativo_internal.ValueType = "".GetType
                         ColonnaNomeSistemaOperativo_internal.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
                         ColonnaNomeSistemaOperativo_internal.DefaultCellStyle.Format = ""
                         ColonnaNomeSistemaOperativo_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
@@ -833,7 +833,7 @@ Partial Public Class FormElencoHardwareEreditato350
                     Case IndiceColonnaTabellaHardware.VERSIONE_SISTEMA_OPERATIVO
                         ColonnaVersioneSistemaOperativo_internal = New DataGridViewTextBoxColumn
                         ColonnaVersioneSistemaOperativo_internal.Tag = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
-                        ColonnaVersioneSistemaOperativo_internal.ValueType = CStr("").GetType
+                        ColonnaVersioneSistemaOperativo_internal.ValueType = "".GetType
                         ColonnaVersioneSistemaOperativo_internal.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
                         ColonnaVersioneSistemaOperativo_internal.DefaultCellStyle.Format = ""
                         ColonnaVersioneSistemaOperativo_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
@@ -853,7 +853,7 @@ Partial Public Class FormElencoHardwareEreditato350
                     Case IndiceColonnaTabellaHardware.SERVICE_PACK_SISTEMA_OPERATIVO
                         ColonnaServicePackSistemaOperativo_internal = New DataGridViewTextBoxColumn
                         ColonnaServicePackSistemaOperativo_internal.Tag = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
-                        ColonnaServicePackSistemaOperativo_internal.ValueType = CStr("").GetType
+                        ColonnaServicePackSistemaOperativo_internal.ValueType = "".GetType
                         ColonnaServicePackSistemaOperativo_internal.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
                         ColonnaServicePackSistemaOperativo_internal.DefaultCellStyle.Format = ""
                         ColonnaServicePackSistemaOperativo_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
@@ -873,7 +873,7 @@ Partial Public Class FormElencoHardwareEreditato350
                     Case IndiceColonnaTabellaHardware.LINGUA_SISTEMA_OPERATIVO
                         ColonnaLinguaSistemaOperativo_internal = New DataGridViewTextBoxColumn
                         ColonnaLinguaSistemaOperativo_internal.Tag = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
-                        ColonnaLinguaSistemaOperativo_internal.ValueType = CStr("").GetType
+                        ColonnaLinguaSistemaOperativo_internal.ValueType = "".GetType
                         ColonnaLinguaSistemaOperativo_internal.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
                         ColonnaLinguaSistemaOperativo_internal.DefaultCellStyle.Format = ""
                         ColonnaLinguaSistemaOperativo_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
@@ -916,7 +916,7 @@ Partial Public Class FormElencoHardwareEreditato350
                     Case IndiceColonnaTabellaHardware.TIPO_CPU
                         ColonnaTipoCPU_internal = New DataGridViewTextBoxColumn
                         ColonnaTipoCPU_internal.Tag = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
-                        ColonnaTipoCPU_internal.ValueType = CStr("").GetType
+                        ColonnaTipoCPU_internal.ValueType = "".GetType
                         ColonnaTipoCPU_internal.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
                         ColonnaTipoCPU_internal.DefaultCellStyle.Format = ""
                         ColonnaTipoCPU_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
@@ -978,7 +978,7 @@ Partial Public Class FormElencoHardwareEreditato350
                     Case IndiceColonnaTabellaHardware.MATRICOLA
                         ColonnaMatricola_internal = New DataGridViewTextBoxColumn
                         ColonnaMatricola_internal.Tag = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
-                        ColonnaMatricola_internal.ValueType = CStr("").GetType
+                        ColonnaMatricola_internal.ValueType = "".GetType
                         ColonnaMatricola_internal.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
                         ColonnaMatricola_internal.DefaultCellStyle.Format = ""
                         ColonnaMatricola_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
@@ -998,7 +998,7 @@ Partial Public Class FormElencoHardwareEreditato350
                     Case IndiceColonnaTabellaHardware.SERIAL_NUMBER
                         ColonnaSerialNumber_internal = New DataGridViewTextBoxColumn
                         ColonnaSerialNumber_internal.Tag = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
-                        ColonnaSerialNumber_internal.ValueType = CStr("").GetType
+                        ColonnaSerialNumber_internal.ValueType = "".GetType
                         ColonnaSerialNumber_internal.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
                         ColonnaSerialNumber_internal.DefaultCellStyle.Format = ""
                         ColonnaSerialNumber_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
@@ -1017,7 +1017,7 @@ Partial Public Class FormElencoHardwareEreditato350
                     Case IndiceColonnaTabellaHardware.VERSIONE_BIOS
                         ColonnaVersioneBIOS_internal = New DataGridViewTextBoxColumn
                         ColonnaVersioneBIOS_internal.Tag = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
-                        ColonnaVersioneBIOS_internal.ValueType = CStr("").GetType
+                        ColonnaVersioneBIOS_internal.ValueType = "".GetType
                         ColonnaVersioneBIOS_internal.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
                         ColonnaVersioneBIOS_internal.DefaultCellStyle.Format = ""
                         ColonnaVersioneBIOS_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
@@ -1056,7 +1056,7 @@ Partial Public Class FormElencoHardwareEreditato350
                     Case IndiceColonnaTabellaHardware.PASSWORD_BIOS
                         ColonnaPasswordBIOS_internal = New DataGridViewTextBoxColumn
                         ColonnaPasswordBIOS_internal.Tag = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
-                        ColonnaPasswordBIOS_internal.ValueType = CStr("").GetType
+                        ColonnaPasswordBIOS_internal.ValueType = "".GetType
                         ColonnaPasswordBIOS_internal.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
                         ColonnaPasswordBIOS_internal.DefaultCellStyle.Format = ""
                         ColonnaPasswordBIOS_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
@@ -1075,7 +1075,7 @@ Partial Public Class FormElencoHardwareEreditato350
                     Case IndiceColonnaTabellaHardware.LOGIN_OPERATORE_MODIFICA
                         ColonnaLoginOperatoreModifica_internal = New DataGridViewTextBoxColumn
                         ColonnaLoginOperatoreModifica_internal.Tag = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
-                        ColonnaLoginOperatoreModifica_internal.ValueType = CStr("").GetType
+                        ColonnaLoginOperatoreModifica_internal.ValueType = "".GetType
                         ColonnaLoginOperatoreModifica_internal.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
                         ColonnaLoginOperatoreModifica_internal.DefaultCellStyle.Format = ""
                         ColonnaLoginOperatoreModifica_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
@@ -1113,7 +1113,7 @@ Partial Public Class FormElencoHardwareEreditato350
                     Case IndiceColonnaTabellaHardware.NOTE
                         ColonnaNote_internal = New DataGridViewTextBoxColumn
                         ColonnaNote_internal.Tag = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
-                        ColonnaNote_internal.ValueType = CStr("").GetType
+                        ColonnaNote_internal.ValueType = "".GetType
                         ColonnaNote_internal.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
                         ColonnaNote_internal.DefaultCellStyle.Format = ""
                         ColonnaNote_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
@@ -1133,7 +1133,7 @@ Partial Public Class FormElencoHardwareEreditato350
                     Case IndiceColonnaTabellaHardware.MATRICOLA_RILEVATA
                         ColonnaMatricolaRilevata_internal = New DataGridViewTextBoxColumn
                         ColonnaMatricolaRilevata_internal.Tag = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
-                        ColonnaMatricolaRilevata_internal.ValueType = CStr("").GetType
+                        ColonnaMatricolaRilevata_internal.ValueType = "".GetType
                         ColonnaMatricolaRilevata_internal.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
                         ColonnaMatricolaRilevata_internal.DefaultCellStyle.Format = ""
                         ColonnaMatricolaRilevata_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
@@ -1152,7 +1152,7 @@ Partial Public Class FormElencoHardwareEreditato350
                     Case IndiceColonnaTabellaHardware.SERIAL_NUMBER_RILEVATO
                         ColonnaSerialNumberRilevato_internal = New DataGridViewTextBoxColumn
                         ColonnaSerialNumberRilevato_internal.Tag = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
-                        ColonnaSerialNumberRilevato_internal.ValueType = CStr("").GetType
+                        ColonnaSerialNumberRilevato_internal.ValueType = "".GetType
                         ColonnaSerialNumberRilevato_internal.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
                         ColonnaSerialNumberRilevato_internal.DefaultCellStyle.Format = ""
                         ColonnaSerialNumberRilevato_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
@@ -1171,7 +1171,7 @@ Partial Public Class FormElencoHardwareEreditato350
                     Case IndiceColonnaTabellaHardware.UUID
                         ColonnaUUID_internal = New DataGridViewTextBoxColumn
                         ColonnaUUID_internal.Tag = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
-                        ColonnaUUID_internal.ValueType = CStr("").GetType
+                        ColonnaUUID_internal.ValueType = "".GetType
                         ColonnaUUID_internal.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
                         ColonnaUUID_internal.DefaultCellStyle.Format = ""
                         ColonnaUUID_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
@@ -1190,7 +1190,7 @@ Partial Public Class FormElencoHardwareEreditato350
                     Case IndiceColonnaTabellaHardware.UUID_RILEVATO
                         ColonnaUUIDRilevato_internal = New DataGridViewTextBoxColumn
                         ColonnaUUIDRilevato_internal.Tag = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
-                        ColonnaUUIDRilevato_internal.ValueType = CStr("").GetType
+                        ColonnaUUIDRilevato_internal.ValueType = "".GetType
                         ColonnaUUIDRilevato_internal.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
                         ColonnaUUIDRilevato_internal.DefaultCellStyle.Format = ""
                         ColonnaUUIDRilevato_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
@@ -1211,7 +1211,7 @@ Partial Public Class FormElencoHardwareEreditato350
                         ' LOGIN_OPERATORE_CREAZIONE pairs with DATA_CREAZIONE below.
                         ColonnaLoginOperatoreCreazione_internal = New DataGridViewTextBoxColumn
                         ColonnaLoginOperatoreCreazione_internal.Tag = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
-                        ColonnaLoginOperatoreCreazione_internal.ValueType = CStr("").GetType
+                        ColonnaLoginOperatoreCreazione_internal.ValueType = "".GetType
                         ColonnaLoginOperatoreCreazione_internal.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
                         ColonnaLoginOperatoreCreazione_internal.DefaultCellStyle.Format = ""
                         ColonnaLoginOperatoreCreazione_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
@@ -1249,7 +1249,7 @@ Partial Public Class FormElencoHardwareEreditato350
                     Case IndiceColonnaTabellaHardware.PART_NUMBER
                         ColonnaPartNumber_internal = New DataGridViewTextBoxColumn
                         ColonnaPartNumber_internal.Tag = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
-                        ColonnaPartNumber_internal.ValueType = CStr("").GetType
+                        ColonnaPartNumber_internal.ValueType = "".GetType
                         ColonnaPartNumber_internal.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
                         ColonnaPartNumber_internal.DefaultCellStyle.Format = ""
                         ColonnaPartNumber_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
@@ -1269,7 +1269,7 @@ Partial Public Class FormElencoHardwareEreditato350
                     Case IndiceColonnaTabellaHardware.DESCRIZIONE_PRODUTTORE_RILEVATA
                         ColonnaDescrizioneProduttoreRilevata_internal = New DataGridViewTextBoxColumn
                         ColonnaDescrizioneProduttoreRilevata_internal.Tag = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
-                        ColonnaDescrizioneProduttoreRilevata_internal.ValueType = CStr("").GetType
+                        ColonnaDescrizioneProduttoreRilevata_internal.ValueType = "".GetType
                         ColonnaDescrizioneProduttoreRilevata_internal.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
                         ColonnaDescrizioneProduttoreRilevata_internal.DefaultCellStyle.Format = ""
                         ColonnaDescrizioneProduttoreRilevata_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
@@ -1289,7 +1289,7 @@ Partial Public Class FormElencoHardwareEreditato350
                     Case IndiceColonnaTabellaHardware.DESCRIZIONE_MODELLO_RILEVATA
                         ColonnaDescrizioneModelloRilevata_internal = New DataGridViewTextBoxColumn
                         ColonnaDescrizioneModelloRilevata_internal.Tag = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
-                        ColonnaDescrizioneModelloRilevata_internal.ValueType = CStr("").GetType
+                        ColonnaDescrizioneModelloRilevata_internal.ValueType = "".GetType
                         ColonnaDescrizioneModelloRilevata_internal.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
                         ColonnaDescrizioneModelloRilevata_internal.DefaultCellStyle.Format = ""
                         ColonnaDescrizioneModelloRilevata_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
@@ -1310,7 +1310,7 @@ Partial Public Class FormElencoHardwareEreditato350
                     Case IndiceColonnaTabellaHardware.IMEI
                         ColonnaIMEI_internal = New DataGridViewTextBoxColumn
                         ColonnaIMEI_internal.Tag = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
-                        ColonnaIMEI_internal.ValueType = CStr("").GetType
+                        ColonnaIMEI_internal.ValueType = "".GetType
                         ColonnaIMEI_internal.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
                         ColonnaIMEI_internal.DefaultCellStyle.Format = ""
                         ColonnaIMEI_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
@@ -1329,7 +1329,7 @@ Partial Public Class FormElencoHardwareEreditato350
                     Case IndiceColonnaTabellaHardware.PUK
                         ColonnaPUK_internal = New DataGridViewTextBoxColumn
                         ColonnaPUK_internal.Tag = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
-                        ColonnaPUK_internal.ValueType = CStr("").GetType
+                        ColonnaPUK_internal.ValueType = "".GetType
                         ColonnaPUK_internal.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
                         ColonnaPUK_internal.DefaultCellStyle.Format = ""
                         ColonnaPUK_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
@@ -1349,7 +1349,7 @@ Partial Public Class FormElencoHardwareEreditato350
                     Case IndiceColonnaTabellaHardware.MSISDN
                         ColonnaMSISDN_internal = New DataGridViewTextBoxColumn
                         ColonnaMSISDN_internal.Tag = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
-                        ColonnaMSISDN_internal.ValueType = CStr("").GetType
+                        ColonnaMSISDN_internal.ValueType = "".GetType
                         ColonnaMSISDN_internal.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
                         ColonnaMSISDN_internal.DefaultCellStyle.Format = ""
                         ColonnaMSISDN_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
@@ -1369,7 +1369,7 @@ Partial Public Class FormElencoHardwareEreditato350
                     Case IndiceColonnaTabellaHardware.DESCRIZIONE_FLAG1_HARDWARE
                         ColonnaDescrizioneFlag1Hardware_internal = New ImageControls.DataGridViewImageAndTextColumn
                         ColonnaDescrizioneFlag1Hardware_internal.Tag = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
-                        ColonnaDescrizioneFlag1Hardware_internal.ValueType = CStr("").GetType
+                        ColonnaDescrizioneFlag1Hardware_internal.ValueType = "".GetType
                         ColonnaDescrizioneFlag1Hardware_internal.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
                         ColonnaDescrizioneFlag1Hardware_internal.DefaultCellStyle.Format = ""
                         ColonnaDescrizioneFlag1Hardware_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
@@ -1389,7 +1389,7 @@ Partial Public Class FormElencoHardwareEreditato350
                     Case IndiceColonnaTabellaHardware.NOTE_FLAG1_HARDWARE
                         ColonnaNoteFlag1Hardware_internal = New DataGridViewTextBoxColumn
                         ColonnaNoteFlag1Hardware_internal.Tag = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
-                        ColonnaNoteFlag1Hardware_internal.ValueType = CStr("").GetType
+                        ColonnaNoteFlag1Hardware_internal.ValueType = "".GetType
                         ColonnaNoteFlag1Hardware_internal.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
                         ColonnaNoteFlag1Hardware_internal.DefaultCellStyle.Format = ""
                         ColonnaNoteFlag1Hardware_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
@@ -1408,7 +1408,7 @@ Partial Public Class FormElencoHardwareEreditato350
                     Case IndiceColonnaTabellaHardware.DESCRIZIONE_FLAG2_HARDWARE
                         ColonnaDescrizioneFlag2Hardware_internal = New ImageControls.DataGridViewImageAndTextColumn
                         ColonnaDescrizioneFlag2Hardware_internal.Tag = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
-                        ColonnaDescrizioneFlag2Hardware_internal.ValueType = CStr("").GetType
+                        ColonnaDescrizioneFlag2Hardware_internal.ValueType = "".GetType
                         ColonnaDescrizioneFlag2Hardware_internal.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
                         ColonnaDescrizioneFlag2Hardware_internal.DefaultCellStyle.Format = ""
                         ColonnaDescrizioneFlag2Hardware_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
@@ -1428,7 +1428,7 @@ Partial Public Class FormElencoHardwareEreditato350
                     Case IndiceColonnaTabellaHardware.NOTE_FLAG2_HARDWARE
                         ColonnaNoteFlag2Hardware_internal = New DataGridViewTextBoxColumn
                         ColonnaNoteFlag2Hardware_internal.Tag = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
-                        ColonnaNoteFlag2Hardware_internal.ValueType = CStr("").GetType
+                        ColonnaNoteFlag2Hardware_internal.ValueType = "".GetType
                         ColonnaNoteFlag2Hardware_internal.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
                         ColonnaNoteFlag2Hardware_internal.DefaultCellStyle.Format = ""
                         ColonnaNoteFlag2Hardware_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
@@ -1447,7 +1447,7 @@ Partial Public Class FormElencoHardwareEreditato350
                     Case IndiceColonnaTabellaHardware.DESCRIZIONE_FLAG3_HARDWARE
                         ColonnaDescrizioneFlag3Hardware_internal = New ImageControls.DataGridViewImageAndTextColumn
                         ColonnaDescrizioneFlag3Hardware_internal.Tag = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
-                        ColonnaDescrizioneFlag3Hardware_internal.ValueType = CStr("").GetType
+                        ColonnaDescrizioneFlag3Hardware_internal.ValueType = "".GetType
                         ColonnaDescrizioneFlag3Hardware_internal.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
                         ColonnaDescrizioneFlag3Hardware_internal.DefaultCellStyle.Format = ""
                         ColonnaDescrizioneFlag3Hardware_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
@@ -1467,7 +1467,7 @@ Partial Public Class FormElencoHardwareEreditato350
                     Case IndiceColonnaTabellaHardware.NOTE_FLAG3_HARDWARE
                         ColonnaNoteFlag3Hardware_internal = New DataGridViewTextBoxColumn
                         ColonnaNoteFlag3Hardware_internal.Tag = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
-                        ColonnaNoteFlag3Hardware_internal.ValueType = CStr("").GetType
+                        ColonnaNoteFlag3Hardware_internal.ValueType = "".GetType
                         ColonnaNoteFlag3Hardware_internal.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
                         ColonnaNoteFlag3Hardware_internal.DefaultCellStyle.Format = ""
                         ColonnaNoteFlag3Hardware_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
@@ -1525,7 +1525,7 @@ Partial Public Class FormElencoHardwareEreditato350
                     Case IndiceColonnaTabellaHardware.DESCRIZIONE_POSTAZIONE_PROPRIETARIO
                         ColonnaDescrizionePostazioneProprietario_internal = New ImageControls.DataGridViewImageAndTextColumn
                         ColonnaDescrizionePostazioneProprietario_internal.Tag = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
-                        ColonnaDescrizionePostazioneProprietario_internal.ValueType = CStr("").GetType
+                        ColonnaDescrizionePostazioneProprietario_internal.ValueType = "".GetType
                         ColonnaDescrizionePostazioneProprietario_internal.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
                         ColonnaDescrizionePostazioneProprietario_internal.DefaultCellStyle.Format = ""
                         ColonnaDescrizionePostazioneProprietario_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
@@ -1584,7 +1584,7 @@ Partial Public Class FormElencoHardwareEreditato350
                     Case IndiceColonnaTabellaHardware.DESCRIZIONE_FORNITORE_SUPPORTO
                         ColonnaDescrizioneFornitoreSupporto_internal = New ImageControls.DataGridViewImageAndTextColumn
                         ColonnaDescrizioneFornitoreSupporto_internal.Tag = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
-                        ColonnaDescrizioneFornitoreSupporto_internal.ValueType = CStr("").GetType
+                        ColonnaDescrizioneFornitoreSupporto_internal.ValueType = "".GetType
                         ColonnaDescrizioneFornitoreSupporto_internal.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
                         ColonnaDescrizioneFornitoreSupporto_internal.DefaultCellStyle.Format = ""
                         ColonnaDescrizioneFornitoreSupporto_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
@@ -1610,7 +1610,7 @@ Partial Public Class FormElencoHardwareEreditato350
                     Case IndiceColonnaTabellaHardware.DESCRIZIONE_TIPO_GRUPPO_SUPPORTO_1_LIVELLO
                         ColonnaDescrizioneTipoGruppoSupporto1_internal = New ImageControls.DataGridViewImageAndTextColumn
                         ColonnaDescrizioneTipoGruppoSupporto1_internal.Tag = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
-                        ColonnaDescrizioneTipoGruppoSupporto1_internal.ValueType = CStr("").GetType
+                        ColonnaDescrizioneTipoGruppoSupporto1_internal.ValueType = "".GetType
                         ColonnaDescrizioneTipoGruppoSupporto1_internal.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
                         ColonnaDescrizioneTipoGruppoSupporto1_internal.DefaultCellStyle.Format = ""
                         ColonnaDescrizioneTipoGruppoSupporto1_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
@@ -1636,7 +1636,7 @@ Partial Public Class FormElencoHardwareEreditato350
                     Case IndiceColonnaTabellaHardware.DESCRIZIONE_TIPO_GRUPPO_SUPPORTO_2_LIVELLO
                         ColonnaDescrizioneTipoGruppoSupporto2_internal = New ImageControls.DataGridViewImageAndTextColumn
                         ColonnaDescrizioneTipoGruppoSupporto2_internal.Tag = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
-                        ColonnaDescrizioneTipoGruppoSupporto2_internal.ValueType = CStr("").GetType
+                        ColonnaDescrizioneTipoGruppoSupporto2_internal.ValueType = "".GetType
                         ColonnaDescrizioneTipoGruppoSupporto2_internal.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
                         ColonnaDescrizioneTipoGruppoSupporto2_internal.DefaultCellStyle.Format = ""
                         ColonnaDescrizioneTipoGruppoSupporto2_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
@@ -1661,7 +1661,7 @@ Partial Public Class FormElencoHardwareEreditato350
                     Case IndiceColonnaTabellaHardware.SERIAL_NUMBER_2
                         ColonnaSerialNumber2_internal = New DataGridViewTextBoxColumn
                         ColonnaSerialNumber2_internal.Tag = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
-                        ColonnaSerialNumber2_internal.ValueType = CStr("").GetType
+                        ColonnaSerialNumber2_internal.ValueType = "".GetType
                         ColonnaSerialNumber2_internal.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
                         ColonnaSerialNumber2_internal.DefaultCellStyle.Format = ""
                         ColonnaSerialNumber2_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
@@ -1680,7 +1680,7 @@ Partial Public Class FormElencoHardwareEreditato350
                     Case IndiceColonnaTabellaHardware.IMEI_2  'nuova 09-09-2014
                         ColonnaIMEI2_internal = New DataGridViewTextBoxColumn
                         ColonnaIMEI2_internal.Tag = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
-                        ColonnaIMEI2_internal.ValueType = CStr("").GetType
+                        ColonnaIMEI2_internal.ValueType = "".GetType
                         ColonnaIMEI2_internal.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
                         ColonnaIMEI2_internal.DefaultCellStyle.Format = ""
                         ColonnaIMEI2_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
@@ -1700,7 +1700,7 @@ Partial Public Class FormElencoHardwareEreditato350
                     Case IndiceColonnaTabellaHardware.PIN
                         ColonnaPIN_internal = New DataGridViewTextBoxColumn
                         ColonnaPIN_internal.Tag = TabellaHardware_internal.ColonnaPerOrdine(IndiceColonnaOrdinale).IndiceColonna
-                        ColonnaPIN_internal.ValueType = CStr("").GetType
+                        ColonnaPIN_internal.ValueType = "".GetType
                         ColonnaPIN_internal.DefaultCellStyle.Font = New Font(Me.GrigliaDatiVB.Font, GrigliaDatiVB.Font.Style Or FontStyle.Regular)
                         ColonnaPIN_internal.DefaultCellStyle.Format = ""
                         ColonnaPIN_internal.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft

@@ -889,7 +889,7 @@ Public Class FormElencoTemplateMailEreditato
             RiferimentoCellaDescrizioneOrganizzazione.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_ORGANIZZAZIONE)
             RiferimentoCellaDescrizioneFornitore.Testo = ModuliComuni_internal.LeggiDescrizioneFornitore(NomeServer_internal, NomeDataBase_internal, SIDOrganizzazione, SIDFornitore)
             RiferimentoCellaDescrizioneFornitore.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_FORNITORE)
-            RiferimentoCellaDescrizioneContratto.Testo = ModuliComuni_internal.LeggiDescrizioneContratto350(NomeServer_internal, NomeDataBase_internal, CType(SIDOrganizzazione, System.Guid), CType(SIDFornitore, System.Guid), CType(SIDContratto, System.Guid))
+            RiferimentoCellaDescrizioneContratto.Testo = ModuliComuni_internal.LeggiDescrizioneContratto350(NomeServer_internal, NomeDataBase_internal, SIDOrganizzazione, SIDFornitore, SIDContratto)
             RiferimentoCellaDescrizioneContratto.Immagine = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_CONTRATTO)
         End If
 

@@ -105,7 +105,7 @@ Public Class FormGraficoTrendEreditato
             TempoLoc = CStr(GrigliaTrend_internal.Rows(i).Cells(0).Value)
             ' CLng throws InvalidCastException on DBNull or non-numeric text.
             BacklogLoc = CLng(GrigliaTrend_internal.Rows(i).Cells(3).Value)
-            SerieGraficoBacklog_internal.Points.AddXY(TempoLoc, CLng(BacklogLoc))
+            SerieGraficoBacklog_internal.Points.AddXY(TempoLoc, BacklogLoc)
 
         Next
 

@@ -427,7 +427,7 @@ Public Class ControlloChiamataEreditatoObiettiviChiamata350
         ' 
         LabelScadenzaPrimaAssegnazione.Text = Format(DataResponseLimiteNoSuspension, FormatoDataOraBreve_inherited)
         '
-        If CDate(DataPrimaAssegnazione) = ModuloFunzioni.DATA_DUMMY Then
+        If DataPrimaAssegnazione = ModuloFunzioni.DATA_DUMMY Then
             ' With no actual date, the row is judged against the current clock. With an actual
             ' date, only that date and the limit are compared. In both cases the limit is shown.
             LabelDataPrimaAssegnazione.Text = "---"
@@ -476,7 +476,7 @@ Public Class ControlloChiamataEreditatoObiettiviChiamata350
                                                         ByVal DataStartProcessingLimiteNoSuspension As Date)
         LabelScadenzaPrimaLavorazione.Text = Format(DataStartProcessingLimiteNoSuspension, FormatoDataOraBreve_inherited)
         '
-        If CDate(DataPrimaLavorazione) = ModuloFunzioni.DATA_DUMMY Then
+        If DataPrimaLavorazione = ModuloFunzioni.DATA_DUMMY Then
             LabelDataPrimaLavorazione.Text = "---"
             ' Same alarm threshold and the same near-expiry and missed rules as the
             ' first-assignment row.
@@ -517,7 +517,7 @@ Public Class ControlloChiamataEreditatoObiettiviChiamata350
                                                ByVal DataFixLimiteNoSuspension As Date)
         LabelScadenzaChiusura.Text = Format(DataFixLimiteNoSuspension, FormatoDataOraBreve_inherited)
         '
-        If CDate(DataChiusura) = ModuloFunzioni.DATA_DUMMY Then
+        If DataChiusura = ModuloFunzioni.DATA_DUMMY Then
             LabelDataChiusura.Text = "---"
             If DateDiff(DateInterval.Minute, Date.Now, DataFixLimiteNoSuspension) < AllarmeChiamate_inherited Then
                 If Date.Now > DataFixLimiteNoSuspension Then
@@ -552,7 +552,7 @@ Public Class ControlloChiamataEreditatoObiettiviChiamata350
     Private Sub ChiamataSospesa_ControllaPrimaAssegnazione(ByVal DataPrimaAssegnazione As Date,
                                                   ByVal DataResponseLimiteNoSuspension As Date)
         '
-        If CDate(DataPrimaAssegnazione) = ModuloFunzioni.DATA_DUMMY Then
+        If DataPrimaAssegnazione = ModuloFunzioni.DATA_DUMMY Then
             ' The deadline cell is overwritten with the suspended text, so no limit is shown for a
             ' step not yet reached.
             LabelScadenzaPrimaAssegnazione.Text = My.Resources.Sospeso.ToUpper()
@@ -589,7 +589,7 @@ Public Class ControlloChiamataEreditatoObiettiviChiamata350
     ''' </summary>
     Private Sub ChiamataSospesa_ControllaPrimaLavorazione(ByVal DataPrimaLavorazione As Date,
                                                         ByVal DataStartProcessingLimiteNoSuspension As Date)
-        If CDate(DataPrimaLavorazione) = ModuloFunzioni.DATA_DUMMY Then
+        If DataPrimaLavorazione = ModuloFunzioni.DATA_DUMMY Then
             LabelScadenzaPrimaLavorazione.Text = My.Resources.Sospeso.ToUpper()
             LabelScadenzaPrimaLavorazione.ForeColor = COLORE_SOSPESO
             '
@@ -624,7 +624,7 @@ Public Class ControlloChiamataEreditatoObiettiviChiamata350
     ''' </summary>
     Private Sub ChiamataSospesa_ControllaChiusura(ByVal DataChiusura As Date,
                                                ByVal DataFixLimiteNoSuspension As Date)
-        If CDate(DataChiusura) = ModuloFunzioni.DATA_DUMMY Then
+        If DataChiusura = ModuloFunzioni.DATA_DUMMY Then
             LabelScadenzaChiusura.Text = My.Resources.Sospeso.ToUpper()
             LabelScadenzaChiusura.ForeColor = COLORE_SOSPESO
             '
@@ -727,7 +727,7 @@ Public Class ControlloChiamataEreditatoObiettiviChiamata350
                                                   ByVal DataResponseLimiteNoSuspension As Date)
         ' A not-approved call is shown in dark gray throughout and reuses the cancelled icon. The
         ' dates appear only when the step had been reached.
-        If CDate(DataPrimaAssegnazione) = ModuloFunzioni.DATA_DUMMY Then
+        If DataPrimaAssegnazione = ModuloFunzioni.DATA_DUMMY Then
             LabelScadenzaPrimaAssegnazione.Text = My.Resources.Non_approvato.ToUpper()
             LabelScadenzaPrimaAssegnazione.ForeColor = Drawing.Color.DarkGray
             '
@@ -756,7 +756,7 @@ Public Class ControlloChiamataEreditatoObiettiviChiamata350
     ''' </summary>
     Private Sub ChiamataNonApprovata_ControllaPrimaLavorazione(ByVal DataPrimaLavorazione As Date,
                                                         ByVal DataStartProcessingLimiteNoSuspension As Date)
-        If CDate(DataPrimaLavorazione) = ModuloFunzioni.DATA_DUMMY Then
+        If DataPrimaLavorazione = ModuloFunzioni.DATA_DUMMY Then
             LabelScadenzaPrimaLavorazione.Text = My.Resources.Non_approvato.ToUpper()
             LabelScadenzaPrimaLavorazione.ForeColor = Drawing.Color.DarkGray
             '
@@ -781,7 +781,7 @@ Public Class ControlloChiamataEreditatoObiettiviChiamata350
 
     Private Sub ChiamataNonApprovata_ControllaChiusura(ByVal DataChiusura As Date,
                                                ByVal DataFixLimiteNoSuspension As Date)
-        If CDate(DataChiusura) = ModuloFunzioni.DATA_DUMMY Then
+        If DataChiusura = ModuloFunzioni.DATA_DUMMY Then
             LabelScadenzaChiusura.Text = My.Resources.Non_approvato.ToUpper()
             LabelDataChiusura.Text = My.Resources.Non_approvato.ToUpper()
         Else
@@ -801,7 +801,7 @@ Public Class ControlloChiamataEreditatoObiettiviChiamata350
                                                  ByVal DataResponseLimiteNoSuspension As Date)
         ' For a status outside the known groups, the status cell always shows undefined with its
         ' own icon. The dates appear only when the step had been reached.
-        If CDate(DataPrimaAssegnazione) = ModuloFunzioni.DATA_DUMMY Then
+        If DataPrimaAssegnazione = ModuloFunzioni.DATA_DUMMY Then
             LabelScadenzaPrimaAssegnazione.Text = My.Resources.Indefinito.ToUpper()
             LabelScadenzaPrimaAssegnazione.ForeColor = Drawing.Color.DarkGray
             '
@@ -830,7 +830,7 @@ Public Class ControlloChiamataEreditatoObiettiviChiamata350
     ''' </summary>
     Private Sub ChiamataIndefinita_ControllaPrimaLavorazione(ByVal DataPrimaLavorazione As Date,
                                                     ByVal DataStartProcessingLimiteNoSuspension As Date)
-        If CDate(DataPrimaLavorazione) = ModuloFunzioni.DATA_DUMMY Then
+        If DataPrimaLavorazione = ModuloFunzioni.DATA_DUMMY Then
             LabelScadenzaPrimaLavorazione.Text = My.Resources.Indefinito.ToUpper()
             LabelScadenzaPrimaLavorazione.ForeColor = Drawing.Color.DarkGray
             '
@@ -858,7 +858,7 @@ Public Class ControlloChiamataEreditatoObiettiviChiamata350
     ''' </summary>
     Private Sub ChiamataIndefinita_ControllaChiusura(ByVal DataChiusura As Date,
                                              ByVal DataFixLimiteNoSuspension As Date)
-        If CDate(DataChiusura) = ModuloFunzioni.DATA_DUMMY Then
+        If DataChiusura = ModuloFunzioni.DATA_DUMMY Then
             LabelScadenzaChiusura.Text = My.Resources.Indefinito.ToUpper()
             LabelScadenzaChiusura.ForeColor = Drawing.Color.DarkGray
             '

@@ -264,7 +264,7 @@ Partial Public Class SfogliaStruttura
                                 End If
                                 '
                                 If NodoEspandi IsNot Nothing Then
-                                    If CType(SIDPostazione, Guid) = CType(NodoEspandi.Tag.SIDPostazione, Guid) Then
+                                    If SIDPostazione = CType(NodoEspandi.Tag.SIDPostazione, Guid) Then
                                         Nodo.TreeView.SelectedNode = Nodo
                                         ' Pending messages, including the selection change, are
                                         ' handled before the hardware load starts.

@@ -119,7 +119,7 @@ Partial Public Class ComposizionePaginaDiStampaDesignMode
 
                                 ' The table text is always empty, so the table parameter is a
                                 ' single zero byte.
-                                TestoSub = CType("", String).ToCharArray
+                                TestoSub = "".ToCharArray
 
                                 ReDim ListaParametriSP((TestoSub.Length * 2))
 

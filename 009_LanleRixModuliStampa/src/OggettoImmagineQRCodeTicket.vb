@@ -209,7 +209,7 @@ Public Class OggettoImmagineQRCodeTicket
             Dim qrCodeData As QRCodeData = qrGenerator.CreateQrCode(TestoQRCode, QRCodeGenerator.ECCLevel.M)
             Dim qrCode As New QRCode(qrCodeData)
             Dim VecchiaImmagine As Image = PictureBox.Image
-            PictureBox.Image = qrCode.GetGraphic(CInt(Dimensioni))
+            PictureBox.Image = qrCode.GetGraphic(Dimensioni)
             If VecchiaImmagine IsNot Nothing Then VecchiaImmagine.Dispose()
             qrCode.Dispose()
             qrCodeData.Dispose()

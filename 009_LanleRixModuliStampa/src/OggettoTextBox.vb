@@ -500,7 +500,7 @@ Partial Public Class OggettoTextBox
         ' FontHasFormat_internal is False.
         If FontHasFormat_internal And FontFormatString.Trim <> "" Then
             Try
-                LabelText.Text = Format(CType(ValoreStringa, String), FontFormatString)
+                LabelText.Text = Format(ValoreStringa, FontFormatString)
                 SwValoreCorretto = True
             Catch ex As Exception
                 LabelText.Text = ValoreStringa

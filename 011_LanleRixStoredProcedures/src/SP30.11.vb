@@ -89,7 +89,7 @@ Partial Public Class SP30
                     TipoParametroSQL = SqlDbType.Int
                     ParametroSQL = ComandoSQL.Parameters.Add(NomeParametroSQL, _
                                                              TipoParametroSQL)
-                    ParametroSQL.Value = CInt(0)
+                    ParametroSQL.Value = 0
                     ParametroSQL.Direction = ParameterDirection.Output
                     ' Parametro Stringa Errore Output
                     NomeParametroSQL = "@StringaErrore"
@@ -288,7 +288,7 @@ Partial Public Class SP30
                     TipoParametroSQL = SqlDbType.Int
                     ParametroSQL = ComandoSQL.Parameters.Add(NomeParametroSQL, _
                                                              TipoParametroSQL)
-                    ParametroSQL.Value = CInt(0)
+                    ParametroSQL.Value = 0
                     ParametroSQL.Direction = ParameterDirection.Output
                     ' @SIDOrganizzazione uniqueidentifier
                     NomeParametroSQL = "@SIDOrganizzazione"
@@ -419,7 +419,7 @@ Partial Public Class SP30
                     TipoParametroSQL = SqlDbType.Int
                     ParametroSQL = ComandoSQL.Parameters.Add(NomeParametroSQL, _
                                                              TipoParametroSQL)
-                    ParametroSQL.Value = CInt(0)
+                    ParametroSQL.Value = 0
                     ParametroSQL.Direction = ParameterDirection.Output
                     ' Parametro Stringa Errore Output
                     NomeParametroSQL = "@StringaErrore"
@@ -562,7 +562,7 @@ Partial Public Class SP30
                     TipoParametroSQL = SqlDbType.Int
                     ParametroSQL = ComandoSQL.Parameters.Add(NomeParametroSQL, _
                                                              TipoParametroSQL)
-                    ParametroSQL.Value = CInt(0)
+                    ParametroSQL.Value = 0
                     ParametroSQL.Direction = ParameterDirection.Output
                     ' Parametro Stringa Errore Output
                     NomeParametroSQL = "@StringaErrore"

@@ -190,7 +190,7 @@ Partial Public Class SP30
 					' Variable-length output parameters need an explicit Size. Without it
 					' SqlClient rejects the command before it is sent.
 					ParametroSQL.Size = 4000
-					ParametroSQL.Value = CStr("")
+					ParametroSQL.Value = ""
 					ParametroSQL.Direction = ParameterDirection.Output
 					NomeParametroSQL = "@SIDQGFlag2"
 					TipoParametroSQL = SqlDbType.UniqueIdentifier
@@ -419,7 +419,7 @@ Partial Public Class SP30
 					TipoParametroSQL = SqlDbType.NVarChar
 					ParametroSQL = Comando.Parameters.Add(NomeParametroSQL, TipoParametroSQL)
 					ParametroSQL.Size = 4000
-					ParametroSQL.Value = CStr("")
+					ParametroSQL.Value = ""
 					ParametroSQL.Direction = ParameterDirection.Output
 					NomeParametroSQL = "@SIDQGFlag2"
 					TipoParametroSQL = SqlDbType.UniqueIdentifier

@@ -103,7 +103,7 @@ Partial Public Class SP35
                 NomeParametroSQL_internal = "@Ritorno"
                 TipoParametroSQL_internal = System.Data.SqlDbType.Int
                 ParametroSQL_internal = MyCommand.Parameters.Add(NomeParametroSQL_internal, TipoParametroSQL_internal)
-                ParametroSQL_internal.Value = CInt(0)
+                ParametroSQL_internal.Value = 0
                 ParametroSQL_internal.Direction = System.Data.ParameterDirection.Output
 
                 NomeParametroSQL_internal = "@StringaErrore"
@@ -113,7 +113,7 @@ Partial Public Class SP35
                 ' longest non-max nvarchar, so longer text from the procedure is cut to 4000
                 ' characters.
                 ParametroSQL_internal.Size = 4000
-                ParametroSQL_internal.Value = CType("", String)
+                ParametroSQL_internal.Value = ""
                 ParametroSQL_internal.Direction = System.Data.ParameterDirection.Output
 
                 NomeParametroSQL_internal = "@SwTestaDirittiEsecuzione"
@@ -121,29 +121,29 @@ Partial Public Class SP35
                 ParametroSQL_internal = MyCommand.Parameters.Add(NomeParametroSQL_internal, TipoParametroSQL_internal)
                 ' The lookup by name returns the parameter added on the line above, so each name
                 ' must appear only once in the collection.
-                MyCommand.Parameters(NomeParametroSQL_internal).Value = CBool(SwTestaDirittiEsecuzione)
+                MyCommand.Parameters(NomeParametroSQL_internal).Value = SwTestaDirittiEsecuzione
 
                 NomeParametroSQL_internal = "@SIDOrganizzazione"
                 TipoParametroSQL_internal = System.Data.SqlDbType.UniqueIdentifier
                 ParametroSQL_internal = MyCommand.Parameters.Add(NomeParametroSQL_internal, TipoParametroSQL_internal)
-                MyCommand.Parameters(NomeParametroSQL_internal).Value = CType(SIDOrganizzazione, System.Guid)
+                MyCommand.Parameters(NomeParametroSQL_internal).Value = SIDOrganizzazione
 
                 NomeParametroSQL_internal = "@SIDTipoChiamata"
                 TipoParametroSQL_internal = System.Data.SqlDbType.UniqueIdentifier
                 ParametroSQL_internal = MyCommand.Parameters.Add(NomeParametroSQL_internal, TipoParametroSQL_internal)
-                MyCommand.Parameters(NomeParametroSQL_internal).Value = CType(SIDTipoChiamata, System.Guid)
+                MyCommand.Parameters(NomeParametroSQL_internal).Value = SIDTipoChiamata
 
                 NomeParametroSQL_internal = "@AnnoRiferimento"
                 TipoParametroSQL_internal = System.Data.SqlDbType.SmallInt
                 ParametroSQL_internal = MyCommand.Parameters.Add(NomeParametroSQL_internal, TipoParametroSQL_internal)
                 ' SmallInt holds -32768 to 32767, the same range as Short, so any value passed in
                 ' fits.
-                MyCommand.Parameters(NomeParametroSQL_internal).Value = CType(AnnoRiferimento, System.Int16)
+                MyCommand.Parameters(NomeParametroSQL_internal).Value = AnnoRiferimento
 
                 NomeParametroSQL_internal = "@NumeroChiamata"
                 TipoParametroSQL_internal = System.Data.SqlDbType.Int
                 ParametroSQL_internal = MyCommand.Parameters.Add(NomeParametroSQL_internal, TipoParametroSQL_internal)
-                MyCommand.Parameters(NomeParametroSQL_internal).Value = CType(NumeroChiamata, Integer)
+                MyCommand.Parameters(NomeParametroSQL_internal).Value = NumeroChiamata
 
 
                 NomeParametroSQL_internal = "@TestoWorkinfo"
@@ -152,12 +152,12 @@ Partial Public Class SP35
                 ' No Size is set, so the length follows the string. Passing Nothing leaves Value
                 ' null, which SqlClient treats as a parameter not supplied rather than as NULL;
                 ' DBNull.Value is what gives a SQL NULL.
-                MyCommand.Parameters(NomeParametroSQL_internal).Value = CStr(TestoWorkinfo)
+                MyCommand.Parameters(NomeParametroSQL_internal).Value = TestoWorkinfo
 
                 NomeParametroSQL_internal = "@SwPublic"
                 TipoParametroSQL_internal = System.Data.SqlDbType.Bit
                 ParametroSQL_internal = MyCommand.Parameters.Add(NomeParametroSQL_internal, TipoParametroSQL_internal)
-                MyCommand.Parameters(NomeParametroSQL_internal).Value = CBool(SwPublic)
+                MyCommand.Parameters(NomeParametroSQL_internal).Value = SwPublic
 
 
                 ' lancia la procedura
@@ -304,51 +304,51 @@ Partial Public Class SP35
                 NomeParametroSQL_internal = "@Ritorno"
                 TipoParametroSQL_internal = System.Data.SqlDbType.Int
                 ParametroSQL_internal = MyCommand.Parameters.Add(NomeParametroSQL_internal, TipoParametroSQL_internal)
-                ParametroSQL_internal.Value = CInt(0)
+                ParametroSQL_internal.Value = 0
                 ParametroSQL_internal.Direction = System.Data.ParameterDirection.Output
 
                 NomeParametroSQL_internal = "@StringaErrore"
                 TipoParametroSQL_internal = System.Data.SqlDbType.NVarChar
                 ParametroSQL_internal = MyCommand.Parameters.Add(NomeParametroSQL_internal, TipoParametroSQL_internal)
                 ParametroSQL_internal.Size = 4000
-                ParametroSQL_internal.Value = CType("", String)
+                ParametroSQL_internal.Value = ""
                 ParametroSQL_internal.Direction = System.Data.ParameterDirection.Output
 
                 NomeParametroSQL_internal = "@SwTestaDirittiEsecuzione"
                 TipoParametroSQL_internal = System.Data.SqlDbType.Bit
                 ParametroSQL_internal = MyCommand.Parameters.Add(NomeParametroSQL_internal, TipoParametroSQL_internal)
-                MyCommand.Parameters(NomeParametroSQL_internal).Value = CBool(SwTestaDirittiEsecuzione)
+                MyCommand.Parameters(NomeParametroSQL_internal).Value = SwTestaDirittiEsecuzione
 
                 NomeParametroSQL_internal = "@SIDOrganizzazione"
                 TipoParametroSQL_internal = System.Data.SqlDbType.UniqueIdentifier
                 ParametroSQL_internal = MyCommand.Parameters.Add(NomeParametroSQL_internal, TipoParametroSQL_internal)
-                MyCommand.Parameters(NomeParametroSQL_internal).Value = CType(SIDOrganizzazione, System.Guid)
+                MyCommand.Parameters(NomeParametroSQL_internal).Value = SIDOrganizzazione
 
                 NomeParametroSQL_internal = "@SIDTipoChiamata"
                 TipoParametroSQL_internal = System.Data.SqlDbType.UniqueIdentifier
                 ParametroSQL_internal = MyCommand.Parameters.Add(NomeParametroSQL_internal, TipoParametroSQL_internal)
-                MyCommand.Parameters(NomeParametroSQL_internal).Value = CType(SIDTipoChiamata, System.Guid)
+                MyCommand.Parameters(NomeParametroSQL_internal).Value = SIDTipoChiamata
 
                 NomeParametroSQL_internal = "@AnnoRiferimento"
                 TipoParametroSQL_internal = System.Data.SqlDbType.SmallInt
                 ParametroSQL_internal = MyCommand.Parameters.Add(NomeParametroSQL_internal, TipoParametroSQL_internal)
-                MyCommand.Parameters(NomeParametroSQL_internal).Value = CType(AnnoRiferimento, System.Int16)
+                MyCommand.Parameters(NomeParametroSQL_internal).Value = AnnoRiferimento
 
                 NomeParametroSQL_internal = "@NumeroChiamata"
                 TipoParametroSQL_internal = System.Data.SqlDbType.Int
                 ParametroSQL_internal = MyCommand.Parameters.Add(NomeParametroSQL_internal, TipoParametroSQL_internal)
-                MyCommand.Parameters(NomeParametroSQL_internal).Value = CType(NumeroChiamata, Integer)
+                MyCommand.Parameters(NomeParametroSQL_internal).Value = NumeroChiamata
 
 
                 NomeParametroSQL_internal = "@TestoWorkinfo"
                 TipoParametroSQL_internal = System.Data.SqlDbType.NVarChar
                 ParametroSQL_internal = MyCommand.Parameters.Add(NomeParametroSQL_internal, TipoParametroSQL_internal)
-                MyCommand.Parameters(NomeParametroSQL_internal).Value = CStr(TestoWorkinfo)
+                MyCommand.Parameters(NomeParametroSQL_internal).Value = TestoWorkinfo
 
                 NomeParametroSQL_internal = "@SwPublic"
                 TipoParametroSQL_internal = System.Data.SqlDbType.Bit
                 ParametroSQL_internal = MyCommand.Parameters.Add(NomeParametroSQL_internal, TipoParametroSQL_internal)
-                MyCommand.Parameters(NomeParametroSQL_internal).Value = CBool(SwPublic)
+                MyCommand.Parameters(NomeParametroSQL_internal).Value = SwPublic
 
 
                 ' lancia la procedura
@@ -514,40 +514,40 @@ Partial Public Class SP35
                 NomeParametroSQL_internal = "@Ritorno"
                 TipoParametroSQL_internal = System.Data.SqlDbType.Int
                 ParametroSQL_internal = MyCommand.Parameters.Add(NomeParametroSQL_internal, TipoParametroSQL_internal)
-                ParametroSQL_internal.Value = CInt(0)
+                ParametroSQL_internal.Value = 0
                 ParametroSQL_internal.Direction = System.Data.ParameterDirection.Output
 
                 NomeParametroSQL_internal = "@StringaErrore"
                 TipoParametroSQL_internal = System.Data.SqlDbType.NVarChar
                 ParametroSQL_internal = MyCommand.Parameters.Add(NomeParametroSQL_internal, TipoParametroSQL_internal)
                 ParametroSQL_internal.Size = 4000
-                ParametroSQL_internal.Value = CType("", String)
+                ParametroSQL_internal.Value = ""
                 ParametroSQL_internal.Direction = System.Data.ParameterDirection.Output
 
                 NomeParametroSQL_internal = "@SwTestaDirittiEsecuzione"
                 TipoParametroSQL_internal = System.Data.SqlDbType.Bit
                 ParametroSQL_internal = MyCommand.Parameters.Add(NomeParametroSQL_internal, TipoParametroSQL_internal)
-                MyCommand.Parameters(NomeParametroSQL_internal).Value = CBool(SwTestaDirittiEsecuzione)
+                MyCommand.Parameters(NomeParametroSQL_internal).Value = SwTestaDirittiEsecuzione
 
                 NomeParametroSQL_internal = "@SIDOrganizzazione"
                 TipoParametroSQL_internal = System.Data.SqlDbType.UniqueIdentifier
                 ParametroSQL_internal = MyCommand.Parameters.Add(NomeParametroSQL_internal, TipoParametroSQL_internal)
-                MyCommand.Parameters(NomeParametroSQL_internal).Value = CType(SIDOrganizzazione, System.Guid)
+                MyCommand.Parameters(NomeParametroSQL_internal).Value = SIDOrganizzazione
 
                 NomeParametroSQL_internal = "@SIDTipoChiamata"
                 TipoParametroSQL_internal = System.Data.SqlDbType.UniqueIdentifier
                 ParametroSQL_internal = MyCommand.Parameters.Add(NomeParametroSQL_internal, TipoParametroSQL_internal)
-                MyCommand.Parameters(NomeParametroSQL_internal).Value = CType(SIDTipoChiamata, System.Guid)
+                MyCommand.Parameters(NomeParametroSQL_internal).Value = SIDTipoChiamata
 
                 NomeParametroSQL_internal = "@AnnoRiferimento"
                 TipoParametroSQL_internal = System.Data.SqlDbType.SmallInt
                 ParametroSQL_internal = MyCommand.Parameters.Add(NomeParametroSQL_internal, TipoParametroSQL_internal)
-                MyCommand.Parameters(NomeParametroSQL_internal).Value = CType(AnnoRiferimento, System.Int16)
+                MyCommand.Parameters(NomeParametroSQL_internal).Value = AnnoRiferimento
 
                 NomeParametroSQL_internal = "@NumeroChiamata"
                 TipoParametroSQL_internal = System.Data.SqlDbType.Int
                 ParametroSQL_internal = MyCommand.Parameters.Add(NomeParametroSQL_internal, TipoParametroSQL_internal)
-                MyCommand.Parameters(NomeParametroSQL_internal).Value = CType(NumeroChiamata, Integer)
+                MyCommand.Parameters(NomeParametroSQL_internal).Value = NumeroChiamata
 
                 NomeParametroSQL_internal = "@SIDOperatoreAssegnato"
                 ' This identifier is sent as Image, a binary type, unlike the Guid identifiers
@@ -560,12 +560,12 @@ Partial Public Class SP35
                 NomeParametroSQL_internal = "@TestoWorkinfo"
                 TipoParametroSQL_internal = System.Data.SqlDbType.NVarChar
                 ParametroSQL_internal = MyCommand.Parameters.Add(NomeParametroSQL_internal, TipoParametroSQL_internal)
-                MyCommand.Parameters(NomeParametroSQL_internal).Value = CStr(TestoWorkinfo)
+                MyCommand.Parameters(NomeParametroSQL_internal).Value = TestoWorkinfo
 
                 NomeParametroSQL_internal = "@SwPublic"
                 TipoParametroSQL_internal = System.Data.SqlDbType.Bit
                 ParametroSQL_internal = MyCommand.Parameters.Add(NomeParametroSQL_internal, TipoParametroSQL_internal)
-                MyCommand.Parameters(NomeParametroSQL_internal).Value = CBool(SwPublic)
+                MyCommand.Parameters(NomeParametroSQL_internal).Value = SwPublic
 
 
                 ' lancia la procedura

@@ -107,7 +107,7 @@ Partial Public Class SP35
                     NomeParametroSQL_internal = "@Ritorno"
                     TipoParametroSQL_internal = SqlDbType.Int
                     ParametroSQL_internal = MyCommand.Parameters.Add(NomeParametroSQL_internal, TipoParametroSQL_internal)
-                    ParametroSQL_internal.Value = CInt(0)
+                    ParametroSQL_internal.Value = 0
                     ParametroSQL_internal.Direction = ParameterDirection.Output
                     NomeParametroSQL_internal = "@StringaErrore"
                     TipoParametroSQL_internal = SqlDbType.NVarChar
@@ -293,7 +293,7 @@ Partial Public Class SP35
                     NomeParametroSQL_internal = "@Ritorno"
                     TipoParametroSQL_internal = SqlDbType.Int
                     ParametroSQL_internal = MyCommand.Parameters.Add(NomeParametroSQL_internal, TipoParametroSQL_internal)
-                    ParametroSQL_internal.Value = CInt(0)
+                    ParametroSQL_internal.Value = 0
                     ParametroSQL_internal.Direction = ParameterDirection.Output
                     NomeParametroSQL_internal = "@StringaErrore"
                     TipoParametroSQL_internal = SqlDbType.NVarChar
@@ -458,7 +458,7 @@ Partial Public Class SP35
                     NomeParametroSQL_internal = "@Ritorno"
                     TipoParametroSQL_internal = SqlDbType.Int
                     ParametroSQL_internal = MyCommand.Parameters.Add(NomeParametroSQL_internal, TipoParametroSQL_internal)
-                    ParametroSQL_internal.Value = CInt(0)
+                    ParametroSQL_internal.Value = 0
                     ParametroSQL_internal.Direction = ParameterDirection.Output
                     NomeParametroSQL_internal = "@StringaErrore"
                     TipoParametroSQL_internal = SqlDbType.NVarChar

@@ -1316,7 +1316,7 @@ Partial Public Class Asset
                 ' The region id is the only node value in the filter. Organisation scope comes
                 ' entirely from the component rows, and SIDOrganizzazione from the Tag is not
                 ' used.
-                WhereStorico &= " where QueryRentadorRegioni.SIDRegione = '" & CType(SIDRegione, Guid).ToString & "'"
+                WhereStorico &= " where QueryRentadorRegioni.SIDRegione = '" & SIDRegione.ToString & "'"
                 WhereStorico &= "  and StoricoChiamate.DataChiusura is null"
                 WhereStorico &= "  and StoricoChiamate.DataAnnullamento is null"
 
@@ -1333,7 +1333,7 @@ Partial Public Class Asset
                 Join1TGP &= " inner join QueryRentadorRegioni"
                 Join1TGP &= "   on QueryRentadorRegioni.SIDRegione = QueryRentadorRegioniComponenti.SIDRegione"
 
-                WhereTGP &= " where QueryRentadorRegioni.SIDRegione = '" & CType(SIDRegione, Guid).ToString & "'"
+                WhereTGP &= " where QueryRentadorRegioni.SIDRegione = '" & SIDRegione.ToString & "'"
                 WhereTGP &= "  and VWListOfTicketsAssignedToMyGroups.DataChiusura is null"
                 WhereTGP &= "  and VWListOfTicketsAssignedToMyGroups.DataAnnullamento is null"
 
@@ -1350,7 +1350,7 @@ Partial Public Class Asset
                 Join1TM &= " inner join QueryRentadorRegioni"
                 Join1TM &= "   on QueryRentadorRegioni.SIDRegione = QueryRentadorRegioniComponenti.SIDRegione"
 
-                WhereTM &= " where QueryRentadorRegioni.SIDRegione = '" & CType(SIDRegione, Guid).ToString & "'"
+                WhereTM &= " where QueryRentadorRegioni.SIDRegione = '" & SIDRegione.ToString & "'"
                 WhereTM &= "  and VWListOfTicketsAssignedToMe.DataChiusura is null"
                 WhereTM &= "  and VWListOfTicketsAssignedToMe.DataAnnullamento is null"
 

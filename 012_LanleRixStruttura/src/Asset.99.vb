@@ -250,7 +250,7 @@ Partial Public Class Asset
                                         If NuovoNodo.Tag.SIDFlag3.ToString() = SIDFlag3.ToString() Then
                                             Trovato = True
                                             NodoFiglio = CType(NuovoNodo, TreeNode)
-                                            NodoFiglio.Text = CStr(DescrizioneFlag3)
+                                            NodoFiglio.Text = DescrizioneFlag3
                                         End If
 
                                         NuovoNodo = NuovoNodo.NextNode
@@ -437,7 +437,7 @@ Partial Public Class Asset
                                 If NuovoNodo.Tag.SIDFlag3.ToString() = SIDFlag3.ToString() Then
                                     Trovato = True
                                     NodoFiglio = CType(NuovoNodo, TreeNode)
-                                    NodoFiglio.Text = CStr(DescrizioneFlag3)
+                                    NodoFiglio.Text = DescrizioneFlag3
                                 End If
 
                                 NuovoNodo = NuovoNodo.NextNode

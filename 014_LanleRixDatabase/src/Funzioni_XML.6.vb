@@ -50,7 +50,7 @@ Partial Module Funzioni_XML
                 Valore = CType(XMLObjectHeader.Attributes(NomeValore).Value, Integer)
                 SessoRitorno = True
             Catch ex As Exception
-                Valore = CType(0, Integer)
+                Valore = 0
             End Try
         Else
             SessoRitorno = False
@@ -305,7 +305,7 @@ Partial Module Funzioni_XML
             Valore = CType(XMLObjectHeader.Attributes(NomeValore).Value, Integer)
             SessoRitorno = True
         Catch ex As Exception
-            Valore = CType(0, Integer)
+            Valore = 0
             SessoRitorno = False
         End Try
 

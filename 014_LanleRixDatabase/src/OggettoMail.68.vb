@@ -784,7 +784,7 @@ Partial Friend Class OggettoMail
                     End Try
                     ' Compared with the local clock of the machine running this code, not the
                     ' database clock. A deadline equal to the current time still counts as OK.
-                    If CDate(DataResponseLimiteIpotetica) < CDate(Now) Then
+                    If CDate(DataResponseLimiteIpotetica) < Now Then
                         DescrizioneStato = "EXPIRED"
                     Else
                         DescrizioneStato = "OK"
@@ -873,7 +873,7 @@ Partial Friend Class OggettoMail
                     ' A value that cannot be read as a date raises an exception out of this
                     ' function, instead of falling back to DATA_DUMMY.
                     DataStartProcessingLimiteIpotetica = .GetSqlDateTime(0)
-                    If CDate(DataStartProcessingLimiteIpotetica) < CDate(Now) Then
+                    If CDate(DataStartProcessingLimiteIpotetica) < Now Then
                         DescrizioneStato = "EXPIRED"
                     Else
                         DescrizioneStato = "OK"
@@ -957,7 +957,7 @@ Partial Friend Class OggettoMail
                     .Read()
                     DataFixLimiteIpotetica = .GetSqlDateTime(0)
                     ' Equal to the current time counts as OK, the same as the other two deadlines.
-                    If CDate(DataFixLimiteIpotetica) < CDate(Now) Then
+                    If CDate(DataFixLimiteIpotetica) < Now Then
                         DescrizioneStato = "EXPIRED"
                     Else
                         DescrizioneStato = "OK"

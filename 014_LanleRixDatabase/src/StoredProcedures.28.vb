@@ -492,7 +492,7 @@ Partial Public Class StoredProcedures
                                                                                             ParamRitorno = sqlCmd.Parameters.Add("@Ritorno", SqlDbType.Int)
                                                                                             ' InputOutput parameters are sent as well as read
                                                                                             ' back, so each one needs an initial value.
-                                                                                            ParamRitorno.Value = CInt(0)
+                                                                                            ParamRitorno.Value = 0
                                                                                             ParamRitorno.Direction = ParameterDirection.InputOutput
 
                                                                                             ParamStringaErrore = sqlCmd.Parameters.Add("@StringaErrore", SqlDbType.VarChar)

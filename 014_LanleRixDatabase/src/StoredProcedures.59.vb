@@ -309,11 +309,11 @@ Partial Public Class StoredProcedures
                                                 If Errore = False Then
                                                     NomeParam = "@I_P01"
                                                     ParamSID = CMDSQLExec.Parameters.AddWithValue(NomeParam, SqlDbType.Int)
-                                                    CMDSQLExec.Parameters(NomeParam).Value = CType(0, Integer)
+                                                    CMDSQLExec.Parameters(NomeParam).Value = 0
                                                     CMDSQLExec.Parameters(NomeParam).Direction = ParameterDirection.Input
                                                     NomeParam = "@I_P02"
                                                     ParamSID = CMDSQLExec.Parameters.AddWithValue(NomeParam, SqlDbType.Int)
-                                                    CMDSQLExec.Parameters(NomeParam).Value = CType(0, Integer)
+                                                    CMDSQLExec.Parameters(NomeParam).Value = 0
                                                     CMDSQLExec.Parameters(NomeParam).Direction = ParameterDirection.Input
                                                     NomeParam = "@O_P03"
                                                     ParamSID = CMDSQLExec.Parameters.AddWithValue(NomeParam, SqlDbType.Int)

@@ -390,12 +390,12 @@ Partial Public Class StoredProcedures
                                                         'Crea Parametri
                                                         strTmp = "@I_P01"
                                                         prmTmp11 = Cmd.Parameters.AddWithValue(strTmp, SqlDbType.Int)
-                                                        Cmd.Parameters(strTmp).Value = CType(0, Integer)
+                                                        Cmd.Parameters(strTmp).Value = 0
                                                         Cmd.Parameters(strTmp).Direction = ParameterDirection.Input
 
                                                         strTmp = "@I_P02"
                                                         prmTmp11 = Cmd.Parameters.AddWithValue(strTmp, SqlDbType.Int)
-                                                        Cmd.Parameters(strTmp).Value = CType(0, Integer)
+                                                        Cmd.Parameters(strTmp).Value = 0
                                                         Cmd.Parameters(strTmp).Direction = ParameterDirection.Input
 
                                                         strTmp = "@O_P03"
