@@ -263,7 +263,7 @@ Public Class FormElencoConnettoreOpenListaDiApprovazioneOggetti
 
                             ' GetInt32 requires the first column of the count query to be a SQL
                             ' int.
-                            RecCount = CInt(.GetInt32(0))
+                            RecCount = .GetInt32(0)
                         Else
 
                             ' A count query that returns no row is treated as zero records.

@@ -228,11 +228,11 @@ Partial Public Class FormElencoPostazioniEreditato351
                                             ' exactly.
                                             indice_colonna_lettore_datareader = 0
 
-                                            OGGETTO_POSTAZIONE.SIDOrganizzazione = CType(DR.GetGuid(indice_colonna_lettore_datareader), Guid)
+                                            OGGETTO_POSTAZIONE.SIDOrganizzazione = DR.GetGuid(indice_colonna_lettore_datareader)
                                             indice_colonna_lettore_datareader += 1
-                                            OGGETTO_POSTAZIONE.DescrizioneOrganizzazione = CStr(DR.GetString(indice_colonna_lettore_datareader)).Trim
+                                            OGGETTO_POSTAZIONE.DescrizioneOrganizzazione = DR.GetString(indice_colonna_lettore_datareader).Trim
                                             indice_colonna_lettore_datareader += 1
-                                            OGGETTO_POSTAZIONE.SIDPostazione = CType(DR.GetGuid(indice_colonna_lettore_datareader), Guid)
+                                            OGGETTO_POSTAZIONE.SIDPostazione = DR.GetGuid(indice_colonna_lettore_datareader)
 
                                             ' Columns are walked in display order because that
                                             ' order decides which field each visible column
@@ -259,10 +259,10 @@ Partial Public Class FormElencoPostazioniEreditato351
                                                             Case IndiceColonnaTabellaPostazioni.DESCRIZIONE_POSTAZIONE, IndiceColonnaTabellaPostazioni.TIPO_POSTAZIONE
 
                                                                 indice_colonna_lettore_datareader += 1
-                                                                OGGETTO_POSTAZIONE.DescrizionePostazione = CStr(DR.GetString(indice_colonna_lettore_datareader)).Trim
+                                                                OGGETTO_POSTAZIONE.DescrizionePostazione = DR.GetString(indice_colonna_lettore_datareader).Trim
 
                                                                 indice_colonna_lettore_datareader += 1
-                                                                OGGETTO_POSTAZIONE.SIDTipoPostazione = CType(DR.GetGuid(indice_colonna_lettore_datareader), Guid)
+                                                                OGGETTO_POSTAZIONE.SIDTipoPostazione = DR.GetGuid(indice_colonna_lettore_datareader)
 
                                                             Case IndiceColonnaTabellaPostazioni.LOGIN_OPERATORE_MODIFICA, IndiceColonnaTabellaPostazioni.DATA_MODIFICA
 
@@ -275,7 +275,7 @@ Partial Public Class FormElencoPostazioniEreditato351
 
                                                                     indice_colonna_lettore_datareader += 1
                                                                     Try
-                                                                        OGGETTO_POSTAZIONE.DataModifica = CDate(DR.GetDateTime(indice_colonna_lettore_datareader))
+                                                                        OGGETTO_POSTAZIONE.DataModifica = DR.GetDateTime(indice_colonna_lettore_datareader)
                                                                     Catch ex As Exception
                                                                         ' A date that cannot be read, such as NULL, becomes
                                                                         ' DATA_DUMMY.
@@ -284,7 +284,7 @@ Partial Public Class FormElencoPostazioniEreditato351
 
                                                                     indice_colonna_lettore_datareader += 1
                                                                     Try
-                                                                        OGGETTO_POSTAZIONE.LoginOperatoreModifica = CStr(DR.GetString(indice_colonna_lettore_datareader)).Trim
+                                                                        OGGETTO_POSTAZIONE.LoginOperatoreModifica = DR.GetString(indice_colonna_lettore_datareader).Trim
                                                                     Catch ex As Exception
                                                                         ' A login that cannot be read shows "---\---" when a
                                                                         ' real change date exists, and stays empty when
@@ -302,12 +302,12 @@ Partial Public Class FormElencoPostazioniEreditato351
                                                             Case IndiceColonnaTabellaPostazioni.TELEFONO
 
                                                                 indice_colonna_lettore_datareader += 1
-                                                                OGGETTO_POSTAZIONE.Telefono = CStr(DR.GetString(indice_colonna_lettore_datareader)).Trim
+                                                                OGGETTO_POSTAZIONE.Telefono = DR.GetString(indice_colonna_lettore_datareader).Trim
 
                                                             Case IndiceColonnaTabellaPostazioni.EMAIL
 
                                                                 indice_colonna_lettore_datareader += 1
-                                                                OGGETTO_POSTAZIONE.EMail = CStr(DR.GetString(indice_colonna_lettore_datareader)).Trim
+                                                                OGGETTO_POSTAZIONE.EMail = DR.GetString(indice_colonna_lettore_datareader).Trim
 
                                                             Case IndiceColonnaTabellaPostazioni.UTENTE_DOMINIO
 
@@ -317,7 +317,7 @@ Partial Public Class FormElencoPostazioniEreditato351
                                                                     ' becomes empty. For the other string fields, a NULL
                                                                     ' makes GetString throw and stops the load at the
                                                                     ' outer handler.
-                                                                    OGGETTO_POSTAZIONE.UtenteDominioAssociato = CStr(DR.GetString(indice_colonna_lettore_datareader)).Trim
+                                                                    OGGETTO_POSTAZIONE.UtenteDominioAssociato = DR.GetString(indice_colonna_lettore_datareader).Trim
                                                                 Catch ex As Exception
                                                                     OGGETTO_POSTAZIONE.UtenteDominioAssociato = ""
                                                                 End Try
@@ -325,31 +325,31 @@ Partial Public Class FormElencoPostazioniEreditato351
                                                             Case IndiceColonnaTabellaPostazioni.NOTE_POSTAZIONE
 
                                                                 indice_colonna_lettore_datareader += 1
-                                                                OGGETTO_POSTAZIONE.NotePostazione = CStr(DR.GetString(indice_colonna_lettore_datareader)).Trim()
+                                                                OGGETTO_POSTAZIONE.NotePostazione = DR.GetString(indice_colonna_lettore_datareader).Trim()
 
                                                             Case IndiceColonnaTabellaPostazioni.TELEFONO_2
 
                                                                 indice_colonna_lettore_datareader += 1
-                                                                OGGETTO_POSTAZIONE.Telefono2 = CStr(DR.GetString(indice_colonna_lettore_datareader)).Trim
+                                                                OGGETTO_POSTAZIONE.Telefono2 = DR.GetString(indice_colonna_lettore_datareader).Trim
 
                                                             Case IndiceColonnaTabellaPostazioni.TELEFONO_ABITAZIONE
 
                                                                 indice_colonna_lettore_datareader += 1
-                                                                OGGETTO_POSTAZIONE.TelefonoAbitazione = CStr(DR.GetString(indice_colonna_lettore_datareader)).Trim
+                                                                OGGETTO_POSTAZIONE.TelefonoAbitazione = DR.GetString(indice_colonna_lettore_datareader).Trim
                                                             Case IndiceColonnaTabellaPostazioni.TELEFONO_ABITAZIONE_2
 
                                                                 indice_colonna_lettore_datareader += 1
-                                                                OGGETTO_POSTAZIONE.TelefonoAbitazione2 = CStr(DR.GetString(indice_colonna_lettore_datareader)).Trim
+                                                                OGGETTO_POSTAZIONE.TelefonoAbitazione2 = DR.GetString(indice_colonna_lettore_datareader).Trim
 
                                                             Case IndiceColonnaTabellaPostazioni.TELEFONO_MOBILE
 
                                                                 indice_colonna_lettore_datareader += 1
-                                                                OGGETTO_POSTAZIONE.TelefonoMobile = CStr(DR.GetString(indice_colonna_lettore_datareader)).Trim
+                                                                OGGETTO_POSTAZIONE.TelefonoMobile = DR.GetString(indice_colonna_lettore_datareader).Trim
 
                                                             Case IndiceColonnaTabellaPostazioni.TELEFONO_FAX
 
                                                                 indice_colonna_lettore_datareader += 1
-                                                                OGGETTO_POSTAZIONE.TelefonoFax = CStr(DR.GetString(indice_colonna_lettore_datareader)).Trim
+                                                                OGGETTO_POSTAZIONE.TelefonoFax = DR.GetString(indice_colonna_lettore_datareader).Trim
 
 
                                                             Case IndiceColonnaTabellaPostazioni.DESCRIZIONE_CENTRO_COSTO, IndiceColonnaTabellaPostazioni.DESCRIZIONE_CENTRO_SUB_COSTO, IndiceColonnaTabellaPostazioni.DESCRIZIONE_CENTRO_SUB_SUB_COSTO
@@ -363,52 +363,52 @@ Partial Public Class FormElencoPostazioniEreditato351
                                                                     SwCaricaDatiComuniCentroCosto = False
 
                                                                     indice_colonna_lettore_datareader += 1
-                                                                    OGGETTO_POSTAZIONE.SIDCentroCosto = CType(DR.GetGuid(indice_colonna_lettore_datareader), Guid)
+                                                                    OGGETTO_POSTAZIONE.SIDCentroCosto = DR.GetGuid(indice_colonna_lettore_datareader)
 
                                                                     indice_colonna_lettore_datareader += 1
-                                                                    OGGETTO_POSTAZIONE.SIDCentroSubCosto = CType(DR.GetGuid(indice_colonna_lettore_datareader), Guid)
+                                                                    OGGETTO_POSTAZIONE.SIDCentroSubCosto = DR.GetGuid(indice_colonna_lettore_datareader)
 
                                                                     indice_colonna_lettore_datareader += 1
-                                                                    OGGETTO_POSTAZIONE.SIDCentroSubSubCosto = CType(DR.GetGuid(indice_colonna_lettore_datareader), Guid)
+                                                                    OGGETTO_POSTAZIONE.SIDCentroSubSubCosto = DR.GetGuid(indice_colonna_lettore_datareader)
 
                                                                 End If
 
                                                             Case IndiceColonnaTabellaPostazioni.DESCRIZIONE_FLAG1_POSTAZIONE
 
                                                                 indice_colonna_lettore_datareader += 1
-                                                                OGGETTO_POSTAZIONE.SIDFlag1Postazione = CType(DR.GetGuid(indice_colonna_lettore_datareader), Guid)
+                                                                OGGETTO_POSTAZIONE.SIDFlag1Postazione = DR.GetGuid(indice_colonna_lettore_datareader)
 
 
                                                             Case IndiceColonnaTabellaPostazioni.NOTE_FLAG1_POSTAZIONE
 
                                                                 indice_colonna_lettore_datareader += 1
-                                                                OGGETTO_POSTAZIONE.NoteFlag1Postazione = CStr(DR.GetString(indice_colonna_lettore_datareader)).Trim()
+                                                                OGGETTO_POSTAZIONE.NoteFlag1Postazione = DR.GetString(indice_colonna_lettore_datareader).Trim()
 
                                                             Case IndiceColonnaTabellaPostazioni.DESCRIZIONE_FLAG2_POSTAZIONE
 
                                                                 indice_colonna_lettore_datareader += 1
-                                                                OGGETTO_POSTAZIONE.SIDFlag2Postazione = CType(DR.GetGuid(indice_colonna_lettore_datareader), Guid)
+                                                                OGGETTO_POSTAZIONE.SIDFlag2Postazione = DR.GetGuid(indice_colonna_lettore_datareader)
 
 
                                                             Case IndiceColonnaTabellaPostazioni.NOTE_FLAG2_POSTAZIONE
 
                                                                 indice_colonna_lettore_datareader += 1
-                                                                OGGETTO_POSTAZIONE.NoteFlag2Postazione = CStr(DR.GetString(indice_colonna_lettore_datareader)).Trim()
+                                                                OGGETTO_POSTAZIONE.NoteFlag2Postazione = DR.GetString(indice_colonna_lettore_datareader).Trim()
 
                                                             Case IndiceColonnaTabellaPostazioni.DESCRIZIONE_FLAG3_POSTAZIONE
 
                                                                 indice_colonna_lettore_datareader += 1
-                                                                OGGETTO_POSTAZIONE.SIDFlag3Postazione = CType(DR.GetGuid(indice_colonna_lettore_datareader), Guid)
+                                                                OGGETTO_POSTAZIONE.SIDFlag3Postazione = DR.GetGuid(indice_colonna_lettore_datareader)
 
                                                             Case IndiceColonnaTabellaPostazioni.NOTE_FLAG3_POSTAZIONE
 
                                                                 indice_colonna_lettore_datareader += 1
-                                                                OGGETTO_POSTAZIONE.NoteFlag3Postazione = CStr(DR.GetString(indice_colonna_lettore_datareader)).Trim()
+                                                                OGGETTO_POSTAZIONE.NoteFlag3Postazione = DR.GetString(indice_colonna_lettore_datareader).Trim()
 
                                                             Case IndiceColonnaTabellaPostazioni.ATTIVA_ASSISTENZA
 
                                                                 indice_colonna_lettore_datareader += 1
-                                                                OGGETTO_POSTAZIONE.AttivaAssistenza = CBool(DR.GetBoolean(indice_colonna_lettore_datareader))
+                                                                OGGETTO_POSTAZIONE.AttivaAssistenza = DR.GetBoolean(indice_colonna_lettore_datareader)
 
                                                             Case IndiceColonnaTabellaPostazioni.DESCRIZIONE_FORNITORE_SUPPORTO, IndiceColonnaTabellaPostazioni.DESCRIZIONE_CONTRATTO, IndiceColonnaTabellaPostazioni.DESCRIZIONE_PRIORITA, IndiceColonnaTabellaPostazioni.DESCRIZIONE_COPERTURA
 
@@ -419,16 +419,16 @@ Partial Public Class FormElencoPostazioniEreditato351
                                                                     SwCaricaDatiComuniFornitoreSupporto = False
 
                                                                     indice_colonna_lettore_datareader += 1
-                                                                    OGGETTO_POSTAZIONE.SIDFornitoreSupporto = CType(DR.GetGuid(indice_colonna_lettore_datareader), Guid)
+                                                                    OGGETTO_POSTAZIONE.SIDFornitoreSupporto = DR.GetGuid(indice_colonna_lettore_datareader)
 
                                                                     indice_colonna_lettore_datareader += 1
-                                                                    OGGETTO_POSTAZIONE.SIDContratto = CType(DR.GetGuid(indice_colonna_lettore_datareader), Guid)
+                                                                    OGGETTO_POSTAZIONE.SIDContratto = DR.GetGuid(indice_colonna_lettore_datareader)
 
                                                                     indice_colonna_lettore_datareader += 1
-                                                                    OGGETTO_POSTAZIONE.SIDPriorità = CType(DR.GetGuid(indice_colonna_lettore_datareader), Guid)
+                                                                    OGGETTO_POSTAZIONE.SIDPriorità = DR.GetGuid(indice_colonna_lettore_datareader)
 
                                                                     indice_colonna_lettore_datareader += 1
-                                                                    OGGETTO_POSTAZIONE.SIDCopertura = CType(DR.GetGuid(indice_colonna_lettore_datareader), Guid)
+                                                                    OGGETTO_POSTAZIONE.SIDCopertura = DR.GetGuid(indice_colonna_lettore_datareader)
 
                                                                 End If
 
@@ -441,70 +441,70 @@ Partial Public Class FormElencoPostazioniEreditato351
                                                                     SwCaricaDatiComuniGruppoSupporto = False
 
                                                                     indice_colonna_lettore_datareader += 1
-                                                                    OGGETTO_POSTAZIONE.SIDTipoGruppoSupporto1 = CType(DR.GetGuid(indice_colonna_lettore_datareader), Guid)
+                                                                    OGGETTO_POSTAZIONE.SIDTipoGruppoSupporto1 = DR.GetGuid(indice_colonna_lettore_datareader)
 
                                                                     indice_colonna_lettore_datareader += 1
-                                                                    OGGETTO_POSTAZIONE.SIDTipoGruppoSupporto2 = CType(DR.GetGuid(indice_colonna_lettore_datareader), Guid)
+                                                                    OGGETTO_POSTAZIONE.SIDTipoGruppoSupporto2 = DR.GetGuid(indice_colonna_lettore_datareader)
 
                                                                     indice_colonna_lettore_datareader += 1
-                                                                    OGGETTO_POSTAZIONE.SIDGruppoSupporto = CType(DR.GetGuid(indice_colonna_lettore_datareader), Guid)
+                                                                    OGGETTO_POSTAZIONE.SIDGruppoSupporto = DR.GetGuid(indice_colonna_lettore_datareader)
 
                                                                 End If
 
                                                             Case IndiceColonnaTabellaPostazioni.ATTIVA_AGGIORNAMENTO_AUTOMATICO
 
                                                                 indice_colonna_lettore_datareader += 1
-                                                                OGGETTO_POSTAZIONE.AttivaAggiornamentoAutomatico = CBool(DR.GetBoolean(indice_colonna_lettore_datareader))
+                                                                OGGETTO_POSTAZIONE.AttivaAggiornamentoAutomatico = DR.GetBoolean(indice_colonna_lettore_datareader)
 
                                                             Case IndiceColonnaTabellaPostazioni.DATA_ULTIMO_AGGIORNAMENTO_AUTOMATICO
 
                                                                 indice_colonna_lettore_datareader += 1
-                                                                OGGETTO_POSTAZIONE.DataUltimoAggiornamentoAutomatico = CDate(DR.GetDateTime(indice_colonna_lettore_datareader))
+                                                                OGGETTO_POSTAZIONE.DataUltimoAggiornamentoAutomatico = DR.GetDateTime(indice_colonna_lettore_datareader)
 
 
                                                             Case IndiceColonnaTabellaPostazioni.DIPARTIMENTO
 
                                                                 indice_colonna_lettore_datareader += 1
-                                                                OGGETTO_POSTAZIONE.Dipartimento = CStr(DR.GetString(indice_colonna_lettore_datareader)).Trim
+                                                                OGGETTO_POSTAZIONE.Dipartimento = DR.GetString(indice_colonna_lettore_datareader).Trim
 
                                                             Case IndiceColonnaTabellaPostazioni.DESCRIZIONE_POSTAZIONE_MANAGER
 
                                                                 indice_colonna_lettore_datareader += 1
-                                                                OGGETTO_POSTAZIONE.SIDPostazioneManager = CType(DR.GetGuid(indice_colonna_lettore_datareader), Guid)
+                                                                OGGETTO_POSTAZIONE.SIDPostazioneManager = DR.GetGuid(indice_colonna_lettore_datareader)
 
                                                             Case IndiceColonnaTabellaPostazioni.MATRICOLA_AZIENDALE
 
                                                                 indice_colonna_lettore_datareader += 1
-                                                                OGGETTO_POSTAZIONE.MatricolaAziendale = CStr(DR.GetString(indice_colonna_lettore_datareader)).Trim
+                                                                OGGETTO_POSTAZIONE.MatricolaAziendale = DR.GetString(indice_colonna_lettore_datareader).Trim
 
                                                             Case IndiceColonnaTabellaPostazioni.SWPUBLIC
 
                                                                 indice_colonna_lettore_datareader += 1
-                                                                OGGETTO_POSTAZIONE.SwPublic = CBool(DR.GetBoolean(indice_colonna_lettore_datareader))
+                                                                OGGETTO_POSTAZIONE.SwPublic = DR.GetBoolean(indice_colonna_lettore_datareader)
 
                                                             Case IndiceColonnaTabellaPostazioni.PREFISSO
 
                                                                 indice_colonna_lettore_datareader += 1
-                                                                OGGETTO_POSTAZIONE.Prefisso = CStr(DR.GetString(indice_colonna_lettore_datareader)).Trim
+                                                                OGGETTO_POSTAZIONE.Prefisso = DR.GetString(indice_colonna_lettore_datareader).Trim
 
                                                             Case IndiceColonnaTabellaPostazioni.RUOLO
 
                                                                 indice_colonna_lettore_datareader += 1
-                                                                OGGETTO_POSTAZIONE.Ruolo = CStr(DR.GetString(indice_colonna_lettore_datareader)).Trim
+                                                                OGGETTO_POSTAZIONE.Ruolo = DR.GetString(indice_colonna_lettore_datareader).Trim
 
                                                             Case IndiceColonnaTabellaPostazioni.DATA_SCADENZA_ELEMENTO
 
                                                                 indice_colonna_lettore_datareader += 1
-                                                                OGGETTO_POSTAZIONE.DataScadenzaElemento = CDate(DR.GetDateTime(indice_colonna_lettore_datareader))
+                                                                OGGETTO_POSTAZIONE.DataScadenzaElemento = DR.GetDateTime(indice_colonna_lettore_datareader)
 
                                                             Case IndiceColonnaTabellaPostazioni.SW_POSTAZIONE_PREDEFINITA
 
                                                                 indice_colonna_lettore_datareader += 1
-                                                                OGGETTO_POSTAZIONE.SwPostazionePredefinita = CBool(DR.GetBoolean(indice_colonna_lettore_datareader))
+                                                                OGGETTO_POSTAZIONE.SwPostazionePredefinita = DR.GetBoolean(indice_colonna_lettore_datareader)
 
                                                             Case IndiceColonnaTabellaPostazioni.SIP
                                                                 indice_colonna_lettore_datareader += 1
-                                                                OGGETTO_POSTAZIONE.SIP = CStr(DR.GetString(indice_colonna_lettore_datareader)).Trim
+                                                                OGGETTO_POSTAZIONE.SIP = DR.GetString(indice_colonna_lettore_datareader).Trim
 
                                                         End Select
 

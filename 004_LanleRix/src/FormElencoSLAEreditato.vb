@@ -143,7 +143,7 @@ Public Class FormElencoSLAEreditato
                             ' Only the first row's first column is used as the count.
                             If .HasRows Then
                                 .Read() 'mi sposto sul primo record
-                                Dim CountQuery As Integer = CType(.GetInt32(0), Integer)
+                                Dim CountQuery As Integer = .GetInt32(0)
                                 ' ProgressBar.Maximum rejects negative values, so the count must
                                 ' be zero or more. The value is also saved so the load can restore
                                 ' it on every row.

@@ -213,13 +213,13 @@ Public Class FormModificaHardware302
                         .Read()
                         ' Columns are read positionally as Guid, so the select list order must
                         ' match indexes 0 to 6 and these columns must be non-null.
-                        SIDOrganizzazione = CType(.GetGuid(0), Guid)
-                        SIDArea = CType(.GetGuid(1), Guid)
-                        SIDSito = CType(.GetGuid(2), Guid)
-                        SIDBuilding = CType(.GetGuid(3), Guid)
-                        SIDPiano = CType(.GetGuid(4), Guid)
-                        SIDRoom = CType(.GetGuid(5), Guid)
-                        SIDPostazione = CType(.GetGuid(6), Guid)
+                        SIDOrganizzazione = .GetGuid(0)
+                        SIDArea = .GetGuid(1)
+                        SIDSito = .GetGuid(2)
+                        SIDBuilding = .GetGuid(3)
+                        SIDPiano = .GetGuid(4)
+                        SIDRoom = .GetGuid(5)
+                        SIDPostazione = .GetGuid(6)
                         TrovatoOggetto = True
                     Else
                         TrovatoOggetto = False
@@ -318,13 +318,13 @@ Public Class FormModificaHardware302
                 With TabellaSQL
                     If .HasRows Then
                         .Read()
-                        SIDOrganizzazione = CType(.GetGuid(0), Guid)
-                        SIDArea = CType(.GetGuid(1), Guid)
-                        SIDSito = CType(.GetGuid(2), Guid)
-                        SIDBuilding = CType(.GetGuid(3), Guid)
-                        SIDPiano = CType(.GetGuid(4), Guid)
-                        SIDRoom = CType(.GetGuid(5), Guid)
-                        SIDPostazione = CType(.GetGuid(6), Guid)
+                        SIDOrganizzazione = .GetGuid(0)
+                        SIDArea = .GetGuid(1)
+                        SIDSito = .GetGuid(2)
+                        SIDBuilding = .GetGuid(3)
+                        SIDPiano = .GetGuid(4)
+                        SIDRoom = .GetGuid(5)
+                        SIDPostazione = .GetGuid(6)
                         TrovatoOggetto = True
                     Else
                         TrovatoOggetto = False
@@ -540,13 +540,13 @@ Public Class FormModificaHardware302
                         With TabellaSQL
                             If .HasRows Then
                                 .Read()
-                                Me.SIDOrganizzazione = CType(.GetGuid(0), Guid)
-                                Me.SIDArea = CType(.GetGuid(1), Guid)
-                                Me.SIDSito = CType(.GetGuid(2), Guid)
-                                Me.SIDBuilding = CType(.GetGuid(3), Guid)
-                                Me.SIDPiano = CType(.GetGuid(4), Guid)
-                                Me.SIDRoom = CType(.GetGuid(5), Guid)
-                                Me.SIDPostazione = CType(.GetGuid(6), Guid)
+                                Me.SIDOrganizzazione = .GetGuid(0)
+                                Me.SIDArea = .GetGuid(1)
+                                Me.SIDSito = .GetGuid(2)
+                                Me.SIDBuilding = .GetGuid(3)
+                                Me.SIDPiano = .GetGuid(4)
+                                Me.SIDRoom = .GetGuid(5)
+                                Me.SIDPostazione = .GetGuid(6)
                                 TrovatoOggetto = True
                             Else
                                 TrovatoOggetto = False
@@ -658,13 +658,13 @@ Public Class FormModificaHardware302
                         With TabellaSQL
                             If .HasRows Then
                                 .Read()
-                                Me.SIDOrganizzazione = CType(.GetGuid(0), Guid)
-                                Me.SIDArea = CType(.GetGuid(1), Guid)
-                                Me.SIDSito = CType(.GetGuid(2), Guid)
-                                Me.SIDBuilding = CType(.GetGuid(3), Guid)
-                                Me.SIDPiano = CType(.GetGuid(4), Guid)
-                                Me.SIDRoom = CType(.GetGuid(5), Guid)
-                                Me.SIDPostazione = CType(.GetGuid(6), Guid)
+                                Me.SIDOrganizzazione = .GetGuid(0)
+                                Me.SIDArea = .GetGuid(1)
+                                Me.SIDSito = .GetGuid(2)
+                                Me.SIDBuilding = .GetGuid(3)
+                                Me.SIDPiano = .GetGuid(4)
+                                Me.SIDRoom = .GetGuid(5)
+                                Me.SIDPostazione = .GetGuid(6)
                                 TrovatoOggetto = True
                             Else
                                 TrovatoOggetto = False

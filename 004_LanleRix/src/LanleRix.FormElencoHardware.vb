@@ -184,78 +184,78 @@ Partial Public Class FormElencoHardwareEreditato302
                         ' for every hardware this row can show. Only the four guarded reads have a
                         ' fallback.
                         OggettoHardware.DescrizioneOrganizzazione = _
-                            CType(.GetString(Indice), String).Trim
+                            .GetString(Indice).Trim
                         Indice += CType(1S, Short)
 
-                        OggettoHardware.SIDArea = CType(.GetGuid(Indice), Guid)
+                        OggettoHardware.SIDArea = .GetGuid(Indice)
                         Indice += CType(1S, Short)
 
-                        OggettoHardware.SIDSito = CType(.GetGuid(Indice), Guid)
+                        OggettoHardware.SIDSito = .GetGuid(Indice)
                         Indice += CType(1S, Short)
 
-                        OggettoHardware.SIDBuilding = CType(.GetGuid(Indice), Guid)
+                        OggettoHardware.SIDBuilding = .GetGuid(Indice)
                         Indice += CType(1S, Short)
 
-                        OggettoHardware.SIDPiano = CType(.GetGuid(Indice), Guid)
+                        OggettoHardware.SIDPiano = .GetGuid(Indice)
                         Indice += CType(1S, Short)
 
-                        OggettoHardware.SIDRoom = CType(.GetGuid(Indice), Guid)
+                        OggettoHardware.SIDRoom = .GetGuid(Indice)
                         Indice += CType(1S, Short)
 
-                        OggettoHardware.SIDPostazione = CType(.GetGuid(Indice), Guid)
+                        OggettoHardware.SIDPostazione = .GetGuid(Indice)
                         Indice += CType(1S, Short)
 
-                        OggettoHardware.SIDTipoHardware = CType(.GetGuid(Indice), Guid)
+                        OggettoHardware.SIDTipoHardware = .GetGuid(Indice)
                         Indice += CType(1S, Short)
 
-                        OggettoHardware.SIDProduttoreHardware = CType(.GetGuid(Indice), Guid)
+                        OggettoHardware.SIDProduttoreHardware = .GetGuid(Indice)
                         Indice += CType(1S, Short)
 
-                        OggettoHardware.SIDModelloHardware = CType(.GetGuid(Indice), Guid)
+                        OggettoHardware.SIDModelloHardware = .GetGuid(Indice)
                         Indice += CType(1S, Short)
 
                         OggettoHardware.EreditaProprietarioDaPostazione = _
-                            CType(.GetBoolean(Indice), Boolean)
+                            .GetBoolean(Indice)
                         Indice += CType(1S, Short)
 
                         OggettoHardware.EreditaCentriCostoDaProprietario = _
-                           CType(.GetBoolean(Indice), Boolean)
+                           .GetBoolean(Indice)
                         Indice += CType(1S, Short)
 
-                        OggettoHardware.SIDPostazioneProprietario = CType(.GetGuid(Indice), Guid)
+                        OggettoHardware.SIDPostazioneProprietario = .GetGuid(Indice)
                         Indice += CType(1S, Short)
 
-                        OggettoHardware.SIDCentroCosto = CType(.GetGuid(Indice), Guid)
+                        OggettoHardware.SIDCentroCosto = .GetGuid(Indice)
                         Indice += CType(1S, Short)
 
-                        OggettoHardware.SIDCentroSubCosto = CType(.GetGuid(Indice), Guid)
+                        OggettoHardware.SIDCentroSubCosto = .GetGuid(Indice)
                         Indice += CType(1S, Short)
 
-                        OggettoHardware.SIDCentroSubSubCosto = CType(.GetGuid(Indice), Guid)
+                        OggettoHardware.SIDCentroSubSubCosto = .GetGuid(Indice)
                         Indice += CType(1S, Short)
 
-                        OggettoHardware.SIDContratto = CType(.GetGuid(Indice), Guid)
+                        OggettoHardware.SIDContratto = .GetGuid(Indice)
                         Indice += CType(1S, Short)
 
-                        OggettoHardware.SIDPriorità = CType(.GetGuid(Indice), Guid)
+                        OggettoHardware.SIDPriorità = .GetGuid(Indice)
                         Indice += CType(1S, Short)
 
-                        OggettoHardware.SIDCopertura = CType(.GetGuid(Indice), Guid)
+                        OggettoHardware.SIDCopertura = .GetGuid(Indice)
                         Indice += CType(1S, Short)
 
-                        OggettoHardware.SIDFornitore = CType(.GetGuid(Indice), Guid)
+                        OggettoHardware.SIDFornitore = .GetGuid(Indice)
                         Indice += CType(1S, Short)
 
-                        OggettoHardware.SIDGruppoSupporto = CType(.GetGuid(Indice), Guid)
+                        OggettoHardware.SIDGruppoSupporto = .GetGuid(Indice)
                         Indice += CType(1S, Short)
 
-                        OggettoHardware.NumeroBolla = CType(.GetString(Indice), String).Trim
+                        OggettoHardware.NumeroBolla = .GetString(Indice).Trim
                         Indice += CType(1S, Short)
 
-                        OggettoHardware.DataBolla = CType(.GetDateTime(Indice), DateTime)
+                        OggettoHardware.DataBolla = .GetDateTime(Indice)
                         Indice += CType(1S, Short)
 
-                        OggettoHardware.DataDecorrenzaGaranzia = CType(.GetDateTime(Indice), DateTime)
+                        OggettoHardware.DataDecorrenzaGaranzia = .GetDateTime(Indice)
                         Indice += CType(1S, Short)
 
                         ' The typed getters of SqlDataReader do not convert between SQL types.
@@ -263,10 +263,10 @@ Partial Public Class FormElencoHardwareEreditato302
                         ' GetGuid a uniqueidentifier and GetBoolean a bit. If a column type
                         ' changes in the database, the matching getter here must change too, or
                         ' the read throws InvalidCastException.
-                        OggettoHardware.DurataGaranziaMesi = CType(.GetByte(Indice), Byte)
+                        OggettoHardware.DurataGaranziaMesi = .GetByte(Indice)
                         Indice += CType(1S, Short)
 
-                        OggettoHardware.DescrizioneHardware = CType(.GetString(Indice), String).Trim
+                        OggettoHardware.DescrizioneHardware = .GetString(Indice).Trim
                         Indice += CType(1S, Short)
 
                         ' GetDateTime throws on a NULL column. A hardware that never had an
@@ -274,173 +274,173 @@ Partial Public Class FormElencoHardwareEreditato302
                         ' step treats as "no date" and does not write.
                         Try
                             OggettoHardware.DataUltimoAggiornamentoAutomatico = _
-                                CType(.GetDateTime(Indice), DateTime)
+                                .GetDateTime(Indice)
                         Catch ex As Exception
                             OggettoHardware.DataUltimoAggiornamentoAutomatico = ModuloInizio.DATA_DUMMY
                         End Try
                         Indice += CType(1S, Short)
 
                         OggettoHardware.AttivaAggiornamentoAutomatico = _
-                            CType(.GetBoolean(Indice), Boolean)
+                            .GetBoolean(Indice)
                         Indice += CType(1S, Short)
 
                         OggettoHardware.AttivaAssistenzaHardware = _
-                            CType(.GetBoolean(Indice), Boolean)
+                            .GetBoolean(Indice)
                         Indice += CType(1S, Short)
 
                         OggettoHardware.NomeNetBIOS = _
-                            CType(.GetString(Indice), String).Trim
+                            .GetString(Indice).Trim
                         Indice += CType(1S, Short)
 
                         ' Same NULL handling as above. A hardware with no recorded login gets
                         ' DATA_DUMMY, and the last login cell is then left unwritten.
                         Try
-                            OggettoHardware.DataUltimaLogin = CType(.GetDateTime(Indice), DateTime)
+                            OggettoHardware.DataUltimaLogin = .GetDateTime(Indice)
                         Catch ex As Exception
                             OggettoHardware.DataUltimaLogin = ModuloInizio.DATA_DUMMY
                         End Try
                         Indice += CType(1S, Short)
 
-                        OggettoHardware.LoginUtente = CType(.GetString(Indice), String).Trim
+                        OggettoHardware.LoginUtente = .GetString(Indice).Trim
                         Indice += CType(1S, Short)
 
-                        OggettoHardware.NomeUtente = CType(.GetString(Indice), String).Trim
+                        OggettoHardware.NomeUtente = .GetString(Indice).Trim
                         Indice += CType(1S, Short)
 
                         OggettoHardware.DominioWorkgroup = _
-                            CType(.GetString(Indice), String).Trim
+                            .GetString(Indice).Trim
                         Indice += CType(1S, Short)
 
                         OggettoHardware.NomeSistemaOperativo = _
-                            CType(.GetString(Indice), String).Trim
+                            .GetString(Indice).Trim
                         Indice += CType(1S, Short)
 
                         OggettoHardware.VersioneSistemaOperativo = _
-                            CType(.GetString(Indice), String).Trim
+                            .GetString(Indice).Trim
                         Indice += CType(1S, Short)
 
                         OggettoHardware.ServicePackSistemaOperativo = _
-                            CType(.GetString(Indice), String).Trim
+                            .GetString(Indice).Trim
                         Indice += CType(1S, Short)
 
                         OggettoHardware.LinguaSistemaOperativo = _
-                            CType(.GetString(Indice), String).Trim
+                            .GetString(Indice).Trim
                         Indice += CType(1S, Short)
 
-                        OggettoHardware.RAM = CType(.GetInt64(Indice), Long)
+                        OggettoHardware.RAM = .GetInt64(Indice)
                         Indice += CType(1S, Short)
 
-                        OggettoHardware.TipoCPU = CType(.GetString(Indice), String).Trim
+                        OggettoHardware.TipoCPU = .GetString(Indice).Trim
                         Indice += CType(1S, Short)
 
-                        OggettoHardware.NumeroCPU = CType(.GetInt16(Indice), Short)
+                        OggettoHardware.NumeroCPU = .GetInt16(Indice)
                         Indice += CType(1S, Short)
 
-                        OggettoHardware.NumeroCore = CType(.GetInt16(Indice), Short)
+                        OggettoHardware.NumeroCore = .GetInt16(Indice)
                         Indice += CType(1S, Short)
 
-                        OggettoHardware.NumeroVCPU = CType(.GetInt16(Indice), Short)
+                        OggettoHardware.NumeroVCPU = .GetInt16(Indice)
                         Indice += CType(1S, Short)
 
-                        OggettoHardware.VelocitàCPU = CType(.GetInt16(Indice), Short)
+                        OggettoHardware.VelocitàCPU = .GetInt16(Indice)
                         Indice += CType(1S, Short)
 
-                        OggettoHardware.IndirizzoMAC = CType(.GetString(Indice), String).Trim
+                        OggettoHardware.IndirizzoMAC = .GetString(Indice).Trim
                         Indice += CType(1S, Short)
 
-                        OggettoHardware.IndirizzoIPv4 = CType(.GetString(Indice), String).Trim
+                        OggettoHardware.IndirizzoIPv4 = .GetString(Indice).Trim
                         Indice += CType(1S, Short)
 
-                        OggettoHardware.IndirizzoIPv6 = CType(.GetString(Indice), String).Trim
+                        OggettoHardware.IndirizzoIPv6 = .GetString(Indice).Trim
                         Indice += CType(1S, Short)
 
-                        OggettoHardware.Matricola = CType(.GetString(Indice), String).Trim
+                        OggettoHardware.Matricola = .GetString(Indice).Trim
                         Indice += CType(1S, Short)
 
-                        OggettoHardware.SerialNumber = CType(.GetString(Indice), String).Trim
+                        OggettoHardware.SerialNumber = .GetString(Indice).Trim
                         Indice += CType(1S, Short)
 
-                        OggettoHardware.VersioneBIOS = CType(.GetString(Indice), String).Trim
+                        OggettoHardware.VersioneBIOS = .GetString(Indice).Trim
                         Indice += CType(1S, Short)
 
-                        OggettoHardware.DataBIOS = CType(.GetDateTime(Indice), DateTime)
+                        OggettoHardware.DataBIOS = .GetDateTime(Indice)
                         Indice += CType(1S, Short)
 
-                        OggettoHardware.PasswordBIOS = CType(.GetString(Indice), String).Trim
+                        OggettoHardware.PasswordBIOS = .GetString(Indice).Trim
                         Indice += CType(1S, Short)
 
-                        OggettoHardware.Note = CType(.GetString(Indice), String).Trim
+                        OggettoHardware.Note = .GetString(Indice).Trim
                         Indice += CType(1S, Short)
 
                         ' A NULL from suser_sname lands in the Catch below. The placeholder
                         ' "---\---" is shown in place of an empty login.
                         Try
                             OggettoHardware.LoginOperatoreModifica = _
-                                CType(.GetString(Indice), String).Trim
+                                .GetString(Indice).Trim
                         Catch ex As Exception
                             OggettoHardware.LoginOperatoreModifica = "---\---"
                         End Try
                         Indice += CType(1S, Short)
 
-                        OggettoHardware.DataModifica = CType(.GetDateTime(Indice), DateTime)
+                        OggettoHardware.DataModifica = .GetDateTime(Indice)
                         Indice += CType(1S, Short)
 
-                        OggettoHardware.DataScadenzaGaranzia = CType(.GetDateTime(Indice), DateTime)
+                        OggettoHardware.DataScadenzaGaranzia = .GetDateTime(Indice)
                         Indice += CType(1S, Short)
 
-                        OggettoHardware.MatricolaRilevata = CType(.GetString(Indice), String).Trim
+                        OggettoHardware.MatricolaRilevata = .GetString(Indice).Trim
                         Indice += CType(1S, Short)
 
-                        OggettoHardware.SerialNumberRilevato = CType(.GetString(Indice), String).Trim
+                        OggettoHardware.SerialNumberRilevato = .GetString(Indice).Trim
                         Indice += CType(1S, Short)
 
-                        OggettoHardware.UUID = CType(.GetGuid(Indice), Guid)
+                        OggettoHardware.UUID = .GetGuid(Indice)
                         Indice += CType(1S, Short)
 
-                        OggettoHardware.UUIDRilevato = CType(.GetGuid(Indice), Guid)
+                        OggettoHardware.UUIDRilevato = .GetGuid(Indice)
                         Indice += CType(1S, Short)
 
                         OggettoHardware.DescrizioneProduttoreRilevata = _
-                        CType(.GetString(Indice), String).Trim
+                        .GetString(Indice).Trim
                         Indice += CType(1S, Short)
 
                         OggettoHardware.DescrizioneModelloRilevata = _
-                        CType(.GetString(Indice), String).Trim
+                        .GetString(Indice).Trim
                         Indice += CType(1S, Short)
 
                         ' Same fallback as for the modifying operator. Either missing login gives
                         ' the same placeholder, so the two cannot be told apart on screen.
                         Try
                             OggettoHardware.LoginOperatoreCreazione = _
-                                CType(.GetString(Indice), String).Trim
+                                .GetString(Indice).Trim
                         Catch ex As Exception
                             OggettoHardware.LoginOperatoreCreazione = "---\---"
                         End Try
                         Indice += CType(1S, Short)
 
-                        OggettoHardware.DataCreazione = CType(.GetDateTime(Indice), DateTime)
+                        OggettoHardware.DataCreazione = .GetDateTime(Indice)
                         Indice += CType(1S, Short)
 
-                        OggettoHardware.IMEI = CType(.GetString(Indice), String).Trim
+                        OggettoHardware.IMEI = .GetString(Indice).Trim
                         Indice += CType(1S, Short)
 
-                        OggettoHardware.PUK = CType(.GetString(Indice), String).Trim
+                        OggettoHardware.PUK = .GetString(Indice).Trim
                         Indice += CType(1S, Short)
 
-                        OggettoHardware.MSISDN = CType(.GetString(Indice), String).Trim
+                        OggettoHardware.MSISDN = .GetString(Indice).Trim
                         Indice += CType(1S, Short)
 
-                        OggettoHardware.SIDFlag1Hardware = CType(.GetGuid(Indice), Guid)
+                        OggettoHardware.SIDFlag1Hardware = .GetGuid(Indice)
                         Indice += CType(1S, Short)
-                        OggettoHardware.NoteFlag1Hardware = CType(.GetString(Indice), String).Trim
+                        OggettoHardware.NoteFlag1Hardware = .GetString(Indice).Trim
                         Indice += CType(1S, Short)
-                        OggettoHardware.SIDFlag2Hardware = CType(.GetGuid(Indice), Guid)
+                        OggettoHardware.SIDFlag2Hardware = .GetGuid(Indice)
                         Indice += CType(1S, Short)
-                        OggettoHardware.NoteFlag2Hardware = CType(.GetString(Indice), String).Trim
+                        OggettoHardware.NoteFlag2Hardware = .GetString(Indice).Trim
                         Indice += CType(1S, Short)
-                        OggettoHardware.SIDFlag3Hardware = CType(.GetGuid(Indice), Guid)
+                        OggettoHardware.SIDFlag3Hardware = .GetGuid(Indice)
                         Indice += CType(1S, Short)
-                        OggettoHardware.NoteFlag3Hardware = CType(.GetString(Indice), String).Trim
+                        OggettoHardware.NoteFlag3Hardware = .GetString(Indice).Trim
                     End If
                     ' The reader is closed before its connection. The display lookups below
                     ' receive server and database names rather than this connection, so the

@@ -710,9 +710,9 @@ Public Class ControlloCondizionatoEreditatoSelezioneSupportoInterno350_light
 
                         TNGSSID = .GetGuid(IndiceColonna)
                         IndiceColonna += 1
-                        TNGSSDescrizione = CType(.GetString(IndiceColonna), String).Trim
+                        TNGSSDescrizione = .GetString(IndiceColonna).Trim
                         IndiceColonna += 1
-                        TNGSSNote = CType(.GetString(IndiceColonna), String).Trim
+                        TNGSSNote = .GetString(IndiceColonna).Trim
                         IndiceColonna += 1
 
                         '  se il sistema di supporto corrente è stato precedentemente selezionato per il tipo problema selezionato allora lo visualizzo!
@@ -864,9 +864,9 @@ Public Class ControlloCondizionatoEreditatoSelezioneSupportoInterno350_light
 
                                 TNGSSID = .GetGuid(IndiceColonna)
                                 IndiceColonna += 1
-                                TNGSSDescrizione = CType(.GetString(IndiceColonna), String).Trim
+                                TNGSSDescrizione = .GetString(IndiceColonna).Trim
                                 IndiceColonna += 1
-                                TNGSSNote = CType(.GetString(IndiceColonna), String).Trim
+                                TNGSSNote = .GetString(IndiceColonna).Trim
                                 IndiceColonna += 1
 
                                 '  se il sistema di supporto corrente è stato precedentemente selezionato per il tipo problema selezionato allora lo visualizzo!
@@ -1121,9 +1121,9 @@ Public Class ControlloCondizionatoEreditatoSelezioneSupportoInterno350_light
 
                         TNGSRSID = .GetGuid(IndiceColonna)
                         IndiceColonna += 1
-                        TNGSRSDescrizione = CType(.GetString(IndiceColonna), String).Trim
+                        TNGSRSDescrizione = .GetString(IndiceColonna).Trim
                         IndiceColonna += 1
-                        TNGSRSNote = CType(.GetString(IndiceColonna), String).Trim
+                        TNGSRSNote = .GetString(IndiceColonna).Trim
                         IndiceColonna += 1
 
                         '  se il sistema di supporto corrente è stato precedentemente selezionato per il tipo problema selezionato allora lo visualizzo!
@@ -1258,9 +1258,9 @@ Public Class ControlloCondizionatoEreditatoSelezioneSupportoInterno350_light
 
                                 TNGSRSID = .GetGuid(IndiceColonna)
                                 IndiceColonna += 1
-                                TNGSRSDescrizione = CType(.GetString(IndiceColonna), String).Trim
+                                TNGSRSDescrizione = .GetString(IndiceColonna).Trim
                                 IndiceColonna += 1
-                                TNGSRSNote = CType(.GetString(IndiceColonna), String).Trim
+                                TNGSRSNote = .GetString(IndiceColonna).Trim
                                 IndiceColonna += 1
 
                                 '  se il sistema di supporto corrente è stato precedentemente selezionato per il tipo problema selezionato allora lo visualizzo!
@@ -1510,9 +1510,9 @@ Public Class ControlloCondizionatoEreditatoSelezioneSupportoInterno350_light
 
                         GSSID = .GetGuid(IndiceColonna)
                         IndiceColonna += 1
-                        GSSDescrizione = CType(.GetString(IndiceColonna), String).Trim
+                        GSSDescrizione = .GetString(IndiceColonna).Trim
                         IndiceColonna += 1
-                        GSSNote = CType(.GetString(IndiceColonna), String).Trim
+                        GSSNote = .GetString(IndiceColonna).Trim
                         IndiceColonna += 1
 
                         '  se il sistema di supporto corrente è stato precedentemente selezionato per il tipo problema selezionato allora lo visualizzo!
@@ -1651,9 +1651,9 @@ Public Class ControlloCondizionatoEreditatoSelezioneSupportoInterno350_light
 
                                 GSSID = .GetGuid(IndiceColonna)
                                 IndiceColonna += 1
-                                GSSDescrizione = CType(.GetString(IndiceColonna), String).Trim
+                                GSSDescrizione = .GetString(IndiceColonna).Trim
                                 IndiceColonna += 1
-                                GSSNote = CType(.GetString(IndiceColonna), String).Trim
+                                GSSNote = .GetString(IndiceColonna).Trim
                                 IndiceColonna += 1
 
                                 '  se il sistema di supporto corrente è stato precedentemente selezionato per il tipo problema selezionato allora lo visualizzo!
@@ -2244,7 +2244,7 @@ Public Class ControlloCondizionatoEreditatoSelezioneSupportoInterno350_light
 
                         TNGSSId = .GetGuid(NextItem)
                         NextItem += 1
-                        TNGSSDescrizione = CType(.GetString(NextItem), String).Trim
+                        TNGSSDescrizione = .GetString(NextItem).Trim
                         NextItem += 1
 
                         ' Same test the loaders use, except that these checks always call the
@@ -2317,7 +2317,7 @@ Public Class ControlloCondizionatoEreditatoSelezioneSupportoInterno350_light
 
                                 TNGSSId = .GetGuid(NextItem)
                                 NextItem += 1
-                                TNGSSDescrizione = CType(.GetString(NextItem), String).Trim
+                                TNGSSDescrizione = .GetString(NextItem).Trim
                                 NextItem += 1
 
                                 If .GetBoolean(NextItem) = True Or (Me.SwAutorizzazionePerGruppoSupportoPredefinitoSuOggettoAAssegnazione_internal = True And TNGSSId = Me.SIDTipoGruppoSupporto1PredefinitoSuOggetto_internal) Then
@@ -2508,7 +2508,7 @@ Public Class ControlloCondizionatoEreditatoSelezioneSupportoInterno350_light
                             NextItem += 1
                             TNGSRSId = .GetGuid(NextItem)
                             NextItem += 1
-                            TNGSRSDescrizione = CType(.GetString(NextItem), String).Trim
+                            TNGSRSDescrizione = .GetString(NextItem).Trim
                             NextItem += 1
 
                             If .GetBoolean(NextItem) = True Or (Me.SwAutorizzazionePerGruppoSupportoPredefinitoSuOggettoAAssegnazione_internal = True And TNGSRSId = Me.SIDTipoGruppoSupporto2PredefinitoSuOggetto_internal) Then
@@ -2582,7 +2582,7 @@ Public Class ControlloCondizionatoEreditatoSelezioneSupportoInterno350_light
                                 NextItem += 1
                                 TNGSRSId = .GetGuid(NextItem)
                                 NextItem += 1
-                                TNGSRSDescrizione = CType(.GetString(NextItem), String).Trim
+                                TNGSRSDescrizione = .GetString(NextItem).Trim
                                 NextItem += 1
 
                                 If .GetBoolean(NextItem) = True Or (Me.SwAutorizzazionePerGruppoSupportoPredefinitoSuOggettoAAssegnazione_internal = True And TNGSRSId = Me.SIDTipoGruppoSupporto2PredefinitoSuOggetto_internal) Then
@@ -2754,7 +2754,7 @@ Public Class ControlloCondizionatoEreditatoSelezioneSupportoInterno350_light
 
                         GSSId = .GetGuid(NextItem)
                         NextItem += 1
-                        GSSDescrizione = CType(.GetString(NextItem), String).Trim
+                        GSSDescrizione = .GetString(NextItem).Trim
                         NextItem += 1
 
                         If .GetBoolean(NextItem) = True Or (Me.SwAutorizzazionePerGruppoSupportoPredefinitoSuOggettoAAssegnazione_internal = True And GSSId = Me.SIDGruppoSupportoPredefinitoSuOggetto_internal) Then
@@ -2826,7 +2826,7 @@ Public Class ControlloCondizionatoEreditatoSelezioneSupportoInterno350_light
 
                                 GSSId = .GetGuid(NextItem)
                                 NextItem += 1
-                                GSSDescrizione = CType(.GetString(NextItem), String).Trim
+                                GSSDescrizione = .GetString(NextItem).Trim
                                 NextItem += 1
 
                                 If .GetBoolean(NextItem) = True Or (Me.SwAutorizzazionePerGruppoSupportoPredefinitoSuOggettoAAssegnazione_internal = True And GSSId = Me.SIDGruppoSupportoPredefinitoSuOggetto_internal) Then

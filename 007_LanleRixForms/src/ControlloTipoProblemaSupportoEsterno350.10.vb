@@ -149,14 +149,14 @@ Partial Public Class ControlloTipoProblemaSupportoEsterno350
                             ' Ordinals follow the select list: 0 is SIDContratto, 1 is the
                             ' description, 2 is the authorisation flag. Changing the column order
                             ' in the SQL requires changing these reads.
-                            SIDContratto = CType(.GetGuid(Indice), Guid)
+                            SIDContratto = .GetGuid(Indice)
                             Indice += 1
                             ' GetString throws on a NULL description. Trim removes padding before
                             ' the default suffix is appended, giving for example "Base
                             ' (Predefinito)".
-                            DescrizioneContratto = CType(.GetString(Indice), String).Trim & " (" & My.Resources.Predefinito & ")"
+                            DescrizioneContratto = .GetString(Indice).Trim & " (" & My.Resources.Predefinito & ")"
                             Indice += 1
-                            Autorizzato = CType(.GetBoolean(Indice), Boolean)
+                            Autorizzato = .GetBoolean(Indice)
                             NodoSelezionato = NodoPadre.Nodes.Add(DescrizioneContratto)
                             NodoSelezionato.Tag = New TipoNodo(TipoNodoAlberoStruttura.FornitoreContrattiAutorizzatiTipoProblema)
                             NodoSelezionato.Tag.SIDFornitore = SIDFornitore
@@ -246,11 +246,11 @@ Partial Public Class ControlloTipoProblemaSupportoEsterno350
                                 ' row.
                                 Do While .Read()
                                     Indice = 0
-                                    SIDContratto = CType(.GetGuid(Indice), Guid)
+                                    SIDContratto = .GetGuid(Indice)
                                     Indice += 1
-                                    DescrizioneContratto = CType(.GetString(Indice), String).Trim
+                                    DescrizioneContratto = .GetString(Indice).Trim
                                     Indice += 1
-                                    Autorizzato = CType(.GetBoolean(Indice), Boolean)
+                                    Autorizzato = .GetBoolean(Indice)
                                     NodoSelezionato = NodoPadre.Nodes.Add(DescrizioneContratto)
                                     NodoSelezionato.Tag = New TipoNodo(TipoNodoAlberoStruttura.FornitoreContrattiAutorizzatiTipoProblema)
                                     NodoSelezionato.Tag.SIDFornitore = SIDFornitore

@@ -170,7 +170,7 @@ Partial Public Class ControlloTipoProblemaSupportoInterno350
                             Indice += 1
                             ' GetBoolean throws on a NULL value. The exception is not caught here,
                             ' so it stops the load part-way, after the nodes already added.
-                            PredefinitoAbilitato = CBool(.GetBoolean(Indice))
+                            PredefinitoAbilitato = .GetBoolean(Indice)
 
                             'Aggiungo il nodo
                             NodoGruppoSupporto1 = NodoPadre.Nodes.Add(DescrizioneTipoGruppoSupporto1)
@@ -267,7 +267,7 @@ Partial Public Class ControlloTipoProblemaSupportoInterno350
 
                                     'Leggo se il GruppoSupporto1 è abilitato
                                     Indice += 1
-                                    PredefinitoAbilitato = CBool(.GetBoolean(Indice))
+                                    PredefinitoAbilitato = .GetBoolean(Indice)
 
                                     'Aggiungo il nodo
                                     NodoGruppoSupporto1 = NodoPadre.Nodes.Add(DescrizioneTipoGruppoSupporto1)
@@ -473,7 +473,7 @@ Partial Public Class ControlloTipoProblemaSupportoInterno350
 
                             'Leggo se il GruppoSupporto2 è abilitato
                             Indice += 1
-                            PredefinitoAbilitato = CBool(.GetBoolean(Indice))
+                            PredefinitoAbilitato = .GetBoolean(Indice)
 
                             'Aggiungo il nodo
                             NodoGruppoSupporto2 = NodoPadre.Nodes.Add(DescrizioneTipoGruppoSupporto2)
@@ -569,7 +569,7 @@ Partial Public Class ControlloTipoProblemaSupportoInterno350
 
                                     'Leggo se il GruppoSupporto2 è abilitato
                                     Indice += 1
-                                    PredefinitoAbilitato = CBool(.GetBoolean(Indice))
+                                    PredefinitoAbilitato = .GetBoolean(Indice)
 
                                     'Aggiungo il nodo
                                     NodoGruppoSupporto2 = NodoPadre.Nodes.Add(DescrizioneTipoGruppoSupporto2)

@@ -1320,7 +1320,7 @@ Public Class ControlloTipoProblemaTipiSoluzioneAutorizzatiDisapprovazione350
 
                                 '------------------------------------------------
                                 ' tipo soluzione 1 supporto disapprovazione
-                                DisponibileDisapprovazione = CBool(.GetBoolean(MyIndice))
+                                DisponibileDisapprovazione = .GetBoolean(MyIndice)
 
                                 ' The node is tagged before its look is chosen; tag and look are
                                 ' independent, and the SID must be set before the recursion below.
@@ -1410,7 +1410,7 @@ Public Class ControlloTipoProblemaTipiSoluzioneAutorizzatiDisapprovazione350
 
                                     '------------------------------------------------
                                     ' tipo soluzione 1 supporto disapprovazione
-                                    DisponibileDisapprovazione = CBool(.GetBoolean(MyIndice))
+                                    DisponibileDisapprovazione = .GetBoolean(MyIndice)
 
                                     NodoCorrente = NodoPadre.Nodes.Add(Descrizione)
                                     NodoCorrente.Tag = New TipoNodo(TipoNodoAlberoStruttura.TIPO_SOLUZIONE_1_AUTORIZZATI)
@@ -1583,7 +1583,7 @@ Public Class ControlloTipoProblemaTipiSoluzioneAutorizzatiDisapprovazione350
 
                                 '------------------------------------------------
                                 ' tipo soluzione 2 supporto disapprovazione
-                                DisponibileDisapprovazione = CBool(.GetBoolean(MyIndice))
+                                DisponibileDisapprovazione = .GetBoolean(MyIndice)
 
                                 ' Named or default level-2 node: it keeps both SIDs in Tag for
                                 ' removal and for the level-3 loader.
@@ -1674,7 +1674,7 @@ Public Class ControlloTipoProblemaTipiSoluzioneAutorizzatiDisapprovazione350
 
                                     '------------------------------------------------
                                     ' tipo soluzione 2 supporto disapprovazione
-                                    DisponibileDisapprovazione = CBool(.GetBoolean(MyIndice))
+                                    DisponibileDisapprovazione = .GetBoolean(MyIndice)
 
                                     NodoCorrente = NodoPadre.Nodes.Add(Descrizione)
                                     NodoCorrente.Tag = New TipoNodo(TipoNodoAlberoStruttura.TIPO_SOLUZIONE_2_AUTORIZZATI)
@@ -1859,7 +1859,7 @@ Public Class ControlloTipoProblemaTipiSoluzioneAutorizzatiDisapprovazione350
 
                             '------------------------------------------------
                             ' tipo soluzione 3 supporto disapprovazione
-                            DisponibileDisapprovazione = CBool(.GetBoolean(MyIndice))
+                            DisponibileDisapprovazione = .GetBoolean(MyIndice)
 
                             ' Default leaf: the first row only, tagged with all three SIDs so that
                             ' Remove can name it.
@@ -1951,7 +1951,7 @@ Public Class ControlloTipoProblemaTipiSoluzioneAutorizzatiDisapprovazione350
 
                                     '------------------------------------------------
                                     ' tipo soluzione 3 supporto disapprovazione
-                                    DisponibileDisapprovazione = CBool(.GetBoolean(MyIndice))
+                                    DisponibileDisapprovazione = .GetBoolean(MyIndice)
 
                                     ' Named leaves: one per row, ordered by description, with no
                                     ' recursion.
@@ -2138,7 +2138,7 @@ Public Class ControlloTipoProblemaTipiSoluzioneAutorizzatiDisapprovazione350
 
                             '------------------------------------------------
                             ' tipo soluzione 1 supporto disapprovazione
-                            DisponibileDisapprovazione = CBool(.GetBoolean(MyIndice))
+                            DisponibileDisapprovazione = .GetBoolean(MyIndice)
 
                             ' Single default row: tagged, styled from the function bit, then
                             ' expanded into level 2.
@@ -2221,7 +2221,7 @@ Public Class ControlloTipoProblemaTipiSoluzioneAutorizzatiDisapprovazione350
 
                                     '------------------------------------------------
                                     ' tipo soluzione 1 supporto disapprovazione
-                                    DisponibileDisapprovazione = CBool(.GetBoolean(MyIndice))
+                                    DisponibileDisapprovazione = .GetBoolean(MyIndice)
 
                                     NodoCorrente = NodoPadre.Nodes.Add(Descrizione)
                                     NodoCorrente.Tag = New TipoNodo(TipoNodoAlberoStruttura.TIPO_SOLUZIONE_1_AUTORIZZATI)
@@ -2396,7 +2396,7 @@ Public Class ControlloTipoProblemaTipiSoluzioneAutorizzatiDisapprovazione350
 
                             '------------------------------------------------
                             ' tipo soluzione 2 supporto disapprovazione
-                            DisponibileDisapprovazione = CBool(.GetBoolean(MyIndice))
+                            DisponibileDisapprovazione = .GetBoolean(MyIndice)
 
                             ' Default level-2 node for type 3: tagged with S1 and S2, styled from
                             ' the function bit.
@@ -2485,7 +2485,7 @@ Public Class ControlloTipoProblemaTipiSoluzioneAutorizzatiDisapprovazione350
 
                                     '------------------------------------------------
                                     ' tipo soluzione 2 supporto disapprovazione
-                                    DisponibileDisapprovazione = CBool(.GetBoolean(MyIndice))
+                                    DisponibileDisapprovazione = .GetBoolean(MyIndice)
 
                                     NodoCorrente = NodoPadre.Nodes.Add(Descrizione)
                                     NodoCorrente.Tag = New TipoNodo(TipoNodoAlberoStruttura.TIPO_SOLUZIONE_2_AUTORIZZATI)
@@ -2668,7 +2668,7 @@ Public Class ControlloTipoProblemaTipiSoluzioneAutorizzatiDisapprovazione350
 
                             '------------------------------------------------
                             ' tipo soluzione 3 supporto disapprovazione
-                            DisponibileDisapprovazione = CBool(.GetBoolean(MyIndice))
+                            DisponibileDisapprovazione = .GetBoolean(MyIndice)
 
                             ' Default leaf: read once, carries all three SIDs, and its look
                             ' follows the function bit.
@@ -2760,7 +2760,7 @@ Public Class ControlloTipoProblemaTipiSoluzioneAutorizzatiDisapprovazione350
 
                                     '------------------------------------------------
                                     ' tipo soluzione 3 supporto disapprovazione
-                                    DisponibileDisapprovazione = CBool(.GetBoolean(MyIndice))
+                                    DisponibileDisapprovazione = .GetBoolean(MyIndice)
 
                                     ' Named leaves, one per row, ordered by description; this is
                                     ' the deepest level.

@@ -2753,7 +2753,7 @@ Public Class ElencoDocumenti
                         ' Read is called once: the filter includes SIDDocumento, so at most one
                         ' row is expected.
                         .Read()
-                        DescrizioneDocumento = Trim(CStr(.GetString(0)))
+                        DescrizioneDocumento = Trim(.GetString(0))
                         Try
                             ' GetValue returns an Object, which is converted to the Byte array on
                             ' assignment. A value that is not a byte array lands in the Catch.
@@ -2869,7 +2869,7 @@ Public Class ElencoDocumenti
                 With Reader
                     If .HasRows = True Then
                         .Read()
-                        DescrizioneDocumento = Trim(CStr(.GetString(0)))
+                        DescrizioneDocumento = Trim(.GetString(0))
                         Try
                             BufferDocumento = .GetValue(1)
                         Catch ex2 As Exception
@@ -2974,7 +2974,7 @@ Public Class ElencoDocumenti
                 With Reader
                     If .HasRows = True Then
                         .Read()
-                        DescrizioneDocumento = Trim(CStr(.GetString(0)))
+                        DescrizioneDocumento = Trim(.GetString(0))
                         Try
                             BufferDocumento = .GetValue(1)
                         Catch ex2 As Exception

@@ -143,7 +143,7 @@ Partial Public Class FormLogModifiche
                             ' The SID is present here. suser_sname returns NULL when no server
                             ' login matches it, GetString then throws, and the operator is shown
                             ' as OperatoreNullo_internal rather than StringaNulla_internal.
-                            ValoreNomeSIDVecchio = CStr(.GetString(ValoreIntero)).Trim 'suser_sname(ValoreSIDVecchio)
+                            ValoreNomeSIDVecchio = .GetString(ValoreIntero).Trim 'suser_sname(ValoreSIDVecchio)
                         Catch
                             ValoreNomeSIDVecchio = OperatoreNullo_internal
                         End Try
@@ -163,7 +163,7 @@ Partial Public Class FormLogModifiche
                         ValoreNomeSIDNuovo = StringaNulla_internal
                     Else
                         Try
-                            ValoreNomeSIDNuovo = CStr(.GetString(ValoreIntero)).Trim 'suser_sname(ValoreSIDNuovo)
+                            ValoreNomeSIDNuovo = .GetString(ValoreIntero).Trim 'suser_sname(ValoreSIDNuovo)
                         Catch
                             ValoreNomeSIDNuovo = OperatoreNullo_internal
                         End Try
@@ -171,7 +171,7 @@ Partial Public Class FormLogModifiche
                     ValoreIntero += 1
 
                     Try
-                        ValoreStringaVecchio = CStr(.GetString(ValoreIntero)).Trim 'ValoreStringaVecchio
+                        ValoreStringaVecchio = .GetString(ValoreIntero).Trim 'ValoreStringaVecchio
                         ' A NULL value, an empty string and a string of blanks all end up as
                         ' StringaNulla_internal.
                         If ValoreStringaVecchio = "" Then ValoreStringaVecchio = StringaNulla_internal
@@ -181,7 +181,7 @@ Partial Public Class FormLogModifiche
                     ValoreIntero += 1
 
                     Try
-                        ValoreStringaNuovo = CStr(.GetString(ValoreIntero)).Trim 'ValoreStringaNuovo
+                        ValoreStringaNuovo = .GetString(ValoreIntero).Trim 'ValoreStringaNuovo
                         If ValoreStringaNuovo = "" Then ValoreStringaNuovo = StringaNulla_internal
                     Catch
                         ValoreStringaNuovo = StringaNulla_internal

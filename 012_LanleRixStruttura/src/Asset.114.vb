@@ -81,7 +81,7 @@ Partial Public Class Asset
                     If .HasRows Then
                         .Read()
 
-                        SIDOperatore = CType(.GetGuid(0), Guid)
+                        SIDOperatore = .GetGuid(0)
                         DescrizioneOperatore = Trim(.GetString(1))
                         Try
                             ' suser_sname returns NULL when the stored SID matches no login, and

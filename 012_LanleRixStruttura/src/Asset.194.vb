@@ -98,15 +98,15 @@ Partial Public Class Asset
                         ' Each typed Get call throws on a NULL value, so every column read here
                         ' must be non-null in the table.
                         NewGUIDConnettore = .GetGuid(0)
-                        NomeConnettore = CType(.GetString(1), String).Trim
+                        NomeConnettore = .GetString(1).Trim
                         ' The server name is trimmed and lowercased before it is shown, stored and
                         ' compared, so the match below only ever sees the lowercase form.
-                        NomeServerConnettore = CType(.GetString(2), String).Trim.ToLower
+                        NomeServerConnettore = .GetString(2).Trim.ToLower
                         ' This reads a column with the same name as ordinal 1 again, so
                         ' NomeConnettore ends up with the same value.
-                        NomeConnettore = CType(.GetString(3), String).Trim
-                        NomeServizioNTClient = CType(.GetString(4), String).Trim
-                        ApprovazioneClientRichiesta = CType(.GetBoolean(5), Boolean)
+                        NomeConnettore = .GetString(3).Trim
+                        NomeServizioNTClient = .GetString(4).Trim
+                        ApprovazioneClientRichiesta = .GetBoolean(5)
                         ' For example, server "SRV01 " and connector "Main" give the title "srv01
                         ' [Main]".
                         TitoloNodoServerConnettore = NomeServerConnettore + " [" + NomeConnettore + "]"

@@ -79,7 +79,7 @@ Partial Public Class Asset
                     If .HasRows Then
                         .Read()
                         'SIDFlag1ServizioEnterprise
-                        SIDFlag1ServizioEnterprise = CType(.GetGuid(0), Guid)
+                        SIDFlag1ServizioEnterprise = .GetGuid(0)
                         'DescrizioneFlag1ServizioEnterprise
                         DescrizioneFlag1ServizioEnterprise = Trim(.GetString(1))
                         If SIDFlag1ServizioEnterprise = GUID_SISTEMA Then
@@ -323,7 +323,7 @@ Partial Public Class Asset
                                 End If
 
                                 'SIDFlag1ServizioEnterprise
-                                SIDFlag1ServizioEnterprise = CType(.GetGuid(0), Guid)
+                                SIDFlag1ServizioEnterprise = .GetGuid(0)
                                 'DescrizioneFlag1ServizioEnterprise
                                 DescrizioneFlag1ServizioEnterprise = Trim(.GetString(1))
 

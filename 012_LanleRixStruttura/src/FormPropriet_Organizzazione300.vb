@@ -375,21 +375,21 @@ Public Class FormProprietàOrganizzazione300
                         Riga += 1
                         UltimaChiamataAperta = .GetInt32(Riga)
                         Riga += 1
-                        SospensioneAmministrativa = CBool(.GetBoolean(Riga))
+                        SospensioneAmministrativa = .GetBoolean(Riga)
                         Riga += 1
                         Try
                             ' A NULL date makes GetDateTime throw, and DATA_DUMMY marks "no date".
-                            DataSospensioneAmministrativa = CDate(.GetDateTime(Riga))
+                            DataSospensioneAmministrativa = .GetDateTime(Riga)
                         Catch Eccezione As Exception
                             DataSospensioneAmministrativa = DATA_DUMMY
                         End Try
                         Riga += 1
                         NoteSospensioneAmministrativa = Trim(.GetString(Riga))
                         Riga += 1
-                        BloccoAmministrativo = CBool(.GetBoolean(Riga))
+                        BloccoAmministrativo = .GetBoolean(Riga)
                         Riga += 1
                         Try
-                            DataBloccoAmministrativo = CDate(.GetDateTime(Riga))
+                            DataBloccoAmministrativo = .GetDateTime(Riga)
                         Catch Eccezione As Exception
                             DataBloccoAmministrativo = DATA_DUMMY
                         End Try
@@ -403,11 +403,11 @@ Public Class FormProprietàOrganizzazione300
                         End Try
                         Riga += 1
                         ' Unlike the other dates, this read is not guarded against NULL.
-                        DataModifica = CDate(.GetDateTime(Riga))
+                        DataModifica = .GetDateTime(Riga)
                         Riga += 1
                         SIDModuloStampaChiamate = .GetGuid(Riga)
                         Riga += 1
-                        ModuloStampaChiamateBloccato = CBool(.GetBoolean(Riga))
+                        ModuloStampaChiamateBloccato = .GetBoolean(Riga)
                     End If
                     .Close()
                 End With

@@ -193,15 +193,15 @@ Partial Friend Class OggettoMail
                     i += 1
 
                     'si tratta di un contatto non in rubrica!
-                    NomeContattoAlternativo = CType(.GetString(i), String).Trim
+                    NomeContattoAlternativo = .GetString(i).Trim
                     i += 1
-                    TelefonoContattoAlternativo = CType(.GetString(i), String).Trim
+                    TelefonoContattoAlternativo = .GetString(i).Trim
                     i += 1
-                    EMailContattoAlternativo = CType(.GetString(i), String).Trim
+                    EMailContattoAlternativo = .GetString(i).Trim
                     i += 1
-                    IndirizzoContattoAlternativo = CType(.GetString(i), String).Trim
+                    IndirizzoContattoAlternativo = .GetString(i).Trim
                     i += 1
-                    NoteContattoAlternativo = CType(.GetString(i), String).Trim
+                    NoteContattoAlternativo = .GetString(i).Trim
                     i += 1
 
                     DataApertura = .GetDateTime(i)
@@ -209,7 +209,7 @@ Partial Friend Class OggettoMail
                     Try
                         ' The opening login is not trimmed, unlike the alternative-contact
                         ' strings around it. If it cannot be read, it falls back to "---\---".
-                        LoginOperatoreApertura = CType(.GetString(i), String)
+                        LoginOperatoreApertura = .GetString(i)
                     Catch exx As Exception
                         LoginOperatoreApertura = "---\---"
                     End Try
@@ -222,9 +222,9 @@ Partial Friend Class OggettoMail
                     SIDTipoProblema3 = .GetGuid(i)
                     i += 1
 
-                    TitoloProblema = CType(.GetString(i), String).Trim
+                    TitoloProblema = .GetString(i).Trim
                     i += 1
-                    NoteProblema = CType(.GetString(i), String).Trim
+                    NoteProblema = .GetString(i).Trim
                     i += 1
 
                     SIDFornitoreSupporto = .GetGuid(i)
@@ -237,7 +237,7 @@ Partial Friend Class OggettoMail
                     i += 1
 
 
-                    CodiceChiamataEsterna = CType(.GetString(i), String).Trim
+                    CodiceChiamataEsterna = .GetString(i).Trim
                     i += 1
                     ' The activity deadline is optional. A NULL becomes DATA_DUMMY, and no
                     ' login is tied to it.
@@ -278,7 +278,7 @@ Partial Friend Class OggettoMail
                     ' branch runs.
                     If DataPrimaAssegnazione <> DATA_DUMMY Then
                         Try
-                            LoginOperatorePrimaAssegnazione = CType(.GetString(i), String).Trim
+                            LoginOperatorePrimaAssegnazione = .GetString(i).Trim
                         Catch exx As Exception
                             LoginOperatorePrimaAssegnazione = "---\---"
                         End Try
@@ -289,7 +289,7 @@ Partial Friend Class OggettoMail
 
                     If DataAssegnazioneCorrente <> DATA_DUMMY Then
                         Try
-                            LoginOperatoreAssegnazioneCorrente = CType(.GetString(i), String).Trim
+                            LoginOperatoreAssegnazioneCorrente = .GetString(i).Trim
                         Catch exx As Exception
                             LoginOperatoreAssegnazioneCorrente = "---\---"
                         End Try
@@ -303,7 +303,7 @@ Partial Friend Class OggettoMail
                     ' current assignment date.
                     If DataAssegnazioneCorrente <> DATA_DUMMY Then
                         Try
-                            LoginOperatoreAssegnato = CType(.GetString(i), String).Trim
+                            LoginOperatoreAssegnato = .GetString(i).Trim
                         Catch exx As Exception
                             LoginOperatoreAssegnato = "---\---"
                         End Try
@@ -324,7 +324,7 @@ Partial Friend Class OggettoMail
                     i += 1
                     If DataAnnullamento <> DATA_DUMMY Then
                         Try
-                            LoginOperatoreAnnullamento = CType(.GetString(i), String).Trim
+                            LoginOperatoreAnnullamento = .GetString(i).Trim
                         Catch exx As Exception
                             LoginOperatoreAnnullamento = "---\---"
                         End Try
@@ -344,7 +344,7 @@ Partial Friend Class OggettoMail
                         Try
                             ' The two processing logins keep their raw value without Trim, so
                             ' they may carry trailing spaces that the other logins lose.
-                            LoginOperatorePrimaLavorazione = CType(.GetString(i), String)
+                            LoginOperatorePrimaLavorazione = .GetString(i)
                         Catch exx As Exception
                             LoginOperatorePrimaLavorazione = "---\---"
                         End Try
@@ -362,7 +362,7 @@ Partial Friend Class OggettoMail
                     i += 1
                     If DataLavorazioneCorrente <> DATA_DUMMY Then
                         Try
-                            LoginOperatoreLavorazioneCorrente = CType(.GetString(i), String)
+                            LoginOperatoreLavorazioneCorrente = .GetString(i)
                         Catch exx As Exception
                             LoginOperatoreLavorazioneCorrente = "---\---"
                         End Try
@@ -379,7 +379,7 @@ Partial Friend Class OggettoMail
                     i += 1
                     If DataApprovazione <> DATA_DUMMY Then
                         Try
-                            LoginOperatoreApprovazione = CType(.GetString(i), String).Trim
+                            LoginOperatoreApprovazione = .GetString(i).Trim
                         Catch exx As Exception
                             LoginOperatoreApprovazione = "---\---"
                         End Try
@@ -396,7 +396,7 @@ Partial Friend Class OggettoMail
                     i += 1
                     If DataSospensione <> DATA_DUMMY Then
                         Try
-                            LoginOperatoreSospensione = CType(.GetString(i), String).Trim
+                            LoginOperatoreSospensione = .GetString(i).Trim
                         Catch exx As Exception
                             LoginOperatoreSospensione = "---\---"
                         End Try
@@ -421,7 +421,7 @@ Partial Friend Class OggettoMail
                     i += 1
                     If DataChiusura <> DATA_DUMMY Then
                         Try
-                            LoginOperatoreChiusura = CType(.GetString(i), String).Trim
+                            LoginOperatoreChiusura = .GetString(i).Trim
                         Catch exx As Exception
                             LoginOperatoreChiusura = "---\---"
                         End Try
@@ -438,7 +438,7 @@ Partial Friend Class OggettoMail
                     i += 1
                     If DataValutazione <> DATA_DUMMY Then
                         Try
-                            LoginOperatoreValutazione = CType(.GetString(i), String).Trim
+                            LoginOperatoreValutazione = .GetString(i).Trim
                         Catch exx As Exception
                             LoginOperatoreValutazione = "---\---"
                         End Try
@@ -473,7 +473,7 @@ Partial Friend Class OggettoMail
                     SIDTipoSoluzione3 = .GetGuid(i)
                     i += 1
                     Try
-                        NoteSoluzione = CType(.GetString(i), String).Trim
+                        NoteSoluzione = .GetString(i).Trim
                     Catch exx As Exception
                         NoteSoluzione = ""
                     End Try
@@ -483,22 +483,22 @@ Partial Friend Class OggettoMail
                     i += 1
                     ' Flag notes are read without a Try, so a NULL note raises an exception
                     ' out of the method.
-                    NoteFlag1 = CType(.GetString(i), String).Trim
+                    NoteFlag1 = .GetString(i).Trim
                     i += 1
                     SIDFlag2 = .GetGuid(i)
                     i += 1
-                    NoteFlag2 = CType(.GetString(i), String).Trim
+                    NoteFlag2 = .GetString(i).Trim
                     i += 1
                     SIDFlag3 = .GetGuid(i)
                     i += 1
-                    NoteFlag3 = CType(.GetString(i), String).Trim
+                    NoteFlag3 = .GetString(i).Trim
 
                     i += 1
 
                     ' A modifying login that cannot be resolved falls back to "---\---". The
                     ' following DataModifica, at ordinal 58, is read unguarded.
                     Try
-                        LoginOperatoreModifica = CType(.GetString(i), String).Trim
+                        LoginOperatoreModifica = .GetString(i).Trim
                     Catch exx As Exception
                         LoginOperatoreModifica = "---\---"
                     End Try

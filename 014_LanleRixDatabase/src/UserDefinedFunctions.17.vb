@@ -320,7 +320,7 @@ Partial Public Class UserDefinedFunctions
                     End Try
                     ContoIndice += 1
                     Try
-                        IdUtenteSospensione = CType(.GetGuid(ContoIndice), Guid)
+                        IdUtenteSospensione = .GetGuid(ContoIndice)
                     Catch ex As Exception
                         ErrMessage = ex.Message
                         IdUtenteSospensione = GUID_NULLO

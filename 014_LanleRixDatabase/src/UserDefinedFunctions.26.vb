@@ -116,7 +116,7 @@ Partial Public Class UserDefinedFunctions
               IndiceCampo = 0
               ' GetGuid expects a non-null column, so a database NULL here raises an exception
               ' instead of matching. Wildcards must be stored as GUID_NULLO.
-              SIDTipoGruppoSupportoFound = CType(.GetGuid(IndiceCampo), Guid)
+              SIDTipoGruppoSupportoFound = .GetGuid(IndiceCampo)
 
               'Verifica il tipo gruppo di supporto indicato sia tra quelli autorizzati
               If SIDTipoGruppoSupportoFound = GUID_NULLO Then
@@ -223,7 +223,7 @@ Partial Public Class UserDefinedFunctions
 
                     'Recupera il tipo gruppo di supporto
                     IndiceCampo = 0
-                    SIDTipoGruppoSupportoFound = CType(.GetGuid(IndiceCampo), Guid)
+                    SIDTipoGruppoSupportoFound = .GetGuid(IndiceCampo)
 
                     'Verifica il tipo gruppo di supporto indicato sia tra quelli autorizzati
                     If SIDTipoGruppoSupportoFound = GUID_NULLO Then
@@ -332,7 +332,7 @@ Partial Public Class UserDefinedFunctions
 
                       'Recupera il tipo gruppo di supporto
                       IndiceCampo = 0
-                      SIDTipoGruppoSupportoFound = CType(.GetGuid(IndiceCampo), Guid)
+                      SIDTipoGruppoSupportoFound = .GetGuid(IndiceCampo)
 
                       'Verifica il tipo gruppo di supporto indicato sia tra quelli autorizzati
                       If SIDTipoGruppoSupportoFound = GUID_NULLO Then

@@ -370,7 +370,7 @@ Partial Public Class UserDefinedFunctions
             With dr
                 If dr.HasRows Then
                     dr.Read()
-                    Return_Value = CBool(dr.GetBoolean(0))
+                    Return_Value = dr.GetBoolean(0)
                 End If
                 dr.Close()
             End With

@@ -52,7 +52,7 @@ Partial Public Class UserDefinedFunctions
             With cmdrd
                 If .HasRows Then
                     .Read()
-                    SwAutorizzatoPerServiziEnterpriseConsentiAperturaSelfService = CBool(.GetBoolean(0))
+                    SwAutorizzatoPerServiziEnterpriseConsentiAperturaSelfService = .GetBoolean(0)
                 End If
                 ' The context connection allows only one open reader at a time, so each reader is
                 ' closed before the next command runs.
@@ -86,7 +86,7 @@ Partial Public Class UserDefinedFunctions
                         With cmdrd
                             If .HasRows Then
                                 .Read()
-                                SwAutorizzatoPerServiziEnterpriseConsentiAperturaSelfService = CBool(.GetBoolean(0))
+                                SwAutorizzatoPerServiziEnterpriseConsentiAperturaSelfService = .GetBoolean(0)
                             End If
                             .Close()
                         End With
@@ -116,7 +116,7 @@ Partial Public Class UserDefinedFunctions
                                     With cmdrd
                                         If .HasRows Then
                                             .Read()
-                                            SwAutorizzatoPerServiziEnterpriseConsentiAperturaSelfService = CBool(.GetBoolean(0))
+                                            SwAutorizzatoPerServiziEnterpriseConsentiAperturaSelfService = .GetBoolean(0)
                                         End If
                                         .Close()
                                     End With
@@ -147,7 +147,7 @@ Partial Public Class UserDefinedFunctions
                                                 With cmdrd
                                                     If .HasRows Then
                                                         .Read()
-                                                        SwAutorizzatoPerServiziEnterpriseConsentiAperturaSelfService = CBool(.GetBoolean(0))
+                                                        SwAutorizzatoPerServiziEnterpriseConsentiAperturaSelfService = .GetBoolean(0)
                                                     End If
                                                     .Close()
                                                 End With

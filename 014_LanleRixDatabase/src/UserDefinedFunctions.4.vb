@@ -73,7 +73,7 @@ Partial Public Class UserDefinedFunctions
 					' straight to the enum, so stored values must equal its members for a branch
 					' to run.
 					TipoOggetto = CType(.GetByte(0), TipoOggettoChiamata)
-					SIDOggetto = CType(.GetGuid(1), Guid)
+					SIDOggetto = .GetGuid(1)
 
 				End If
 
@@ -118,7 +118,7 @@ Partial Public Class UserDefinedFunctions
 							If .HasRows Then
 								.Read()
 
-								Risultato = CType(.GetGuid(0), Guid)
+								Risultato = .GetGuid(0)
 
 							End If
 
@@ -157,7 +157,7 @@ Partial Public Class UserDefinedFunctions
 							If .HasRows Then
 								.Read()
 
-								Risultato = CType(.GetGuid(0), Guid)
+								Risultato = .GetGuid(0)
 
 							End If
 
@@ -196,7 +196,7 @@ Partial Public Class UserDefinedFunctions
 							If .HasRows Then
 								.Read()
 
-								Risultato = CType(.GetGuid(0), Guid)
+								Risultato = .GetGuid(0)
 
 							End If
 
@@ -268,7 +268,7 @@ Partial Public Class UserDefinedFunctions
 					.Read()
 
 					TipoOggetto = CType(.GetByte(0), TipoOggettoChiamata)
-					SIDOggetto = CType(.GetGuid(1), Guid)
+					SIDOggetto = .GetGuid(1)
 
 				End If
 
@@ -318,7 +318,7 @@ Partial Public Class UserDefinedFunctions
 							If .HasRows Then
 								.Read()
 
-								Risultato = CType(.GetGuid(0), Guid)
+								Risultato = .GetGuid(0)
 
 							End If
 
@@ -387,7 +387,7 @@ Partial Public Class UserDefinedFunctions
 					.Read()
 
 					TipoOggetto = CType(.GetByte(0), TipoOggettoChiamata)
-					SIDOggetto = CType(.GetGuid(1), Guid)
+					SIDOggetto = .GetGuid(1)
 
 				End If
 
@@ -431,7 +431,7 @@ Partial Public Class UserDefinedFunctions
 							If .HasRows Then
 								.Read()
 
-								Risultato = CType(.GetGuid(0), Guid)
+								Risultato = .GetGuid(0)
 
 							End If
 
@@ -500,7 +500,7 @@ Partial Public Class UserDefinedFunctions
 					.Read()
 
 					TipoOggetto = CType(.GetByte(0), TipoOggettoChiamata)
-					SIDOggetto = CType(.GetGuid(1), Guid)
+					SIDOggetto = .GetGuid(1)
 
 				End If
 
@@ -543,7 +543,7 @@ Partial Public Class UserDefinedFunctions
 							If .HasRows Then
 								.Read()
 
-								Risultato = CType(.GetGuid(0), Guid)
+								Risultato = .GetGuid(0)
 
 							End If
 
@@ -613,7 +613,7 @@ Partial Public Class UserDefinedFunctions
 					.Read()
 
 					TipoOggetto = CType(.GetByte(0), TipoOggettoChiamata)
-					SIDOggetto = CType(.GetGuid(1), Guid)
+					SIDOggetto = .GetGuid(1)
 
 				End If
 
@@ -659,7 +659,7 @@ Partial Public Class UserDefinedFunctions
 							If .HasRows Then
 								.Read()
 
-								Risultato = CType(.GetGuid(0), Guid)
+								Risultato = .GetGuid(0)
 
 							End If
 
@@ -733,7 +733,7 @@ Partial Public Class UserDefinedFunctions
 					.Read()
 
 					TipoOggetto = CType(.GetByte(0), TipoOggettoChiamata)
-					SIDOggetto = CType(.GetGuid(1), Guid)
+					SIDOggetto = .GetGuid(1)
 
 				End If
 
@@ -774,7 +774,7 @@ Partial Public Class UserDefinedFunctions
 							If .HasRows Then
 								.Read()
 
-								Risultato = CType(.GetGuid(0), Guid)
+								Risultato = .GetGuid(0)
 
 							End If
 
