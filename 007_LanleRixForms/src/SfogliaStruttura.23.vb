@@ -27,15 +27,15 @@ Partial Public Class SfogliaStruttura
             T = Me.Albero.SelectedNode
             ' Tag is read late-bound, so every node's Tag must expose a TipoNodo member. Otherwise
             ' this line throws at run time.
-            Dim TN As New TipoNodo(CType(DirectCast(T.Tag, Object).TipoNodo, StoredProcedures.TipoNodoAlberoStruttura))
+            Dim TN As New TipoNodo(CType(T.Tag.TipoNodo, StoredProcedures.TipoNodoAlberoStruttura))
             '/// Gestione Tipo Ricerca
             Select Case TipoRicercaCorrente_internal
                 Case Is = TipoRicerca.CERCA_SERVIZIO_ENTERPRISE
                     If TN.f = StoredProcedures.TipoNodoAlberoStruttura.ServizioEnterprise Then
                         ' The names repeat those of the room case, but the event receives the
                         ' group ID first and the enterprise service ID second.
-                        Dim AreaAssociata As System.Guid = DirectCast(T.Tag, Object).SIDGruppoDiServizi
-                        Dim SitoAssociato As System.Guid = DirectCast(T.Tag, Object).SIDServizioEnterprise
+                        Dim AreaAssociata As System.Guid = T.Tag.SIDGruppoDiServizi
+                        Dim SitoAssociato As System.Guid = T.Tag.SIDServizioEnterprise
                         RaiseEvent Evento_ServizioEnterpriseSelezionato(AreaAssociata, SitoAssociato)
                     Else
                         MsgBox(My.Resources.Resources.È_necessario_selezionare_un_servizio_enterprise, MsgBoxStyle.Critical, My.Resources.Resources.Attenzione)
@@ -44,7 +44,7 @@ Partial Public Class SfogliaStruttura
 
                 Case Is = TipoRicerca.CERCA_FORNITORE
                     If TN.f = StoredProcedures.TipoNodoAlberoStruttura.Fornitore Then
-                        Dim AreaAssociata As System.Guid = DirectCast(T.Tag, Object).SIDFornitore
+                        Dim AreaAssociata As System.Guid = T.Tag.SIDFornitore
                         RaiseEvent Evento_FornitoreSelezionato(AreaAssociata)
                     Else
                         MsgBox(My.Resources.Resources.È_necessario_selezionare_un_fornitore, MsgBoxStyle.Critical, My.Resources.Resources.Attenzione)
@@ -54,8 +54,8 @@ Partial Public Class SfogliaStruttura
                 Case Is = TipoRicerca.CERCA_CONTRATTO
                     If TN.f = StoredProcedures.TipoNodoAlberoStruttura.Contratto Or TN.f = StoredProcedures.TipoNodoAlberoStruttura.SistemaFornitoriFornitoreContrattiContratto Then
                         ' The supplier ID comes first, then the contract ID.
-                        Dim AreaAssociata As System.Guid = DirectCast(T.Tag, Object).SIDFornitore
-                        Dim SitoAssociato As System.Guid = DirectCast(T.Tag, Object).SIDContratto
+                        Dim AreaAssociata As System.Guid = T.Tag.SIDFornitore
+                        Dim SitoAssociato As System.Guid = T.Tag.SIDContratto
                         RaiseEvent Evento_ContrattoSelezionato(AreaAssociata, SitoAssociato)
                     Else
                         MsgBox(My.Resources.Resources.È_necessario_selezionare_un_contratto, MsgBoxStyle.Critical, My.Resources.Resources.Attenzione)
@@ -66,11 +66,11 @@ Partial Public Class SfogliaStruttura
                 ' area down to room.
                 Case Is = TipoRicerca.TRASFERISCI_POSTAZIONE
                     If TN.f = StoredProcedures.TipoNodoAlberoStruttura.Room Then
-                        Dim AreaAssociata As System.Guid = DirectCast(T.Tag, Object).SIDArea
-                        Dim SitoAssociato As System.Guid = DirectCast(T.Tag, Object).SIDSito
-                        Dim BuildingAssociato As System.Guid = DirectCast(T.Tag, Object).SIDBuilding
-                        Dim PianoAssociato As System.Guid = DirectCast(T.Tag, Object).SIDPiano
-                        Dim RoomAssociata As System.Guid = DirectCast(T.Tag, Object).SIDRoom
+                        Dim AreaAssociata As System.Guid = T.Tag.SIDArea
+                        Dim SitoAssociato As System.Guid = T.Tag.SIDSito
+                        Dim BuildingAssociato As System.Guid = T.Tag.SIDBuilding
+                        Dim PianoAssociato As System.Guid = T.Tag.SIDPiano
+                        Dim RoomAssociata As System.Guid = T.Tag.SIDRoom
                         RaiseEvent Evento_RoomSelezionata(AreaAssociata, SitoAssociato, BuildingAssociato, PianoAssociato, RoomAssociata)
                     Else
                         MsgBox(My.Resources.Resources.È_necessario_selezionare_una_room, MsgBoxStyle.Critical, My.Resources.Resources.Attenzione)
@@ -81,12 +81,12 @@ Partial Public Class SfogliaStruttura
                 ' node. Both raise the same event.
                 Case Is = TipoRicerca.CERCA_POSTAZIONE, TipoRicerca.TRASFERISCI_HARDWARE
                     If TN.f = StoredProcedures.TipoNodoAlberoStruttura.Postazione Then
-                        Dim AreaAssociata As System.Guid = DirectCast(T.Tag, Object).SIDArea
-                        Dim SitoAssociato As System.Guid = DirectCast(T.Tag, Object).SIDSito
-                        Dim BuildingAssociato As System.Guid = DirectCast(T.Tag, Object).SIDBuilding
-                        Dim PianoAssociato As System.Guid = DirectCast(T.Tag, Object).SIDPiano
-                        Dim RoomAssociata As System.Guid = DirectCast(T.Tag, Object).SIDRoom
-                        Dim PostazioneAssociata As System.Guid = DirectCast(T.Tag, Object).SIDPostazione
+                        Dim AreaAssociata As System.Guid = T.Tag.SIDArea
+                        Dim SitoAssociato As System.Guid = T.Tag.SIDSito
+                        Dim BuildingAssociato As System.Guid = T.Tag.SIDBuilding
+                        Dim PianoAssociato As System.Guid = T.Tag.SIDPiano
+                        Dim RoomAssociata As System.Guid = T.Tag.SIDRoom
+                        Dim PostazioneAssociata As System.Guid = T.Tag.SIDPostazione
                         RaiseEvent Evento_PostazioneSelezionata(AreaAssociata, SitoAssociato, BuildingAssociato, PianoAssociato, RoomAssociata, PostazioneAssociata)
                     Else
                         MsgBox(My.Resources.Resources.È_necessario_selezionare_una_postazione, MsgBoxStyle.Critical, My.Resources.Resources.Attenzione)
@@ -95,13 +95,13 @@ Partial Public Class SfogliaStruttura
 
                 Case Is = TipoRicerca.CERCA_HARDWARE
                     If TN.f = StoredProcedures.TipoNodoAlberoStruttura.Hardware Then
-                        Dim AreaAssociata As System.Guid = DirectCast(T.Tag, Object).SIDArea
-                        Dim SitoAssociato As System.Guid = DirectCast(T.Tag, Object).SIDSito
-                        Dim BuildingAssociato As System.Guid = DirectCast(T.Tag, Object).SIDBuilding
-                        Dim PianoAssociato As System.Guid = DirectCast(T.Tag, Object).SIDPiano
-                        Dim RoomAssociata As System.Guid = DirectCast(T.Tag, Object).SIDRoom
-                        Dim PostazioneAssociata As System.Guid = DirectCast(T.Tag, Object).SIDPostazione
-                        Dim HardwareAssociato As System.Guid = DirectCast(T.Tag, Object).SIDHardware
+                        Dim AreaAssociata As System.Guid = T.Tag.SIDArea
+                        Dim SitoAssociato As System.Guid = T.Tag.SIDSito
+                        Dim BuildingAssociato As System.Guid = T.Tag.SIDBuilding
+                        Dim PianoAssociato As System.Guid = T.Tag.SIDPiano
+                        Dim RoomAssociata As System.Guid = T.Tag.SIDRoom
+                        Dim PostazioneAssociata As System.Guid = T.Tag.SIDPostazione
+                        Dim HardwareAssociato As System.Guid = T.Tag.SIDHardware
                         RaiseEvent Evento_OggettoHardwareSelezionato(AreaAssociata, SitoAssociato, BuildingAssociato, PianoAssociato, RoomAssociata, PostazioneAssociata, HardwareAssociato)
                     Else
                         MsgBox(My.Resources.Resources.È_necessario_selezionare_un_oggetto_hardware, MsgBoxStyle.Critical, My.Resources.Resources.Attenzione)
@@ -128,11 +128,11 @@ Partial Public Class SfogliaStruttura
             ' A right-click on empty space opens no menu.
             If Not T Is Nothing Then
                 Albero.Focus()
-                Dim ConfigurazioneLanleRix As Integer = DirectCast(T.Tag, Object).ConfigurazioneLanleRix
+                Dim ConfigurazioneLanleRix As Integer = T.Tag.ConfigurazioneLanleRix
                 ' A right-click does not leave the clicked node selected on its own. Setting it
                 ' here keeps SelectedNode equal to the clicked node while the menu is open.
                 Albero.SelectedNode = T
-                Dim TipoNodo As StoredProcedures.TipoNodoAlberoStruttura = DirectCast(T.Tag, Object).TipoNodo
+                Dim TipoNodo As StoredProcedures.TipoNodoAlberoStruttura = T.Tag.TipoNodo
 
                 ' All four items are disabled before each menu opens. The cases below only enable
                 ' items, so nothing carries over from the previous right-click. A node type with

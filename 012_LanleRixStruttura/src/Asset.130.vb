@@ -57,7 +57,7 @@ Partial Public Class Asset
         Dim SpMgr As New LanleRix.StoredProcedures.SP(ConnectionTimeOut_internal)
 
         'Apre il nodo
-        DirectCast(NodoPadre.Tag, Object).NodoAperto = True
+        NodoPadre.Tag.NodoAperto = True
 
         RaiseEvent MostraCursoreClessidra()
 
@@ -65,14 +65,14 @@ Partial Public Class Asset
 
         ' The Tag members are read late-bound through Object. The parent's Tag must expose all
         ' of these members, or the call fails at run time.
-        NomeServer = DirectCast(NodoPadre.Tag, Object).NomeServer
-        NomeDataBase = DirectCast(NodoPadre.Tag, Object).NomeDataBase
-        ConfigurazioneLanleRix = DirectCast(NodoPadre.Tag, Object).ConfigurazioneLanleRix
-        VersioneDataBase = DirectCast(NodoPadre.Tag, Object).VersioneDataBase
+        NomeServer = NodoPadre.Tag.NomeServer
+        NomeDataBase = NodoPadre.Tag.NomeDataBase
+        ConfigurazioneLanleRix = NodoPadre.Tag.ConfigurazioneLanleRix
+        VersioneDataBase = NodoPadre.Tag.VersioneDataBase
 
-        SIDTecnico = DirectCast(NodoPadre.Tag, Object).SIDTecnico
-        SIDOrganizzazione = DirectCast(NodoPadre.Tag, Object).SIDOrganizzazione
-        SIDTipoGruppoSupporto1 = DirectCast(NodoPadre.Tag, Object).SIDTipoGruppoSupporto1
+        SIDTecnico = NodoPadre.Tag.SIDTecnico
+        SIDOrganizzazione = NodoPadre.Tag.SIDOrganizzazione
+        SIDTipoGruppoSupporto1 = NodoPadre.Tag.SIDTipoGruppoSupporto1
 
         'Toglie i Nodi precedentemente inseriti, se presenti
         If NodoPadre.FirstNode IsNot Nothing Then
@@ -92,7 +92,7 @@ Partial Public Class Asset
                 ' Only TipoSchemaLogico children are removed, which are the access-denied
                 ' placeholders. Group-type children stay, so the read loop can find them again
                 ' and rename them in place.
-                If DirectCast(NodoFiglio.Tag, Object).TipoNodo = TipoNodoAlberoStruttura.TipoSchemaLogico Then
+                If NodoFiglio.Tag.TipoNodo = TipoNodoAlberoStruttura.TipoSchemaLogico Then
                     NodoFiglio.Remove()
                 End If
             Next
@@ -297,7 +297,7 @@ Partial Public Class Asset
                                     ' The loop does not stop at the first match, so if several
                                     ' children share the same id, the last one wins.
                                     For IndiceFiglio = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
-                                        If CType(DirectCast(NodoIniziale.Tag, Object).SIDTipoGruppoSupporto2, Guid) = SIDTipoGruppoSupporto2 Then
+                                        If CType(NodoIniziale.Tag.SIDTipoGruppoSupporto2, Guid) = SIDTipoGruppoSupporto2 Then
                                             NodoTrovato = True
                                             NodoFiglio = NodoIniziale
                                             ' An existing node is renamed rather than replaced,
@@ -405,14 +405,14 @@ Partial Public Class Asset
         Dim SpMgr As New LanleRix.StoredProcedures.SP(ConnectionTimeOut_internal)
 
         ' The parent's Tag must carry the same late-bound members that the full load reads.
-        NomeServer = DirectCast(NodoPadre.Tag, Object).NomeServer
-        NomeDataBase = DirectCast(NodoPadre.Tag, Object).NomeDataBase
-        ConfigurazioneLanleRix = DirectCast(NodoPadre.Tag, Object).ConfigurazioneLanleRix
-        VersioneDataBase = DirectCast(NodoPadre.Tag, Object).VersioneDataBase
+        NomeServer = NodoPadre.Tag.NomeServer
+        NomeDataBase = NodoPadre.Tag.NomeDataBase
+        ConfigurazioneLanleRix = NodoPadre.Tag.ConfigurazioneLanleRix
+        VersioneDataBase = NodoPadre.Tag.VersioneDataBase
 
-        SIDTecnico = DirectCast(NodoPadre.Tag, Object).SIDTecnico
-        SIDOrganizzazione = DirectCast(NodoPadre.Tag, Object).SIDOrganizzazione
-        SIDTipoGruppoSupporto1 = DirectCast(NodoPadre.Tag, Object).SIDTipoGruppoSupporto1
+        SIDTecnico = NodoPadre.Tag.SIDTecnico
+        SIDOrganizzazione = NodoPadre.Tag.SIDOrganizzazione
+        SIDTipoGruppoSupporto1 = NodoPadre.Tag.SIDTipoGruppoSupporto1
 
         'Crea la connessione
         ConnessioneDB = New SqlClient.SqlConnection(SpMgr.StringaConnessione(NomeServer, NomeDataBase))
@@ -507,7 +507,7 @@ Partial Public Class Asset
                             NodoFiglio.SelectedImageIndex = Icone_internal.ImageListDinamica.Images.IndexOfKey(Icone_internal.IMMAGINE_TIPO_GRUPPOSUPPORTO2)
                         Else
                             For Indice = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
-                                If CType(DirectCast(NodoIniziale.Tag, Object).SIDTipoGruppoSupporto2, Guid) = SIDTipoGruppoSupporto2 Then
+                                If CType(NodoIniziale.Tag.SIDTipoGruppoSupporto2, Guid) = SIDTipoGruppoSupporto2 Then
                                     NodoTrovato = True
                                     NodoFiglio = NodoIniziale
                                     NodoFiglio.Text = DescrizioneTipoGruppoSupporto2

@@ -77,10 +77,10 @@ Partial Public Class Asset
         Albero.BeginUpdate()
         Try
 
-        NomeServer = DirectCast(NodoPadre.Tag, Object).NomeServer
-        NomeDB = DirectCast(NodoPadre.Tag, Object).NomeDataBase
-        ConfigurazioneLanleRix = DirectCast(NodoPadre.Tag, Object).ConfigurazioneLanleRix
-        VersioneDatabase = DirectCast(NodoPadre.Tag, Object).VersioneDataBase
+        NomeServer = NodoPadre.Tag.NomeServer
+        NomeDB = NodoPadre.Tag.NomeDataBase
+        ConfigurazioneLanleRix = NodoPadre.Tag.ConfigurazioneLanleRix
+        VersioneDatabase = NodoPadre.Tag.VersioneDataBase
 
         ' --- Si cancellano i nodi di accesso negato se esistono
         If Not NodoPadre.FirstNode Is Nothing Then
@@ -98,7 +98,7 @@ Partial Public Class Asset
 
                 If Not iNodo = UltimoIndice Then iCN = iCN.NextNode
 
-                If DirectCast(iC.Tag, Object).TipoNodo = TipoNodoAlberoStruttura.AccessoNegato OrElse DirectCast(iC.Tag, Object).TipoNodo = TipoNodoAlberoStruttura.nodoForzatoLeaf Then iC.Remove()
+                If iC.Tag.TipoNodo = TipoNodoAlberoStruttura.AccessoNegato OrElse iC.Tag.TipoNodo = TipoNodoAlberoStruttura.nodoForzatoLeaf Then iC.Remove()
 
 
             Next
@@ -141,12 +141,12 @@ Partial Public Class Asset
 
                 ComandoSQL = New SqlClient.SqlCommand(StringaMessaggio, ConnessioneSQLServer)
 
-                ComandoSQL.Parameters.AddWithValue("@SIDOrganizzazione", DirectCast(NodoPadre.Tag, Object).SIDOrganizzazione.ToString)
-                ComandoSQL.Parameters.AddWithValue("@SIDArea", DirectCast(NodoPadre.Tag, Object).SIDArea.ToString)
-                ComandoSQL.Parameters.AddWithValue("@SIDSito", DirectCast(NodoPadre.Tag, Object).SIDSito.ToString)
-                ComandoSQL.Parameters.AddWithValue("@SIDBuilding", DirectCast(NodoPadre.Tag, Object).SIDBuilding.ToString)
-                ComandoSQL.Parameters.AddWithValue("@SIDPiano", DirectCast(NodoPadre.Tag, Object).SIDPiano.ToString)
-                ComandoSQL.Parameters.AddWithValue("@SIDRoom", DirectCast(NodoPadre.Tag, Object).SIDRoom.ToString)
+                ComandoSQL.Parameters.AddWithValue("@SIDOrganizzazione", NodoPadre.Tag.SIDOrganizzazione.ToString)
+                ComandoSQL.Parameters.AddWithValue("@SIDArea", NodoPadre.Tag.SIDArea.ToString)
+                ComandoSQL.Parameters.AddWithValue("@SIDSito", NodoPadre.Tag.SIDSito.ToString)
+                ComandoSQL.Parameters.AddWithValue("@SIDBuilding", NodoPadre.Tag.SIDBuilding.ToString)
+                ComandoSQL.Parameters.AddWithValue("@SIDPiano", NodoPadre.Tag.SIDPiano.ToString)
+                ComandoSQL.Parameters.AddWithValue("@SIDRoom", NodoPadre.Tag.SIDRoom.ToString)
 
                 Try
                     DataReader = ComandoSQL.ExecuteReader
@@ -233,12 +233,12 @@ Partial Public Class Asset
 
                 ComandoSQL = New SqlClient.SqlCommand(StringaMessaggio, ConnessioneSQLServer)
 
-                ComandoSQL.Parameters.AddWithValue("@SIDOrganizzazione", DirectCast(NodoPadre.Tag, Object).SIDOrganizzazione.ToString)
-                ComandoSQL.Parameters.AddWithValue("@SIDArea", DirectCast(NodoPadre.Tag, Object).SIDArea.ToString)
-                ComandoSQL.Parameters.AddWithValue("@SIDSito", DirectCast(NodoPadre.Tag, Object).SIDSito.ToString)
-                ComandoSQL.Parameters.AddWithValue("@SIDBuilding", DirectCast(NodoPadre.Tag, Object).SIDBuilding.ToString)
-                ComandoSQL.Parameters.AddWithValue("@SIDPiano", DirectCast(NodoPadre.Tag, Object).SIDPiano.ToString)
-                ComandoSQL.Parameters.AddWithValue("@SIDRoom", DirectCast(NodoPadre.Tag, Object).SIDRoom.ToString)
+                ComandoSQL.Parameters.AddWithValue("@SIDOrganizzazione", NodoPadre.Tag.SIDOrganizzazione.ToString)
+                ComandoSQL.Parameters.AddWithValue("@SIDArea", NodoPadre.Tag.SIDArea.ToString)
+                ComandoSQL.Parameters.AddWithValue("@SIDSito", NodoPadre.Tag.SIDSito.ToString)
+                ComandoSQL.Parameters.AddWithValue("@SIDBuilding", NodoPadre.Tag.SIDBuilding.ToString)
+                ComandoSQL.Parameters.AddWithValue("@SIDPiano", NodoPadre.Tag.SIDPiano.ToString)
+                ComandoSQL.Parameters.AddWithValue("@SIDRoom", NodoPadre.Tag.SIDRoom.ToString)
 
                 Try
                     DataReader = ComandoSQL.ExecuteReader
@@ -361,7 +361,7 @@ Partial Public Class Asset
                                     ' CaricaHardwarePrimoValore.
                                     If Not NodoEspandi Is Nothing Then
 
-                                        If SIDPostazione = CType(DirectCast(NodoEspandi.Tag, Object).SIDPostazione, Guid) Then
+                                        If SIDPostazione = CType(NodoEspandi.Tag.SIDPostazione, Guid) Then
 
                                             ' iC is already attached to the tree at this point, so
                                             ' iC.TreeView refers to the tree itself.

@@ -64,11 +64,11 @@ Partial Public Class Asset
 
         ' The parent Tag is read through late binding; casting it to Object does not change how
         ' the member is looked up.
-        NomeServerEsterno = CType(NodoPadre.Tag, Object).NomeServer
-        NomeDataBaseEsterno = CType(NodoPadre.Tag, Object).NomeDataBase
+        NomeServerEsterno = NodoPadre.Tag.NomeServer
+        NomeDataBaseEsterno = NodoPadre.Tag.NomeDataBase
         ' The configuration value goes through Integer before it is stored in the typed local.
-        ConfigurazioneLanleRix = CType(CType(NodoPadre.Tag, Object).ConfigurazioneLanleRix, Integer)
-        VersioneDB = CType(NodoPadre.Tag, Object).VersioneDataBase
+        ConfigurazioneLanleRix = CType(NodoPadre.Tag.ConfigurazioneLanleRix, Integer)
+        VersioneDB = NodoPadre.Tag.VersioneDataBase
 
         ' All existing children of the parent are removed before anything is read, so every
         ' refresh rebuilds the branch from the database. Because of this, the first row read

@@ -19,16 +19,16 @@ Partial Public Class Asset
         ' The parent's Tag is read late-bound, so it must expose NomeServer, NomeDataBase,
         ' ConfigurazioneLanleRix, VersioneDataBase and SIDOrganizzazione, or this throws at
         ' run time.
-        Dim NomeServer As String = CType(NodoPadre.Tag, Object).NomeServer
-        Dim NomeDataBase As String = CType(NodoPadre.Tag, Object).NomeDataBase
-        Dim ConfigurazioneLanleRix As LanleRix.StoredProcedures.ConfigurazioneLanleRix = CType(NodoPadre.Tag, Object).ConfigurazioneLanleRix
-        Dim VersioneDataBase As Version = CType(NodoPadre.Tag, Object).VersioneDataBase
+        Dim NomeServer As String = NodoPadre.Tag.NomeServer
+        Dim NomeDataBase As String = NodoPadre.Tag.NomeDataBase
+        Dim ConfigurazioneLanleRix As LanleRix.StoredProcedures.ConfigurazioneLanleRix = NodoPadre.Tag.ConfigurazioneLanleRix
+        Dim VersioneDataBase As Version = NodoPadre.Tag.VersioneDataBase
 
         Dim Errore As Boolean
         Dim Messaggio As String
         Dim SP As New LanleRix.StoredProcedures.SP(Me.ConnectionTimeOut_internal)
 
-        Dim SIDOrganizzazione As Guid = CType(NodoPadre.Tag, Object).SIDOrganizzazione
+        Dim SIDOrganizzazione As Guid = NodoPadre.Tag.SIDOrganizzazione
 
         Dim Connessione As New SqlClient.SqlConnection(SP.StringaConnessione(NomeServer, NomeDataBase))
 
@@ -103,23 +103,23 @@ Partial Public Class Asset
                             ' di liv il tipo di liv potrebbe indicare quali sono i campi che
                             ' non sono nothing, inutile a mio avviso!!!!!!
 
-                            CType(NodoNewkX.Tag, Object).NomeServer = NomeServer
-                            CType(NodoNewkX.Tag, Object).NomeDataBase = NomeDataBase
+                            NodoNewkX.Tag.NomeServer = NomeServer
+                            NodoNewkX.Tag.NomeDataBase = NomeDataBase
 
-                            CType(NodoNewkX.Tag, Object).ConfigurazioneLanleRix = ConfigurazioneLanleRix
-                            CType(NodoNewkX.Tag, Object).VersioneDataBase = VersioneDataBase
+                            NodoNewkX.Tag.ConfigurazioneLanleRix = ConfigurazioneLanleRix
+                            NodoNewkX.Tag.VersioneDataBase = VersioneDataBase
 
-                            CType(NodoNewkX.Tag, Object).SIDOrganizzazione = SIDOrganizzazione
+                            NodoNewkX.Tag.SIDOrganizzazione = SIDOrganizzazione
                             ' Area, site, building and floor are all set to GUID_SISTEMA. Only
                             ' the room is given, so the node belongs to the exit room and not
                             ' to a specific location.
-                            CType(NodoNewkX.Tag, Object).SIDArea = GUID_SISTEMA
-                            CType(NodoNewkX.Tag, Object).SIDSito = GUID_SISTEMA
-                            CType(NodoNewkX.Tag, Object).SIDBuilding = GUID_SISTEMA
-                            CType(NodoNewkX.Tag, Object).SIDPiano = GUID_SISTEMA
-                            CType(NodoNewkX.Tag, Object).SIDRoom = GUID_ROOM_USCITA
+                            NodoNewkX.Tag.SIDArea = GUID_SISTEMA
+                            NodoNewkX.Tag.SIDSito = GUID_SISTEMA
+                            NodoNewkX.Tag.SIDBuilding = GUID_SISTEMA
+                            NodoNewkX.Tag.SIDPiano = GUID_SISTEMA
+                            NodoNewkX.Tag.SIDRoom = GUID_ROOM_USCITA
 
-                            CType(NodoNewkX.Tag, Object).AnnoScaricamento = Anno
+                            NodoNewkX.Tag.AnnoScaricamento = Anno
 
                             NodoNewkX.ImageIndex = Me.Icone_internal.ImageListDinamica.Images.IndexOfKey(Me.Icone_internal.IMMAGINE_CARTELLA_CHIUSA)
                             NodoNewkX.SelectedImageIndex = Me.Icone_internal.ImageListDinamica.Images.IndexOfKey(Me.Icone_internal.IMMAGINE_CARTELLA_APERTA)
@@ -128,7 +128,7 @@ Partial Public Class Asset
                             ' AnnoScaricamento. If the year matches, the existing node is kept
                             ' with its Tag and only its text is set again.
                             For k As Integer = NodoPadre.FirstNode.Index To NodoPadre.LastNode.Index
-                                If CType(NodoCorrente.Tag, Object).AnnoScaricamento = Anno Then
+                                If NodoCorrente.Tag.AnnoScaricamento = Anno Then
                                     Esiste = True
                                     NodoNewkX = NodoCorrente
                                     NodoNewkX.Text = Anno
@@ -145,20 +145,20 @@ Partial Public Class Asset
                                 ' di liv il tipo di liv potrebbe indicare quali sono i campi che
                                 ' non sono nothing, inutile a mio avviso!!!!!!
 
-                                CType(NodoNewkX.Tag, Object).NomeServer = NomeServer
-                                CType(NodoNewkX.Tag, Object).NomeDataBase = NomeDataBase
+                                NodoNewkX.Tag.NomeServer = NomeServer
+                                NodoNewkX.Tag.NomeDataBase = NomeDataBase
 
-                                CType(NodoNewkX.Tag, Object).ConfigurazioneLanleRix = ConfigurazioneLanleRix
-                                CType(NodoNewkX.Tag, Object).VersioneDataBase = VersioneDataBase
+                                NodoNewkX.Tag.ConfigurazioneLanleRix = ConfigurazioneLanleRix
+                                NodoNewkX.Tag.VersioneDataBase = VersioneDataBase
 
-                                CType(NodoNewkX.Tag, Object).SIDOrganizzazione = CType(NodoPadre.Tag, Object).SIDOrganizzazione
-                                CType(NodoNewkX.Tag, Object).SIDArea = GUID_SISTEMA
-                                CType(NodoNewkX.Tag, Object).SIDSito = GUID_SISTEMA
-                                CType(NodoNewkX.Tag, Object).SIDBuilding = GUID_SISTEMA
-                                CType(NodoNewkX.Tag, Object).SIDPiano = GUID_SISTEMA
-                                CType(NodoNewkX.Tag, Object).SIDRoom = GUID_ROOM_USCITA
+                                NodoNewkX.Tag.SIDOrganizzazione = NodoPadre.Tag.SIDOrganizzazione
+                                NodoNewkX.Tag.SIDArea = GUID_SISTEMA
+                                NodoNewkX.Tag.SIDSito = GUID_SISTEMA
+                                NodoNewkX.Tag.SIDBuilding = GUID_SISTEMA
+                                NodoNewkX.Tag.SIDPiano = GUID_SISTEMA
+                                NodoNewkX.Tag.SIDRoom = GUID_ROOM_USCITA
 
-                                CType(NodoNewkX.Tag, Object).AnnoScaricamento = Anno
+                                NodoNewkX.Tag.AnnoScaricamento = Anno
 
                                 NodoNewkX.ImageIndex = Me.Icone_internal.ImageListDinamica.Images.IndexOfKey(Me.Icone_internal.IMMAGINE_CARTELLA_CHIUSA)
                                 NodoNewkX.SelectedImageIndex = Me.Icone_internal.ImageListDinamica.Images.IndexOfKey(Me.Icone_internal.IMMAGINE_CARTELLA_APERTA)

@@ -31,14 +31,14 @@ Partial Public Class Asset
         ' is read through late binding on Object, so a Tag object that lacks a member fails at run
         ' time with a missing-member error, not at compile time.
         With Albero.SelectedNode
-            Dim VersioneDataBase As System.Version = CType(.Tag, Object).VersioneDataBase
+            Dim VersioneDataBase As System.Version = .Tag.VersioneDataBase
 
-            Dim TipoTagNodo As TipoNodoAlberoStruttura = CType(.Tag, Object).TipoNodo
-            NomeServer = CType(.Tag, Object).NomeServer
-            NomeDatabase = CType(.Tag, Object).NomeDataBase
+            Dim TipoTagNodo As TipoNodoAlberoStruttura = .Tag.TipoNodo
+            NomeServer = .Tag.NomeServer
+            NomeDatabase = .Tag.NomeDataBase
             ' The late-bound value is converted to Guid here. A value that cannot convert throws
             ' InvalidCastException before any dialog is shown.
-            SIDOrganizzazione = CType(CType(.Tag, Object).SIDOrganizzazione, Guid)
+            SIDOrganizzazione = CType(.Tag.SIDOrganizzazione, Guid)
 
             ' Every SQL fragment begins with a space, for example " from Postazioni", " inner join
             ' ..." and "   on ...". This lets the parts be joined end to end without fusing
@@ -135,7 +135,7 @@ Partial Public Class Asset
                         ' AnnoScaricamento is inserted below with CStr and no quotes, so it is
                         ' compared as a number. It must come from the Tag as a value that converts
                         ' to Short, or this line throws.
-                        Dim AnnoScaricamento As Short = CType(.Tag, Object).AnnoScaricamento
+                        Dim AnnoScaricamento As Short = .Tag.AnnoScaricamento
 
                         SoloPostazioniUscite = False
 
@@ -179,7 +179,7 @@ Partial Public Class Asset
                         ' The area, site, building, floor and room branches filter on the one
                         ' location id from the Tag, plus the organisation and the chosen type, and
                         ' nothing else.
-                        Dim SIDArea As Guid = CType(CType(.Tag, Object).SIDArea, Guid)
+                        Dim SIDArea As Guid = CType(.Tag.SIDArea, Guid)
 
                         SoloPostazioniUscite = False
 
@@ -194,7 +194,7 @@ Partial Public Class Asset
                         Titolo = My.Resources.Elenco_postazioni_per_area & " " & .Text
                         RaiseEvent RichiestaQueryPostazioni350(VersioneDataBase, NomeServer, NomeDatabase, ConnectionTimeOut_internal, SoloPostazioniUscite, SqlFrom, SqlJoin, SqlWhere, Titolo)
                     Case TipoNodoAlberoStruttura.SitoTipoPostazione350
-                        Dim SIDSito As Guid = CType(CType(.Tag, Object).SIDSito, Guid)
+                        Dim SIDSito As Guid = CType(.Tag.SIDSito, Guid)
 
                         SoloPostazioniUscite = False
 
@@ -209,7 +209,7 @@ Partial Public Class Asset
                         Titolo = My.Resources.Elenco_postazioni_per_sito & " " & .Text
                         RaiseEvent RichiestaQueryPostazioni350(VersioneDataBase, NomeServer, NomeDatabase, ConnectionTimeOut_internal, SoloPostazioniUscite, SqlFrom, SqlJoin, SqlWhere, Titolo)
                     Case TipoNodoAlberoStruttura.BuildingTipoPostazione350
-                        Dim SIDBuilding As Guid = CType(CType(.Tag, Object).SIDBuilding, Guid)
+                        Dim SIDBuilding As Guid = CType(.Tag.SIDBuilding, Guid)
 
                         SoloPostazioniUscite = False
 
@@ -224,7 +224,7 @@ Partial Public Class Asset
                         Titolo = My.Resources.Elenco_postazioni_per_building & " " & .Text
                         RaiseEvent RichiestaQueryPostazioni350(VersioneDataBase, NomeServer, NomeDatabase, ConnectionTimeOut_internal, SoloPostazioniUscite, SqlFrom, SqlJoin, SqlWhere, Titolo)
                     Case TipoNodoAlberoStruttura.PianoTipoPostazione350
-                        Dim SIDPiano As Guid = CType(CType(.Tag, Object).SIDPiano, Guid)
+                        Dim SIDPiano As Guid = CType(.Tag.SIDPiano, Guid)
 
                         SoloPostazioniUscite = False
 
@@ -239,7 +239,7 @@ Partial Public Class Asset
                         Titolo = My.Resources.Elenco_postazioni_per_piano & " " & .Text
                         RaiseEvent RichiestaQueryPostazioni350(VersioneDataBase, NomeServer, NomeDatabase, ConnectionTimeOut_internal, SoloPostazioniUscite, SqlFrom, SqlJoin, SqlWhere, Titolo)
                     Case TipoNodoAlberoStruttura.RoomTipoPostazione350
-                        Dim SIDRoom As Guid = CType(CType(.Tag, Object).SIDRoom, Guid)
+                        Dim SIDRoom As Guid = CType(.Tag.SIDRoom, Guid)
 
                         SoloPostazioniUscite = False
 
@@ -257,7 +257,7 @@ Partial Public Class Asset
                     ' exclusions, type, one flag id, then the optional exit-room exclusion. Only
                     ' the column and title change.
                     Case TipoNodoAlberoStruttura.Flag1PostazioneTipoPostazione350
-                        Dim SIDFlag1Postazione As Guid = CType(CType(.Tag, Object).SIDFlag1Postazione, Guid)
+                        Dim SIDFlag1Postazione As Guid = CType(.Tag.SIDFlag1Postazione, Guid)
 
                         SoloPostazioniUscite = False
 
@@ -279,7 +279,7 @@ Partial Public Class Asset
                         Titolo = My.Resources.Elenco_postazioni_per_flag1 & " " & .Text
                         RaiseEvent RichiestaQueryPostazioni350(VersioneDataBase, NomeServer, NomeDatabase, ConnectionTimeOut_internal, SoloPostazioniUscite, SqlFrom, SqlJoin, SqlWhere, Titolo)
                     Case TipoNodoAlberoStruttura.Flag2PostazioneTipoPostazione350
-                        Dim SIDFlag2Postazione As Guid = CType(CType(.Tag, Object).SIDFlag2Postazione, Guid)
+                        Dim SIDFlag2Postazione As Guid = CType(.Tag.SIDFlag2Postazione, Guid)
 
                         SoloPostazioniUscite = False
 
@@ -298,7 +298,7 @@ Partial Public Class Asset
                         Titolo = My.Resources.Elenco_postazioni_per_flag2 & " " & .Text
                         RaiseEvent RichiestaQueryPostazioni350(VersioneDataBase, NomeServer, NomeDatabase, ConnectionTimeOut_internal, SoloPostazioniUscite, SqlFrom, SqlJoin, SqlWhere, Titolo)
                     Case TipoNodoAlberoStruttura.Flag3PostazioneTipoPostazione350
-                        Dim SIDFlag3Postazione As Guid = CType(CType(.Tag, Object).SIDFlag3Postazione, Guid)
+                        Dim SIDFlag3Postazione As Guid = CType(.Tag.SIDFlag3Postazione, Guid)
 
                         SoloPostazioniUscite = False
 
@@ -319,7 +319,7 @@ Partial Public Class Asset
                     ' The first-level cost centre filters on SIDCentroCosto alone, so workstations
                     ' in any of its sub-levels are included.
                     Case TipoNodoAlberoStruttura.CentroCostoTipoPostazione350
-                        Dim SIDCentroCosto As Guid = CType(CType(.Tag, Object).SIDCentroCosto, Guid)
+                        Dim SIDCentroCosto As Guid = CType(.Tag.SIDCentroCosto, Guid)
 
                         SoloPostazioniUscite = False
 
@@ -341,8 +341,8 @@ Partial Public Class Asset
                         ' The second-level cost centre filter also requires the first-level id
                         ' from the same Tag. A workstation matches only if both ids equal the
                         ' node's chain.
-                        Dim SIDCentroCosto As Guid = CType(CType(.Tag, Object).SIDCentroCosto, Guid)
-                        Dim SIDCentroSubCosto As Guid = CType(CType(.Tag, Object).SIDCentroSubCosto, Guid)
+                        Dim SIDCentroCosto As Guid = CType(.Tag.SIDCentroCosto, Guid)
+                        Dim SIDCentroSubCosto As Guid = CType(.Tag.SIDCentroSubCosto, Guid)
 
                         SoloPostazioniUscite = False
 
@@ -364,9 +364,9 @@ Partial Public Class Asset
                     Case TipoNodoAlberoStruttura.CentroSubSubCostoTipoPostazione350
                         ' All three cost centre levels are required to match. A workstation whose
                         ' lower level matches but whose parent ids differ is not listed.
-                        Dim SIDCentroCosto As Guid = CType(CType(.Tag, Object).SIDCentroCosto, Guid)
-                        Dim SIDCentroSubCosto As Guid = CType(CType(.Tag, Object).SIDCentroSubCosto, Guid)
-                        Dim SIDCentroSubSubCosto As Guid = CType(CType(.Tag, Object).SIDCentroSubSubCosto, Guid)
+                        Dim SIDCentroCosto As Guid = CType(.Tag.SIDCentroCosto, Guid)
+                        Dim SIDCentroSubCosto As Guid = CType(.Tag.SIDCentroSubCosto, Guid)
+                        Dim SIDCentroSubSubCosto As Guid = CType(.Tag.SIDCentroSubSubCosto, Guid)
 
                         SoloPostazioniUscite = False
 
@@ -389,7 +389,7 @@ Partial Public Class Asset
                     Case TipoNodoAlberoStruttura.FornitoreTipoPostazione350
                         ' The supplier filter alone includes workstations under any of that
                         ' supplier's contracts.
-                        Dim SIDFornitore As Guid = CType(CType(.Tag, Object).SIDFornitore, Guid)
+                        Dim SIDFornitore As Guid = CType(.Tag.SIDFornitore, Guid)
 
                         SoloPostazioniUscite = False
 
@@ -413,8 +413,8 @@ Partial Public Class Asset
                     Case TipoNodoAlberoStruttura.ContrattoTipoPostazione350
                         ' Contract filters also carry the supplier id, so the contract must sit
                         ' under the selected supplier on the workstation row as well.
-                        Dim SIDFornitore As Guid = CType(CType(.Tag, Object).SIDFornitore, Guid)
-                        Dim SIDContratto As Guid = CType(CType(.Tag, Object).SIDContratto, Guid)
+                        Dim SIDFornitore As Guid = CType(.Tag.SIDFornitore, Guid)
+                        Dim SIDContratto As Guid = CType(.Tag.SIDContratto, Guid)
 
                         SoloPostazioniUscite = False
 
@@ -436,9 +436,9 @@ Partial Public Class Asset
                     Case TipoNodoAlberoStruttura.CoperturaTipoPostazione350
                         ' Coverage requires supplier, contract and coverage ids all to match the
                         ' node's chain.
-                        Dim SIDFornitore As Guid = CType(CType(.Tag, Object).SIDFornitore, Guid)
-                        Dim SIDContratto As Guid = CType(CType(.Tag, Object).SIDContratto, Guid)
-                        Dim SIDCopertura As Guid = CType(CType(.Tag, Object).SIDCopertura, Guid)
+                        Dim SIDFornitore As Guid = CType(.Tag.SIDFornitore, Guid)
+                        Dim SIDContratto As Guid = CType(.Tag.SIDContratto, Guid)
+                        Dim SIDCopertura As Guid = CType(.Tag.SIDCopertura, Guid)
 
                         SoloPostazioniUscite = False
 
@@ -461,9 +461,9 @@ Partial Public Class Asset
                     Case TipoNodoAlberoStruttura.PrioritàTipoPostazione350
                         ' Priority requires supplier, contract and priority ids all to match the
                         ' node's chain.
-                        Dim SIDFornitore As Guid = CType(CType(.Tag, Object).SIDFornitore, Guid)
-                        Dim SIDContratto As Guid = CType(CType(.Tag, Object).SIDContratto, Guid)
-                        Dim SIDPriorità As Guid = CType(CType(.Tag, Object).SIDPriorità, Guid)
+                        Dim SIDFornitore As Guid = CType(.Tag.SIDFornitore, Guid)
+                        Dim SIDContratto As Guid = CType(.Tag.SIDContratto, Guid)
+                        Dim SIDPriorità As Guid = CType(.Tag.SIDPriorità, Guid)
 
                         SoloPostazioniUscite = False
 
@@ -486,7 +486,7 @@ Partial Public Class Asset
                     ' The first-level support group type filters on that column alone, so every
                     ' second-level type beneath it is included.
                     Case TipoNodoAlberoStruttura.TipoGruppoSupporto1TipoPostazione350
-                        Dim SIDTipoGruppoSupporto1 As Guid = CType(CType(.Tag, Object).SIDTipoGruppoSupporto1, Guid)
+                        Dim SIDTipoGruppoSupporto1 As Guid = CType(.Tag.SIDTipoGruppoSupporto1, Guid)
 
                         SoloPostazioniUscite = False
 
@@ -507,8 +507,8 @@ Partial Public Class Asset
                     Case TipoNodoAlberoStruttura.TipoGruppoSupporto2TipoPostazione350
                         ' The second-level support group type requires the first-level type id as
                         ' well.
-                        Dim SIDTipoGruppoSupporto1 As Guid = CType(CType(.Tag, Object).SIDTipoGruppoSupporto1, Guid)
-                        Dim SIDTipoGruppoSupporto2 As Guid = CType(CType(.Tag, Object).SIDTipoGruppoSupporto2, Guid)
+                        Dim SIDTipoGruppoSupporto1 As Guid = CType(.Tag.SIDTipoGruppoSupporto1, Guid)
+                        Dim SIDTipoGruppoSupporto2 As Guid = CType(.Tag.SIDTipoGruppoSupporto2, Guid)
 
                         SoloPostazioniUscite = False
 
@@ -531,9 +531,9 @@ Partial Public Class Asset
                         ' A support group matches only when both type ids and the group id equal
                         ' the node's values. A workstation whose group is right but whose stored
                         ' type ids differ is not listed.
-                        Dim SIDTipoGruppoSupporto1 As Guid = CType(CType(.Tag, Object).SIDTipoGruppoSupporto1, Guid)
-                        Dim SIDTipoGruppoSupporto2 As Guid = CType(CType(.Tag, Object).SIDTipoGruppoSupporto2, Guid)
-                        Dim SIDGruppoSupporto As Guid = CType(CType(.Tag, Object).SIDGruppoSupporto, Guid)
+                        Dim SIDTipoGruppoSupporto1 As Guid = CType(.Tag.SIDTipoGruppoSupporto1, Guid)
+                        Dim SIDTipoGruppoSupporto2 As Guid = CType(.Tag.SIDTipoGruppoSupporto2, Guid)
+                        Dim SIDGruppoSupporto As Guid = CType(.Tag.SIDGruppoSupporto, Guid)
 
                         SoloPostazioniUscite = False
 

@@ -303,16 +303,16 @@ Partial Public Class Asset
         Application.DoEvents()
 
         'Manipolo le informazioni del Connettore
-        TipoConnettoreAggiornamento = DirectCast(NodoSelezionato.Tag, Object).TipoConnettoreAggiornamento
+        TipoConnettoreAggiornamento = NodoSelezionato.Tag.TipoConnettoreAggiornamento
         ' Tag is read through late binding. Every member must exist on the runtime object, or
         ' a MissingMemberException is thrown.
-        NomeServerConnettore = DirectCast(NodoSelezionato.Tag, Object).NomeServerConnettore
-        NomeServizioNT = DirectCast(NodoSelezionato.Tag, Object).NomeServizioNT
+        NomeServerConnettore = NodoSelezionato.Tag.NomeServerConnettore
+        NomeServizioNT = NodoSelezionato.Tag.NomeServizioNT
 
-        NomeServer = DirectCast(NodoSelezionato.Tag, Object).NomeServer
-        NomeDataBase = DirectCast(NodoSelezionato.Tag, System.Object).NomeDataBase
-        ConfigurazioneLanleRix = DirectCast(NodoSelezionato.Tag, System.Object).ConfigurazioneLanleRix
-        VersioneDataBase = DirectCast(NodoSelezionato.Tag, System.Object).VersioneDataBase
+        NomeServer = NodoSelezionato.Tag.NomeServer
+        NomeDataBase = NodoSelezionato.Tag.NomeDataBase
+        ConfigurazioneLanleRix = NodoSelezionato.Tag.ConfigurazioneLanleRix
+        VersioneDataBase = NodoSelezionato.Tag.VersioneDataBase
 
 
         'Recupera Immagine del Connettore in base al Connettore
@@ -448,16 +448,16 @@ Partial Public Class Asset
         Application.DoEvents()
 
         'Manipolo le informazioni del Connettore
-        TipoConnettoreAggiornamento = DirectCast(NodoSelezionato.Tag, Object).TipoConnettoreAggiornamento
+        TipoConnettoreAggiornamento = NodoSelezionato.Tag.TipoConnettoreAggiornamento
         ' The late-bound value must convert to Guid, or an InvalidCastException is thrown.
-        GUIDConnettore = CType(DirectCast(NodoSelezionato.Tag, System.Object).GUIDConnettore, Guid)
-        NomeServerConnettore = DirectCast(NodoSelezionato.Tag, Object).NomeServerConnettore
-        NomeServizioNT = DirectCast(NodoSelezionato.Tag, Object).NomeServizioNT
+        GUIDConnettore = CType(NodoSelezionato.Tag.GUIDConnettore, Guid)
+        NomeServerConnettore = NodoSelezionato.Tag.NomeServerConnettore
+        NomeServizioNT = NodoSelezionato.Tag.NomeServizioNT
 
-        NomeServer = DirectCast(NodoSelezionato.Tag, Object).NomeServer
-        NomeDataBase = DirectCast(NodoSelezionato.Tag, System.Object).NomeDataBase
-        ConfigurazioneLanleRix = DirectCast(NodoSelezionato.Tag, System.Object).ConfigurazioneLanleRix
-        VersioneDataBase = DirectCast(NodoSelezionato.Tag, System.Object).VersioneDataBase
+        NomeServer = NodoSelezionato.Tag.NomeServer
+        NomeDataBase = NodoSelezionato.Tag.NomeDataBase
+        ConfigurazioneLanleRix = NodoSelezionato.Tag.ConfigurazioneLanleRix
+        VersioneDataBase = NodoSelezionato.Tag.VersioneDataBase
 
 
         'Recupera Immagine del Connettore in base al Connettore
@@ -466,7 +466,7 @@ Partial Public Class Asset
         NodoSelezionato.SelectedImageIndex = NodoSelezionato.ImageIndex
 
         'Aggiornamento dell'Oggetto Caricato dalla Procedura
-        DirectCast(NodoSelezionato.Tag, Object).StatoConnettore = StatoConnettore
+        NodoSelezionato.Tag.StatoConnettore = StatoConnettore
 
         ' Removing and adding children between BeginUpdate and EndUpdate avoids a repaint for
         ' each node. The two calls must stay paired, or the tree stops redrawing.
@@ -493,7 +493,7 @@ Partial Public Class Asset
         'Ricostruisci il Nodo, a seconda del tipo di connettore.
 
         ' tolto PUO_ESSERE_CONDIVISO = non fatto per BAR come richiesto
-        If DirectCast(NodoSelezionato.Tag, Object).StatoConnettore = LanleRix.StoredProcedures.ConnectorStatus.CONNECTOR_NTSERVICE_RUNNING Then
+        If NodoSelezionato.Tag.StatoConnettore = LanleRix.StoredProcedures.ConnectorStatus.CONNECTOR_NTSERVICE_RUNNING Then
 
             NodoNuovo = NodoSelezionato.Nodes.Add(My.Resources.Condivisioni_dati)
             NodoNuovo.Tag = New LanleRix.Forms.TipoNodo(LanleRix.StoredProcedures.TipoNodoAlberoStruttura.Condivisione_Dati)

@@ -45,14 +45,14 @@ Partial Public Class Asset
 
         ' The Tag is read by late binding, so it must expose these members at run time, or the
         ' access throws MissingMemberException.
-        NomeServer = CType(NodoPadre.Tag, Object).NomeServer
-        NomeDataBaseImpostazioni = CType(NodoPadre.Tag, Object).NomeDataBase
-        NomeServerConnettore = CType(NodoPadre.Tag, Object).NomeServerConnettore
-        NomeServizioNT = CType(NodoPadre.Tag, Object).NomeServizioNT
+        NomeServer = NodoPadre.Tag.NomeServer
+        NomeDataBaseImpostazioni = NodoPadre.Tag.NomeDataBase
+        NomeServerConnettore = NodoPadre.Tag.NomeServerConnettore
+        NomeServizioNT = NodoPadre.Tag.NomeServizioNT
 
 
-        ConfigurazioneLanleRix = CType(NodoPadre.Tag, Object).ConfigurazioneLanleRix
-        VersioneDataBase = CType(NodoPadre.Tag, Object).VersioneDataBase
+        ConfigurazioneLanleRix = NodoPadre.Tag.ConfigurazioneLanleRix
+        VersioneDataBase = NodoPadre.Tag.VersioneDataBase
 
 
         ' Cleared before reading so that a reload does not duplicate nodes; if the port lookup
@@ -261,14 +261,14 @@ Partial Public Class Asset
         Dim SitoConnettoreLanleRix As LanleRixCon.MetodiRemoti.SitoAggiornamento
 
         ' The share name in the Tag decides which share's sites are listed.
-        StringaShareLanleRixConnect = CType(NodoPadre.Tag, Object).StringaShareConnettoreLanleRix
-        NomeServer = CType(NodoPadre.Tag, Object).NomeServer
-        NomeDataBaseImpostazioni = CType(NodoPadre.Tag, Object).NomeDataBase
-        NomeServerConnettore = CType(NodoPadre.Tag, Object).NomeServerConnettore
-        NomeServizioNT = CType(NodoPadre.Tag, Object).NomeServizioNT
+        StringaShareLanleRixConnect = NodoPadre.Tag.StringaShareConnettoreLanleRix
+        NomeServer = NodoPadre.Tag.NomeServer
+        NomeDataBaseImpostazioni = NodoPadre.Tag.NomeDataBase
+        NomeServerConnettore = NodoPadre.Tag.NomeServerConnettore
+        NomeServizioNT = NodoPadre.Tag.NomeServizioNT
 
-        ConfigurazioneLanleRix = CType(NodoPadre.Tag, Object).ConfigurazioneLanleRix
-        VersioneDataBase = CType(NodoPadre.Tag, Object).VersioneDataBase
+        ConfigurazioneLanleRix = NodoPadre.Tag.ConfigurazioneLanleRix
+        VersioneDataBase = NodoPadre.Tag.VersioneDataBase
 
         'nel caso della cartella siti questo è il nome della DataShare da utilizzare
         NodoPadre.Nodes.Clear()
