@@ -41,7 +41,7 @@ Partial Public Class Asset
         Dim MyServer As String = CStr(NodoSelezionato.Tag.NomeServer)
         Dim MyDatabase As String = CStr(NodoSelezionato.Tag.NomeDataBase)
         Dim SIDOrganizzazione As Guid = CType(NodoSelezionato.Tag.SIDOrganizzazione, Guid)
-        Dim NomeOrganizzazione As String = CStr(NodoSelezionato.Text)
+        Dim NomeOrganizzazione As String = NodoSelezionato.Text
 
         ' If the user answers No, no query is built and no event is raised.
         If MsgBox(My.Resources.Questa_è_una_lista_che_potrebbe_richiedere_al_computer_molto_tempo_per_essere_visualizzata & ". " & My.Resources.Vuoi_proseguire, MsgBoxStyle.Question + MsgBoxStyle.YesNo, My.Resources.Attenzione) = MsgBoxResult.Yes Then
@@ -255,7 +255,7 @@ Partial Public Class Asset
         Dim MyServer As String = CStr(NodoSelezionato.Tag.NomeServer)
         Dim MyDatabase As String = CStr(NodoSelezionato.Tag.NomeDataBase)
         Dim SIDOrganizzazione As Guid = CType(NodoSelezionato.Tag.SIDOrganizzazione, Guid)
-        Dim NomeOrganizzazione As String = CStr(NodoSelezionato.Text)
+        Dim NomeOrganizzazione As String = NodoSelezionato.Text
 
         ' If the user answers No, no query is built and no event is raised.
         If MsgBox(My.Resources.Questa_è_una_lista_che_potrebbe_richiedere_al_computer_molto_tempo_per_essere_visualizzata & ". " & My.Resources.Vuoi_proseguire, MsgBoxStyle.Question + MsgBoxStyle.YesNo, My.Resources.Attenzione) = MsgBoxResult.Yes Then

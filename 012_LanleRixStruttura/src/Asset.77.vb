@@ -135,7 +135,7 @@ Partial Public Class Asset
                 ' the same hardware set as the service list for this node.
                 QueryWhereOrganizzazioni = QueryWhereOrganizzazioni & WhereCercaPostazioneDiScarico
                 Titolo = My.Resources.Resources.Elenco_servizi_per_organizzazione & " " & _
-                  CStr(NodoAlbero.Text)
+                  NodoAlbero.Text
                 SwCentratoSuIDBase = False
                 ' RaiseEvent returns after all attached handlers have run. With no handler
                 ' attached, nothing happens and no error is reported. Both fragment sets, the
@@ -187,7 +187,7 @@ Partial Public Class Asset
                 QueryJoinOrganizzazioni = QueryJoinOrganizzazioni & "   on (Hardware.SIDOrganizzazione = Postazioni.SIDOrganizzazione"
                 QueryJoinOrganizzazioni = QueryJoinOrganizzazioni & "   and Hardware.SIDPostazione = Postazioni.SIDPostazione)"
                 Titolo = My.Resources.Resources.Elenco_servizi_per_area & " " & _
-                  CStr(NodoAlbero.Text)
+                  NodoAlbero.Text
                 SwCentratoSuIDBase = False
                 RaiseEvent RichiestaQueryElencoServizi350(TipoQuery, NomeServer, NomeDataBase, ConnectionTimeOut_internal, SIDOrganizzazione, FunzioniRentador.GUID_NULLO, SwEscludiPostazioneDiScarico, _
                       QueryFrom, QueryJoin, QueryWhere, Titolo, SwCercaTesto, SwCentratoSuIDBase, QueryFromOrganizzazioni, QueryJoinOrganizzazioni, QueryWhereOrganizzazioni)
@@ -234,7 +234,7 @@ Partial Public Class Asset
                 QueryJoinOrganizzazioni = QueryJoinOrganizzazioni & "   on (Hardware.SIDOrganizzazione = Postazioni.SIDOrganizzazione"
                 QueryJoinOrganizzazioni = QueryJoinOrganizzazioni & "   and Hardware.SIDPostazione = Postazioni.SIDPostazione)"
                 Titolo = My.Resources.Resources.Elenco_servizi_per_sito & " " & _
-                  CStr(NodoAlbero.Text)
+                  NodoAlbero.Text
                 SwCentratoSuIDBase = False
                 RaiseEvent RichiestaQueryElencoServizi350(TipoQuery, NomeServer, NomeDataBase, ConnectionTimeOut_internal, SIDOrganizzazione, FunzioniRentador.GUID_NULLO, SwEscludiPostazioneDiScarico, _
                       QueryFrom, QueryJoin, QueryWhere, Titolo, SwCercaTesto, SwCentratoSuIDBase, QueryFromOrganizzazioni, QueryJoinOrganizzazioni, QueryWhereOrganizzazioni)
@@ -286,7 +286,7 @@ Partial Public Class Asset
                 QueryJoinOrganizzazioni = QueryJoinOrganizzazioni & "   on (Hardware.SIDOrganizzazione = Postazioni.SIDOrganizzazione"
                 QueryJoinOrganizzazioni = QueryJoinOrganizzazioni & "   and Hardware.SIDPostazione = Postazioni.SIDPostazione)"
                 Titolo = My.Resources.Resources.Elenco_servizi_per_building & " " & _
-                  CStr(NodoAlbero.Text)
+                  NodoAlbero.Text
                 SwCentratoSuIDBase = False
                 RaiseEvent RichiestaQueryElencoServizi350(TipoQuery, NomeServer, NomeDataBase, ConnectionTimeOut_internal, SIDOrganizzazione, FunzioniRentador.GUID_NULLO, SwEscludiPostazioneDiScarico, _
                       QueryFrom, QueryJoin, QueryWhere, Titolo, SwCercaTesto, SwCentratoSuIDBase, QueryFromOrganizzazioni, QueryJoinOrganizzazioni, QueryWhereOrganizzazioni)
@@ -342,7 +342,7 @@ Partial Public Class Asset
                 QueryJoinOrganizzazioni = QueryJoinOrganizzazioni & "   on (Hardware.SIDOrganizzazione = Postazioni.SIDOrganizzazione"
                 QueryJoinOrganizzazioni = QueryJoinOrganizzazioni & "   and Hardware.SIDPostazione = Postazioni.SIDPostazione)"
                 Titolo = My.Resources.Resources.Elenco_servizi_per_piano & " " & _
-                  CStr(NodoAlbero.Text)
+                  NodoAlbero.Text
                 SwCentratoSuIDBase = False
                 RaiseEvent RichiestaQueryElencoServizi350(TipoQuery, NomeServer, NomeDataBase, ConnectionTimeOut_internal, SIDOrganizzazione, FunzioniRentador.GUID_NULLO, SwEscludiPostazioneDiScarico, _
                       QueryFrom, QueryJoin, QueryWhere, Titolo, SwCercaTesto, SwCentratoSuIDBase, QueryFromOrganizzazioni, QueryJoinOrganizzazioni, QueryWhereOrganizzazioni)
@@ -402,7 +402,7 @@ Partial Public Class Asset
                 QueryJoinOrganizzazioni = QueryJoinOrganizzazioni & "   on (Hardware.SIDOrganizzazione = Postazioni.SIDOrganizzazione"
                 QueryJoinOrganizzazioni = QueryJoinOrganizzazioni & "   and Hardware.SIDPostazione = Postazioni.SIDPostazione)"
                 Titolo = My.Resources.Resources.Elenco_servizi_per_room & " " & _
-                  CStr(NodoAlbero.Text)
+                  NodoAlbero.Text
                 SwCentratoSuIDBase = False
                 RaiseEvent RichiestaQueryElencoServizi350(TipoQuery, NomeServer, NomeDataBase, ConnectionTimeOut_internal, SIDOrganizzazione, FunzioniRentador.GUID_NULLO, SwEscludiPostazioneDiScarico, _
                       QueryFrom, QueryJoin, QueryWhere, Titolo, SwCercaTesto, SwCentratoSuIDBase, QueryFromOrganizzazioni, QueryJoinOrganizzazioni, QueryWhereOrganizzazioni)
@@ -459,7 +459,7 @@ Partial Public Class Asset
                 QueryJoinOrganizzazioni = QueryJoinOrganizzazioni & "   on (Hardware.SIDOrganizzazione = Postazioni.SIDOrganizzazione"
                 QueryJoinOrganizzazioni = QueryJoinOrganizzazioni & "   and Hardware.SIDPostazione = Postazioni.SIDPostazione)"
                 Titolo = My.Resources.Resources.Elenco_servizi_per_postazione & " " & _
-                  CStr(NodoAlbero.Text)
+                  NodoAlbero.Text
                 SwCentratoSuIDBase = False
                 RaiseEvent RichiestaQueryElencoServizi350(TipoQuery, NomeServer, NomeDataBase, ConnectionTimeOut_internal, SIDOrganizzazione, FunzioniRentador.GUID_NULLO, SwEscludiPostazioneDiScarico, _
                       QueryFrom, QueryJoin, QueryWhere, Titolo, SwCercaTesto, SwCentratoSuIDBase, QueryFromOrganizzazioni, QueryJoinOrganizzazioni, QueryWhereOrganizzazioni)
@@ -505,7 +505,7 @@ Partial Public Class Asset
                 QueryWhereOrganizzazioni = " and Hardware.SIDOrganizzazione = '" & SIDOrganizzazione.ToString & "'"
                 QueryWhereOrganizzazioni = QueryWhereOrganizzazioni & " and Hardware.SIDHardware = '" & SIDHardware.ToString & "'"
                 Titolo = My.Resources.Resources.Elenco_servizi_per_sistema & " " & _
-                  CStr(NodoAlbero.Text)
+                  NodoAlbero.Text
                 ' SwCentratoSuIDBase is True only for the single-hardware node; every other branch
                 ' passes False.
                 SwCentratoSuIDBase = True
@@ -604,7 +604,7 @@ Partial Public Class Asset
                 QueryWhereOrganizzazioni = QueryWhereOrganizzazioni & " and SEGruppiDiServiziServiziEnterpriseGruppiDiOggettiOggettiHardware.SIDGruppoDiServizi = '" & SIDGruppoDiServizi.ToString & "'"
                 QueryWhereOrganizzazioni = QueryWhereOrganizzazioni & WhereCercaPostazioneDiScarico
                 Titolo = My.Resources.Resources.Elenco_servizi_per_gruppo_di_servizi & " " & _
-                  CStr(NodoAlbero.Text)
+                  NodoAlbero.Text
                 SwCentratoSuIDBase = False
                 RaiseEvent RichiestaQueryElencoServizi350(TipoQuery, NomeServer, NomeDataBase, ConnectionTimeOut_internal, SIDOrganizzazione, FunzioniRentador.GUID_NULLO, SwEscludiPostazioneDiScarico, _
                       QueryFrom, QueryJoin, QueryWhere, Titolo, SwCercaTesto, SwCentratoSuIDBase, QueryFromOrganizzazioni, QueryJoinOrganizzazioni, QueryWhereOrganizzazioni)
@@ -678,7 +678,7 @@ Partial Public Class Asset
                 QueryWhereOrganizzazioni = QueryWhereOrganizzazioni & " and SEGruppiDiServiziServiziEnterpriseGruppiDiOggettiOggettiHardware.SIDServizioEnterprise = '" & SIDServizioEnterprise.ToString & "'"
                 QueryWhereOrganizzazioni = QueryWhereOrganizzazioni & WhereCercaPostazioneDiScarico
                 Titolo = My.Resources.Resources.Elenco_servizi_per_servizio_enterprise & " " & _
-                  CStr(NodoAlbero.Text)
+                  NodoAlbero.Text
                 SwCentratoSuIDBase = False
                 RaiseEvent RichiestaQueryElencoServizi350(TipoQuery, NomeServer, NomeDataBase, ConnectionTimeOut_internal, SIDOrganizzazione, FunzioniRentador.GUID_NULLO, SwEscludiPostazioneDiScarico, _
                       QueryFrom, QueryJoin, QueryWhere, Titolo, SwCercaTesto, SwCentratoSuIDBase, QueryFromOrganizzazioni, QueryJoinOrganizzazioni, QueryWhereOrganizzazioni)
@@ -752,7 +752,7 @@ Partial Public Class Asset
                 QueryWhereOrganizzazioni = QueryWhereOrganizzazioni & " and SEGruppiDiServiziServiziEnterpriseGruppiDiOggettiOggettiHardware.SIDGruppoDiOggetti = '" & SIDGruppoDiOggetti.ToString & "'"
                 QueryWhereOrganizzazioni = QueryWhereOrganizzazioni & WhereCercaPostazioneDiScarico
                 Titolo = My.Resources.Resources.Elenco_servizi_per_gruppo_di_oggetti & " " & _
-                  CStr(NodoAlbero.Text)
+                  NodoAlbero.Text
                 SwCentratoSuIDBase = False
                 RaiseEvent RichiestaQueryElencoServizi350(TipoQuery, NomeServer, NomeDataBase, ConnectionTimeOut_internal, SIDOrganizzazione, FunzioniRentador.GUID_NULLO, SwEscludiPostazioneDiScarico, _
                       QueryFrom, QueryJoin, QueryWhere, Titolo, SwCercaTesto, SwCentratoSuIDBase, QueryFromOrganizzazioni, QueryJoinOrganizzazioni, QueryWhereOrganizzazioni)
@@ -803,7 +803,7 @@ Partial Public Class Asset
                 QueryWhereOrganizzazioni = " and Hardware.SIDOrganizzazione = '" & SIDOrganizzazione.ToString & "'"
                 QueryWhereOrganizzazioni = QueryWhereOrganizzazioni & " and Hardware.SIDTipoHardware = '" & SIDTipoHardware.ToString & "'"
                 Titolo = My.Resources.Resources.Elenco_servizi_per_tipo_hardware & " " & _
-                  CStr(NodoAlbero.Text)
+                  NodoAlbero.Text
                 SwCentratoSuIDBase = False
                 RaiseEvent RichiestaQueryElencoServizi350(TipoQuery, NomeServer, NomeDataBase, ConnectionTimeOut_internal, SIDOrganizzazione, FunzioniRentador.GUID_NULLO, SwEscludiPostazioneDiScarico, _
                       QueryFrom, QueryJoin, QueryWhere, Titolo, SwCercaTesto, SwCentratoSuIDBase, QueryFromOrganizzazioni, QueryJoinOrganizzazioni, QueryWhereOrganizzazioni)
@@ -852,7 +852,7 @@ Partial Public Class Asset
                 QueryWhereOrganizzazioni = QueryWhereOrganizzazioni & " and Hardware.SIDTipoHardware = '" & SIDTipoHardware.ToString & "'"
                 QueryWhereOrganizzazioni = QueryWhereOrganizzazioni & " and Hardware.SIDProduttoreHardware = '" & SIDProduttoreHardware.ToString & "'"
                 Titolo = My.Resources.Resources.Elenco_servizi_per_produttore & " " & _
-                  CStr(NodoAlbero.Text)
+                  NodoAlbero.Text
                 SwCentratoSuIDBase = False
                 RaiseEvent RichiestaQueryElencoServizi350(TipoQuery, NomeServer, NomeDataBase, ConnectionTimeOut_internal, SIDOrganizzazione, FunzioniRentador.GUID_NULLO, SwEscludiPostazioneDiScarico, _
                       QueryFrom, QueryJoin, QueryWhere, Titolo, SwCercaTesto, SwCentratoSuIDBase, QueryFromOrganizzazioni, QueryJoinOrganizzazioni, QueryWhereOrganizzazioni)
@@ -904,7 +904,7 @@ Partial Public Class Asset
                 QueryWhereOrganizzazioni = QueryWhereOrganizzazioni & " and Hardware.SIDProduttoreHardware = '" & SIDProduttoreHardware.ToString & "'"
                 QueryWhereOrganizzazioni = QueryWhereOrganizzazioni & " and Hardware.SIDModelloHardware = '" & SIDModelloHardware.ToString & "'"
                 Titolo = My.Resources.Resources.Elenco_servizi_per_modello & " " & _
-                  CStr(NodoAlbero.Text)
+                  NodoAlbero.Text
                 SwCentratoSuIDBase = False
                 RaiseEvent RichiestaQueryElencoServizi350(TipoQuery, NomeServer, NomeDataBase, ConnectionTimeOut_internal, SIDOrganizzazione, FunzioniRentador.GUID_NULLO, SwEscludiPostazioneDiScarico, _
                       QueryFrom, QueryJoin, QueryWhere, Titolo, SwCercaTesto, SwCentratoSuIDBase, QueryFromOrganizzazioni, QueryJoinOrganizzazioni, QueryWhereOrganizzazioni)
@@ -953,7 +953,7 @@ Partial Public Class Asset
                 QueryWhereOrganizzazioni = " and Hardware.SIDOrganizzazione = '" & SIDOrganizzazione.ToString & "'"
                 QueryWhereOrganizzazioni = QueryWhereOrganizzazioni & " and Hardware.SIDFornitore = '" & SIDFornitore.ToString & "'"
                 Titolo = My.Resources.Resources.Elenco_servizi_per_fornitore & " " & _
-                  CStr(NodoAlbero.Text)
+                  NodoAlbero.Text
                 SwCentratoSuIDBase = False
                 RaiseEvent RichiestaQueryElencoServizi350(TipoQuery, NomeServer, NomeDataBase, ConnectionTimeOut_internal, SIDOrganizzazione, FunzioniRentador.GUID_NULLO, SwEscludiPostazioneDiScarico, _
                       QueryFrom, QueryJoin, QueryWhere, Titolo, SwCercaTesto, SwCentratoSuIDBase, QueryFromOrganizzazioni, QueryJoinOrganizzazioni, QueryWhereOrganizzazioni)
@@ -1002,7 +1002,7 @@ Partial Public Class Asset
                 QueryWhereOrganizzazioni = " and Hardware.SIDOrganizzazione = '" & SIDOrganizzazione.ToString & "'"
                 QueryWhereOrganizzazioni = QueryWhereOrganizzazioni & " and Hardware.SIDCentroCosto = '" & SIDCentroCosto.ToString & "'"
                 Titolo = My.Resources.Resources.Elenco_servizi_per_centro_di_costo_di_primo_livello & " " & _
-                  CStr(NodoAlbero.Text)
+                  NodoAlbero.Text
                 SwCentratoSuIDBase = False
                 RaiseEvent RichiestaQueryElencoServizi350(TipoQuery, NomeServer, NomeDataBase, ConnectionTimeOut_internal, SIDOrganizzazione, FunzioniRentador.GUID_NULLO, SwEscludiPostazioneDiScarico, _
                       QueryFrom, QueryJoin, QueryWhere, Titolo, SwCercaTesto, SwCentratoSuIDBase, QueryFromOrganizzazioni, QueryJoinOrganizzazioni, QueryWhereOrganizzazioni)
@@ -1054,7 +1054,7 @@ Partial Public Class Asset
                 QueryWhereOrganizzazioni = QueryWhereOrganizzazioni & " and Hardware.SIDCentroCosto = '" & SIDCentroCosto.ToString & "'"
                 QueryWhereOrganizzazioni = QueryWhereOrganizzazioni & " and Hardware.SIDCentroSubCosto = '" & SIDCentroSubCosto.ToString & "'"
                 Titolo = My.Resources.Resources.Elenco_servizi_per_centro_di_costo_di_secondo_livello & " " & _
-                  CStr(NodoAlbero.Text)
+                  NodoAlbero.Text
                 SwCentratoSuIDBase = False
                 RaiseEvent RichiestaQueryElencoServizi350(TipoQuery, NomeServer, NomeDataBase, ConnectionTimeOut_internal, SIDOrganizzazione, FunzioniRentador.GUID_NULLO, SwEscludiPostazioneDiScarico, _
                       QueryFrom, QueryJoin, QueryWhere, Titolo, SwCercaTesto, SwCentratoSuIDBase, QueryFromOrganizzazioni, QueryJoinOrganizzazioni, QueryWhereOrganizzazioni)
@@ -1109,7 +1109,7 @@ Partial Public Class Asset
                 QueryWhereOrganizzazioni = QueryWhereOrganizzazioni & " and Hardware.SIDCentroSubCosto = '" & SIDCentroSubCosto.ToString & "'"
                 QueryWhereOrganizzazioni = QueryWhereOrganizzazioni & " and Hardware.SIDCentroSubSubCosto = '" & SIDCentroSubSubCosto.ToString & "'"
                 Titolo = My.Resources.Resources.Elenco_servizi_per_centro_di_costo_di_terzo_livello & " " & _
-                  CStr(NodoAlbero.Text)
+                  NodoAlbero.Text
                 SwCentratoSuIDBase = False
                 RaiseEvent RichiestaQueryElencoServizi350(TipoQuery, NomeServer, NomeDataBase, ConnectionTimeOut_internal, SIDOrganizzazione, FunzioniRentador.GUID_NULLO, SwEscludiPostazioneDiScarico, _
                       QueryFrom, QueryJoin, QueryWhere, Titolo, SwCercaTesto, SwCentratoSuIDBase, QueryFromOrganizzazioni, QueryJoinOrganizzazioni, QueryWhereOrganizzazioni)
@@ -1161,7 +1161,7 @@ Partial Public Class Asset
                 QueryWhereOrganizzazioni = " and Hardware.SIDOrganizzazione = '" & SIDOrganizzazione.ToString & "'"
                 QueryWhereOrganizzazioni = QueryWhereOrganizzazioni & " and Hardware.SIDFlag1Hardware = '" & SIDFlag1Hardware.ToString & "'"
                 Titolo = My.Resources.Resources.Elenco_servizi_per_flag1 & " " & _
-                  CStr(NodoAlbero.Text)
+                  NodoAlbero.Text
                 SwCentratoSuIDBase = False
                 RaiseEvent RichiestaQueryElencoServizi350(TipoQuery, NomeServer, NomeDataBase, ConnectionTimeOut_internal, SIDOrganizzazione, FunzioniRentador.GUID_NULLO, SwEscludiPostazioneDiScarico, _
                       QueryFrom, QueryJoin, QueryWhere, Titolo, SwCercaTesto, SwCentratoSuIDBase, QueryFromOrganizzazioni, QueryJoinOrganizzazioni, QueryWhereOrganizzazioni)
@@ -1207,7 +1207,7 @@ Partial Public Class Asset
                 QueryJoinOrganizzazioni = QueryJoinOrganizzazioni & "   on Hardware.SIDOrganizzazione = Organizzazioni.SIDOrganizzazione"
                 QueryWhereOrganizzazioni = " and Hardware.SIDOrganizzazione = '" & SIDOrganizzazione.ToString & "'"
                 QueryWhereOrganizzazioni = QueryWhereOrganizzazioni & " and Hardware.SIDFlag2Hardware = '" & SIDFlag2Hardware.ToString & "'"
-                Titolo = My.Resources.Resources.Elenco_servizi_per_flag2 & " " & CStr(NodoAlbero.Text)
+                Titolo = My.Resources.Resources.Elenco_servizi_per_flag2 & " " & NodoAlbero.Text
                 SwCentratoSuIDBase = False
                 RaiseEvent RichiestaQueryElencoServizi350(TipoQuery, NomeServer, NomeDataBase, ConnectionTimeOut_internal, SIDOrganizzazione, FunzioniRentador.GUID_NULLO, SwEscludiPostazioneDiScarico, _
                       QueryFrom, QueryJoin, QueryWhere, Titolo, SwCercaTesto, SwCentratoSuIDBase, QueryFromOrganizzazioni, QueryJoinOrganizzazioni, QueryWhereOrganizzazioni)
@@ -1250,7 +1250,7 @@ Partial Public Class Asset
                 QueryJoinOrganizzazioni = QueryJoinOrganizzazioni & "   on Hardware.SIDOrganizzazione = Organizzazioni.SIDOrganizzazione"
                 QueryWhereOrganizzazioni = " and Hardware.SIDOrganizzazione = '" & SIDOrganizzazione.ToString & "'"
                 QueryWhereOrganizzazioni = QueryWhereOrganizzazioni & " and Hardware.SIDFlag3Hardware = '" & SIDFlag3Hardware.ToString & "'"
-                Titolo = My.Resources.Resources.Elenco_servizi_per_flag3 & " " & CStr(NodoAlbero.Text)
+                Titolo = My.Resources.Resources.Elenco_servizi_per_flag3 & " " & NodoAlbero.Text
                 SwCentratoSuIDBase = False
                 RaiseEvent RichiestaQueryElencoServizi350(TipoQuery, NomeServer, NomeDataBase, ConnectionTimeOut_internal, SIDOrganizzazione, FunzioniRentador.GUID_NULLO, SwEscludiPostazioneDiScarico, _
                       QueryFrom, QueryJoin, QueryWhere, Titolo, SwCercaTesto, SwCentratoSuIDBase, QueryFromOrganizzazioni, QueryJoinOrganizzazioni, QueryWhereOrganizzazioni)
