@@ -102,7 +102,7 @@ Partial Public Class Metodi
                     'di data ed ora sulla query da impostare
 
                     'Verifica se il valore recuperato è il valore di default impostato a 01/01/1800
-                    If UltimaEsecuzioneProcesso <> #1/1/1800# Then
+                    If UltimaEsecuzioneProcesso <> DATA_DUMMY Then
 
                         'E' stato definito un valore dell'ultima esecuzione, è possibile estrarre le macchine
                         'modificate a partire dall'ultima esecuzione, tenendo conto che potrebbe esserci un
@@ -399,7 +399,7 @@ Partial Public Class Metodi
                                                         ' to the sentinel. The year, month and day below are
                                                         ' then taken from that sentinel, and the machine is
                                                         ' still imported.
-                                                        DataRilevamentoRALBETO = #1/1/1800#
+                                                        DataRilevamentoRALBETO = DATA_DUMMY
                                                     End Try
                                                     ObjMacchinaComputer.AnnoRilevazione = DataRilevamentoRALBETO.Year
                                                     ' Month is 1 to 12 and Day is 1 to 31, so CByte
@@ -1169,7 +1169,7 @@ Partial Public Class Metodi
                                                                                     ' are several BIOS rows, the last one wins.
                                                                                     ObjMacchinaComputer.DataBIOS = .GetDateTime(1)
                                                                                 Catch ExcSQL As Exception
-                                                                                    ObjMacchinaComputer.DataBIOS = #1/1/1800#
+                                                                                    ObjMacchinaComputer.DataBIOS = DATA_DUMMY
                                                                                 End Try
                                                                             End While
                                                                         End If

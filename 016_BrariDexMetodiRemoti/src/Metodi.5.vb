@@ -80,7 +80,7 @@ Partial Public Class Metodi
                         ' #1/1/1800# is the value the code uses to mean that no incremental run
                         ' has been recorded. In that case no time window exists, so the run is
                         ' switched to a complete one instead of filtering on a meaningless date.
-                        If UltimaEsecuzioneProcesso <> #1/1/1800# Then
+                        If UltimaEsecuzioneProcesso <> DATA_DUMMY Then
                             'Toglie 1 minuto dalla data dell'ultima esecuzione incrementale
                             UltimaEsecuzioneProcesso = DateAdd(DateInterval.Minute, -1, UltimaEsecuzioneProcesso)
 
@@ -366,7 +366,7 @@ Partial Public Class Metodi
                                                         ' value used elsewhere for "unknown". This makes
                                                         ' AnnoRilevazione 1800 with month 1 and day 1, and
                                                         ' the future-date check below never fires for it.
-                                                        RALBETODateAggiornamento = #1/1/1800#
+                                                        RALBETODateAggiornamento = DATA_DUMMY
                                                     End Try
 
                                                     ' Only the calendar date of the scan is passed on.
@@ -1895,7 +1895,7 @@ Partial Public Class Metodi
                                                                                 Catch ex As Exception
                                                                                     ' A BIOS date that cannot be read is stored as the
                                                                                     ' same 1800 value used for other unknown dates.
-                                                                                    objOggettoHardware.DataBIOS = #1/1/1800#
+                                                                                    objOggettoHardware.DataBIOS = DATA_DUMMY
                                                                                 End Try
 
                                                                             End While

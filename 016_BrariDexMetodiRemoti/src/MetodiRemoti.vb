@@ -132,7 +132,7 @@ Partial Public Class Metodi
                     ' #1/1/1800# is the value this method takes as "no previous run". Like a
                     ' failed read, it turns the incremental request into a total update. So no
                     ' incremental query is ever built without a threshold.
-                    If UltimaEsecuzione = #1/1/1800# Then
+                    If UltimaEsecuzione = DATA_DUMMY Then
 
                         TipoEsecuzioneAggiornamento = EsecuzioneTipoAggiornamento.AGGIORNAMENTO_TOTALE
 
@@ -419,7 +419,7 @@ Partial Public Class Metodi
                                                         ' #1/1/1800# is the fallback for a missing scan
                                                         ' date. It then lands in the year, month and day
                                                         ' fields below.
-                                                        DataRilevazione = #1/1/1800#
+                                                        DataRilevazione = DATA_DUMMY
                                                     End Try
 
                                                     ' An empty domain becomes "N/A", so the description
@@ -1848,7 +1848,7 @@ Partial Public Class Metodi
                                                                                 ' the same "no date" value used for the scan date.
                                                                                 OggettoHardware.DataBIOS = .GetDateTime(1)
                                                                             Catch Eccezione As Exception
-                                                                                OggettoHardware.DataBIOS = #1/1/1800#
+                                                                                OggettoHardware.DataBIOS = DATA_DUMMY
                                                                             End Try
                                                                         End While
                                                                     End If

@@ -834,7 +834,7 @@ Partial Public Class Metodi
                                                                     Try
                                                                         oggetto.UUID = New Guid(Nodo.Item("WMI_Win32_ComputerSystemProduct").Attributes("UUID").Value)
                                                                     Catch exc As Exception
-                                                                        oggetto.UUID = New Guid("00000000-0000-0000-0000-000000000000")
+                                                                        oggetto.UUID = GUID_NULLO
                                                                         RigaLogCorrente = NomeFileCorrente & "->WMI->UUID: (" & exc.Message & ")"
                                                                         LogEventi.ScriviRigaLog(0, TipoRigaLog.TIPO_WARNING, RigaLogCorrente, TipoOggettoRigaLog.NESSUN_OGGETTO)
                                                                     End Try

@@ -755,7 +755,7 @@ Namespace LanleRixCon.MetodiRemoti
                                                                 Try
                                                                     oOggettoHardware.UUID = New Guid(xmlNodoOggetto.Item("WMI_Win32_ComputerSystemProduct").Attributes("UUID").Value)
                                                                 Catch ex As Exception
-                                                                    oOggettoHardware.UUID = New Guid("00000000-0000-0000-0000-000000000000")
+                                                                    oOggettoHardware.UUID = GUID_NULLO
                                                                     sTesto = sNomeFileXMLSuCartellaCondivisa & "->WMI->UUID: (" & ex.Message & ")"
                                                                     Me.LogEventi.ScriviRigaLog(0, TipoRigaLog.TIPO_WARNING, sTesto)
                                                                 End Try
