@@ -1,17 +1,17 @@
 Imports System.Windows.Forms
 
 ''' <summary>
-''' The mends of 012 Asset's list and chart items (Asset.40 to Asset.93) that a run without
+''' The mends of 012 Asset's list and chart items that a run without
 ''' SQL Server can show: the dialogs they open are released when they end, and the 2.5 list of
 ''' closed tickets of a hardware flag is titled as a list of closed tickets.
 ''' </summary>
 Public Class AssetDialoghiTest
 
-    ' The date and choice dialogs of the backlog chart (Asset.40), the 2.5, 3.0 and 3.5.1 closed
-    ' tickets (Asset.91, Asset.92, Asset.93), the 3.0 open tickets of an operator (Asset.88), the
-    ' hardware of a type of workstation (Asset.56), the transfers of a room's workstations (Asset.14),
-    ' the 2.5 composition chart (Asset.36), the 3.5 service-level chart
-    ' (Asset_ImpostaParametriAssetEAvvioBackupDB) and the rating chart (Asset.43) are disposed once
+    ' The date and choice dialogs of the backlog chart (Asset.MostraGraficoBacklogChiamate350), the 2.5, 3.0 and 3.5.1 closed
+    ' tickets (Asset.EnumeraChiamateChiuse250, Asset.EnumeraChiamateChiuse300, Asset.EnumeraChiamateChiuse351), the 3.0 open tickets of an operator (Asset.EnumeraChiamateAperte300), the
+    ' hardware of a type of workstation (Asset.EnumeraOggettiHardwareInPostazioniDiTipoSpecifico302), the transfers of a room's workstations (Asset.MenuTrasferisciEScarica),
+    ' the 2.5 composition chart (Asset.MostraGraficoComposizioneNodi250), the 3.5 service-level chart
+    ' (Asset.MostraGraficoSLAChiamate350) and the rating chart (Asset.MostraGraficoValutazioneChiamate350) are disposed once
     ' the item ends (each showing of a dialog is answered OK, and Cancel if it stays open).
     <Xunit.Theory>
     <Xunit.InlineData("CTMenuStripAssetProprietà", "GraficoBackLog", "3.5.1")>
@@ -37,7 +37,7 @@ Public Class AssetDialoghiTest
                                     End Sub)
     End Sub
 
-    ' The 2.5 list of closed tickets of a hardware flag is titled with the closed-tickets text (Asset.91).
+    ' The 2.5 list of closed tickets of a hardware flag is titled with the closed-tickets text (Asset.EnumeraChiamateChiuse250).
     <Xunit.Fact>
     Public Sub ElencoChiusoDelFlagHardwareHaIlTitoloDelleChiuse()
         MenuAlberoStrutturaTest.ConAlbero(Sub(Struttura)

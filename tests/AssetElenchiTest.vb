@@ -4,7 +4,7 @@ Imports System.Windows.Forms
 Imports LanleRix.Forms
 
 ''' <summary>
-''' The mends of 012 Asset's list requests (Asset.72 to Asset.74, Asset.Caricamenti) that a
+''' The mends of 012 Asset's list requests (Asset.EnumeraSistemiHardware250, 302 and 350, Asset.Caricamenti) that a
 ''' run without SQL Server can show: the condition the list passes on for its elements, the joins of
 ''' the organisation export.
 ''' </summary>
@@ -22,7 +22,7 @@ Public Class AssetElenchiTest
         Return Visti
     End Function
 
-    ' Sistemi hardware on an area (Asset.72, .73, .74): the condition passed on for the elements
+    ' Sistemi hardware on an area (Asset.EnumeraSistemiHardware250, 302, 350): the condition passed on for the elements
     ' keeps the organisation with the area, not the area alone.
     <Xunit.Theory>
     <Xunit.InlineData("3.0.1", "RichiestaQueryElencoHardwareSistemi250")>
@@ -41,7 +41,7 @@ Public Class AssetElenchiTest
                                     End Sub)
     End Sub
 
-    ' Esporta elenco of an organisation on 2.5 and 3.0.0 (Asset.Caricamenti, like Asset.45): the
+    ' Esporta elenco of an organisation on 2.5 and 3.0.0 (Asset.Caricamenti, like Asset.EsportaOrganizzazione301E302): the
     ' sub-sub-cost centres are joined on their own sub-cost key, so no hardware row is repeated.
     <Xunit.Theory>
     <Xunit.InlineData("Organizzazione250", "2.5.0", "RichiestaQueryEsportaOrganizzazione250")>

@@ -4,7 +4,7 @@ Imports System.Windows.Forms
 
 ''' <summary>
 ''' The mends of 012 Asset (the list of workstations of a given type on an old database,
-''' Asset.21; the import of a print form from a template, Asset.203) that a run without SQL Server
+''' Asset.MenuEnumera; the import of a print form from a template, Asset.ImportaTemplateModuloStampa) that a run without SQL Server
 ''' can show.
 ''' </summary>
 Public Class AssetModelliTest

@@ -1,13 +1,13 @@
 Imports System.Windows.Forms
 
 ''' <summary>
-''' The mends of 012 Asset's tree loaders (Asset.14 to Asset.127) that a run without SQL
+''' The mends of 012 Asset's tree loaders that a run without SQL
 ''' Server can show.
 ''' </summary>
 Public Class AssetTipoSoluzioneTest
 
     ' Refreshing a second-level solution type drops its third-level types before loading them again
-    ' (Asset.17), so one deleted meanwhile leaves the tree; here the load fails at the server.
+    ' (Asset.MenuAggiorna), so one deleted meanwhile leaves the tree; here the load fails at the server.
     <Xunit.Fact>
     Public Sub AggiornaTipoSoluzione2TogliIFigliDiTerzoLivello()
         MenuAlberoStrutturaTest.ConAlbero(Sub(Struttura)

@@ -6,7 +6,7 @@ Imports LanleRix.Struttura
 
 ''' <summary>
 ''' 012 Asset, the tree loaders: a database that is not enterprise, already built, is
-''' reloaded toward a supplier to expand (Asset.8): only its suppliers are loaded again, with no
+''' reloaded toward a supplier to expand (Asset.AAA_CaricaSistema): only its suppliers are loaded again, with no
 ''' enterprise service groups to reload, and the hourglass is put back. With no SQL Server only the
 ''' connection message shows.
 ''' </summary>

@@ -3,7 +3,7 @@ Imports System.Windows.Forms
 Imports LanleRix.Struttura
 
 ''' <summary>
-''' The mends of 012 Asset's composition charts (Asset.36, Asset.37, Asset.38) that a run
+''' The mends of 012 Asset's composition charts (Asset.MostraGraficoComposizioneNodi250, Asset.MostraGraficoComposizioneNodi302, Asset.MostraGraficoComposizioneNodi350) that a run
 ''' without SQL Server can show: the queries the control hands to its host.
 ''' </summary>
 Public Class ComposizioneTest
@@ -30,7 +30,7 @@ Public Class ComposizioneTest
         Return Query
     End Function
 
-    ' A supplier node charts the hardware of its own organisation only (Asset.36, Asset.37), not
+    ' A supplier node charts the hardware of its own organisation only (Asset.MostraGraficoComposizioneNodi250, Asset.MostraGraficoComposizioneNodi302), not
     ' that of every organisation in the database under a title naming one.
     <Xunit.Theory>
     <Xunit.InlineData("FornitoreacquistoAccountinganagraphic", "2.5.0")>
@@ -47,7 +47,7 @@ Public Class ComposizioneTest
     End Sub
 
     ' At the support-list node, cancelling the supplier-type choice for hardware goes back: no query
-    ' without a from clause reaches the host (Asset.38).
+    ' without a from clause reaches the host (Asset.MostraGraficoComposizioneNodi350).
     <Xunit.Fact>
     Public Sub AnnullareIlTipoDiFornitoreNonMandaLaQuery()
         MenuAlberoStrutturaTest.ConAlbero(Sub(Struttura) Xunit.Assert.Empty(Composizione(MenuAlberoStrutturaTest.Nodo(Struttura.Albero.Nodes, "ListaDeiSupporti", "3.5.1"))))

@@ -3,7 +3,7 @@ Imports LanleRix.Database
 Imports Xunit
 
 ''' <summary>
-''' 014's user-defined functions (group F, UserDefinedFunctions.20 to .39). Most of their
+''' 014's user-defined functions (group F). Most of their
 ''' faults need a SQL Server (context connection); only the pure ones are run here.
 ''' </summary>
 Public Class FunzioniFTest

@@ -123,7 +123,7 @@ Public Class LanleRixStartTest
         Return Aperta
     End Function
 
-    ' The tree's root nodes as AAA_Connetti leaves them for the databases it connected (012 Asset.7).
+    ' The tree's root nodes as AAA_Connetti leaves them for the databases it connected (012 Asset.AAA_CaricaStruttura).
     Private Shared Sub RadiciConnesse(Finestra As Form, ParamArray Tipi() As LanleRix.StoredProcedures.TipoNodoAlberoStruttura)
         Dim Albero = DirectCast(Finestra.Controls.Find("Asset1", True)(0), LanleRix.Struttura.Asset).Albero
         Albero.Nodes.Clear()

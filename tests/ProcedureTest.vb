@@ -2,7 +2,7 @@ Imports System.Reflection
 Imports LanleRix.StoredProcedures
 
 ''' <summary>
-''' 011's version dispatch (SP.5, SP.8, SP.36): on a database of a version the old
+''' 011's version dispatch (SP.HardwareCreaOModifica, SP.Postazione, SP.ChiamataWorkinfoEGuid): on a database of a version the old
 ''' dispatch let through without calling a procedure, the call now reaches one and reports what
 ''' happened. The database here is a server that fails at once, so the procedure reports an error.
 ''' </summary>

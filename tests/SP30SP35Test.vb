@@ -2,7 +2,7 @@ Imports System.Reflection
 Imports LanleRix.StoredProcedures
 
 ''' <summary>
-''' Mends of 011's SP30 and SP35 procedures (SP30.112 to SP35.60). The database is a
+''' Mends of 011's SP30 and SP35 procedures. The database is a
 ''' server that fails at once, so only what a call settles before it connects can be seen here.
 ''' </summary>
 Public Class SP30SP35Test
