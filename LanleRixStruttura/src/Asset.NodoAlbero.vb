@@ -186,7 +186,7 @@ Partial Public Class Asset
                  TipoNodoAlberoStruttura.PAGINA_Report
                 RaiseEvent RichiestaModificaModuloStampaPagina(NomeServer, NomeDataBase, ConnectionTimeOut_internal, Versione, Tag.SIDOrganizzazione, Tag.SIDModuloStampa, Tag.SIDPagina, Nodo.Parent.Text, Nodo.Text)
 
-            ' Mail branch of the Tools folder (Asset.196).
+            ' Mail branch of the Tools folder (Asset.CaricaStrumentiGlobali).
             Case TipoNodoAlberoStruttura.ConfigurazioneEmail
                 If Versione < New Version(3, 5, 0) Then
                     Call New FormProprietàEMailServer300().ShowDialogConDati(NomeServer, NomeDataBase, ConnectionTimeOut_internal, Versione)
