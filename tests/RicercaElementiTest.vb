@@ -5,8 +5,8 @@ Imports LanleRix.StoredProcedures
 
 ''' <summary>
 ''' 004 LanleRix: the search dialog (FormRicercaElementi 250 to 351) on criteria that give no
-''' condition, on workstation criteria joined by "or", on numbers too long for their type, and closed
-''' with its close box.
+''' condition, on workstation criteria joined by "or", on numbers too long for their type, on a part
+''' number, and closed with its close box.
 ''' </summary>
 Public Class RicercaElementiTest
 
@@ -75,6 +75,19 @@ Public Class RicercaElementiTest
             DirectCast(Membro(Finestra, "TextBoxAnnoRiferimento"), TextBox).Text = "40000"
             Xunit.Assert.Equal(0, CInt(Membro(Finestra, "NumeroChiamata_internal")))
             Xunit.Assert.Equal(0S, CShort(Membro(Finestra, "AnnoRiferimento_internal")))
+        End Using
+    End Sub
+
+    ' A part number, a column of the hardware model, brings the model table into the joins.
+    <Xunit.Theory>
+    <Xunit.InlineData(GetType(LanleRix.FormRicercaElementi350))>
+    <Xunit.InlineData(GetType(LanleRix.FormRicercaElementi351))>
+    Public Sub PartNumberUnisceIModelli(Tipo As Type)
+        Using Finestra = DirectCast(Activator.CreateInstance(Tipo), Form)
+            Tipo.GetField("LogiXSP_internal", Tutti).SetValue(Finestra, New SP(5S))
+            Cerca(Finestra, "TabPageHardware", "TextBoxPartNumber", "PN1")
+            Xunit.Assert.Contains("ModelliHardware.PartNumber like '%PN1%'", CStr(Membro(Finestra, "StringaWhereSQL_internal")))
+            Xunit.Assert.Contains(" inner join ModelliHardware", CStr(Membro(Finestra, "StringaJoinSQL_internal")))
         End Using
     End Sub
 

@@ -28,6 +28,14 @@ Partial Public Class FormRicercaElementi351
         StringaJoinSQL_internal &= " inner join Postazioni"
         StringaJoinSQL_internal &= "   on (Hardware.SIDOrganizzazione = Postazioni.SIDOrganizzazione"
         StringaJoinSQL_internal &= "   and Hardware.SIDPostazione = Postazioni.SIDPostazione)"
+        ' The part number belongs to the model, so its table is joined when that criterion is given.
+        If PartNumber_internal <> "" Then
+            StringaJoinSQL_internal &= " inner join ModelliHardware"
+            StringaJoinSQL_internal &= "   on (Hardware.SIDOrganizzazione = ModelliHardware.SIDOrganizzazione"
+            StringaJoinSQL_internal &= "   and Hardware.SIDTipoHardware = ModelliHardware.SIDTipoHardware"
+            StringaJoinSQL_internal &= "   and Hardware.SIDProduttoreHardware = ModelliHardware.SIDProduttoreHardware"
+            StringaJoinSQL_internal &= "   and Hardware.SIDModelloHardware = ModelliHardware.SIDModelloHardware)"
+        End If
         StringaJoinSQLFallBackPrimoLivello_internal = ""
         StringaJoinSQLFallBackSecondoLivello_internal = ""
 
