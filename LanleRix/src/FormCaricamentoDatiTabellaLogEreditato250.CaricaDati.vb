@@ -718,6 +718,18 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato250
                                                                    tagAssetHardware, nomeNetBiosHardware, nomeSistemaHardware,
                                                                    numeroSerialeHardware, indirizzoMacAddress) Then
                             statoRicercaHardware = StatoRicercaOggettoHardware.OGGETTO_TROVATO_ESATTO_POSTAZIONE_DIVERSA
+                            pS_idArea = poszIdArea
+                            pS_idSito = poszIdSito
+                            pS_idBuilding = poszIdBuilding
+                            pS_idPiano = poszIdPiano
+                            pS_idLocale = poszIdLocale
+                            pS_idPostazione = idPostazione
+                            pS_idHardware = pD_idHardware
+                            pS_tagAsset = tagAssetHardware
+                            pS_nomeNB = nomeNetBiosHardware
+                            pS_nomeSistema = nomeSistemaHardware
+                            pS_NumeroSeriale = numeroSerialeHardware
+                            pS_indirizzoMAC = indirizzoMacAddress
                         Else
                             pH_tagAsset = tagAssetHardware
                             pH_nomeNB = nomeNetBiosHardware
@@ -730,11 +742,35 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato250
                                                     pH_tagAsset, pH_nomeNB, pH_nomeSistema, pH_NumeroSeriale, pH_indirizzoMAC) Then
 
                                 statoRicercaHardware = StatoRicercaOggettoHardware.OGGETTO_TROVATO_SIMILE_POSTAZIONE_ESATTA
+                                pS_idArea = poszIdArea
+                                pS_idSito = poszIdSito
+                                pS_idBuilding = poszIdBuilding
+                                pS_idPiano = poszIdPiano
+                                pS_idLocale = poszIdLocale
+                                pS_idPostazione = idPostazione
+                                pS_idHardware = pH_idHardware
+                                pS_tagAsset = tagAssetHardware
+                                pS_nomeNB = nomeNetBiosHardware
+                                pS_nomeSistema = nomeSistemaHardware
+                                pS_NumeroSeriale = numeroSerialeHardware
+                                pS_indirizzoMAC = indirizzoMacAddress
 
                             ElseIf OggettoSIMILEPresenteNelDatabaseInPostazioneDiversa(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, idOrganizzazione,
                                                            pD_idArea, pD_idSito, pD_idBuilding, pD_idPiano, pD_idLocale, pD_idPostazione, pD_idHardware,
                                                                pH_tagAsset, pH_nomeNB, pH_nomeSistema, pH_NumeroSeriale, pH_indirizzoMAC) Then
                                 statoRicercaHardware = StatoRicercaOggettoHardware.OGGETTO_TROVATO_SIMILE_POSTAZIONE_DIVERSA
+                                pS_idArea = poszIdArea
+                                pS_idSito = poszIdSito
+                                pS_idBuilding = poszIdBuilding
+                                pS_idPiano = poszIdPiano
+                                pS_idLocale = poszIdLocale
+                                pS_idPostazione = idPostazione
+                                pS_idHardware = pD_idHardware
+                                pS_tagAsset = tagAssetHardware
+                                pS_nomeNB = nomeNetBiosHardware
+                                pS_nomeSistema = nomeSistemaHardware
+                                pS_NumeroSeriale = numeroSerialeHardware
+                                pS_indirizzoMAC = indirizzoMacAddress
                             Else
                                 statoRicercaHardware = StatoRicercaOggettoHardware.OGGETTO_NON_TROVATO
 
