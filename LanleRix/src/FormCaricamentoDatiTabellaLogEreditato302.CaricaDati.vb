@@ -1119,6 +1119,19 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato302
                                                                               ParametroSeriale, ParametroMatricola, ParametroCodice, ParametroNomeSystemNameNetBIOS, ParametroMACAddress, ParametroIDUnivoco) Then
 
                             OggettoEsistenteSimile = StatoRicercaOggettoHardware.OGGETTO_TROVATO_ESATTO_POSTAZIONE_DIVERSA
+                            OggettoAreaNew = OggettoAreaPostazione
+                            OggettoSitoNew = OggettoSitoPostazione
+                            OggettoBuildingNew = OggettoBuildingPostazione
+                            OggettoPianoNew = OggettoPianoPostazione
+                            OggettoRoomNew = OggettoRoomPostazione
+                            OggettoPostazioneNew = OggettoPostazione
+                            OggettoHardwareNew = OggettoHardwareOld
+                            SerialeHardware = ParametroSeriale
+                            MatricolaHardware = ParametroMatricola
+                            CodiceHardware = ParametroCodice
+                            NomeSystemNameNetBIOSHardware = ParametroNomeSystemNameNetBIOS
+                            MACAddressHardware = ParametroMACAddress
+                            IDUnivocoHardware = ParametroIDUnivoco
 
                         Else
 
@@ -1141,6 +1154,19 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato302
                                                                               ParametroIDUnivocoSimile) Then
 
                                 OggettoEsistenteSimile = StatoRicercaOggettoHardware.OGGETTO_TROVATO_SIMILE_POSTAZIONE_ESATTA
+                                OggettoAreaNew = OggettoAreaPostazione
+                                OggettoSitoNew = OggettoSitoPostazione
+                                OggettoBuildingNew = OggettoBuildingPostazione
+                                OggettoPianoNew = OggettoPianoPostazione
+                                OggettoRoomNew = OggettoRoomPostazione
+                                OggettoPostazioneNew = OggettoPostazione
+                                OggettoHardwareNew = OggettoHardwareSimile
+                                SerialeHardware = ParametroSeriale
+                                MatricolaHardware = ParametroMatricola
+                                CodiceHardware = ParametroCodice
+                                NomeSystemNameNetBIOSHardware = ParametroNomeSystemNameNetBIOS
+                                MACAddressHardware = ParametroMACAddress
+                                IDUnivocoHardware = ParametroIDUnivoco
 
                             ElseIf OggettoSIMILEPresenteNelDatabaseInPostazioneDiversa(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, OggettoOrganizzazione,
                                                                               OggettoAreaOld, OggettoSitoOld, OggettoBuildingOld, OggettoPianoOld, OggettoRoomOld, OggettoPostazioneOld,
@@ -1151,6 +1177,19 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato302
                                                                               ParametroIDUnivocoSimile) Then
 
                                 OggettoEsistenteSimile = StatoRicercaOggettoHardware.OGGETTO_TROVATO_SIMILE_POSTAZIONE_DIVERSA
+                                OggettoAreaNew = OggettoAreaPostazione
+                                OggettoSitoNew = OggettoSitoPostazione
+                                OggettoBuildingNew = OggettoBuildingPostazione
+                                OggettoPianoNew = OggettoPianoPostazione
+                                OggettoRoomNew = OggettoRoomPostazione
+                                OggettoPostazioneNew = OggettoPostazione
+                                OggettoHardwareNew = OggettoHardwareOld
+                                SerialeHardware = ParametroSeriale
+                                MatricolaHardware = ParametroMatricola
+                                CodiceHardware = ParametroCodice
+                                NomeSystemNameNetBIOSHardware = ParametroNomeSystemNameNetBIOS
+                                MACAddressHardware = ParametroMACAddress
+                                IDUnivocoHardware = ParametroIDUnivoco
 
                             Else
 
