@@ -764,6 +764,19 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato300
                             ' Verifica se l'oggetto è ESATTO e POSTAZIONE DIVERSA
                             If OggettoESATTOPresenteNelDatabaseInPostazioneDiversa(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, SiDOrganizzazioneLetto, SiDAreaScarico, SiDSitoScarico, SiDBuildingScarico, SiDPianoScarico, SiDRoomScarico, SiDPostazioneScarico, SiDOggettoPostazioneDiversa, SerialTemp, SystemSerialNumberTemp, AssetTagTemp, NetBiosNameTemp, MACAddressTemp, IdentificativoOggettoTemp) Then
                                 StatoRicerca = StatoRicercaOggettoHardware.OGGETTO_TROVATO_ESATTO_POSTAZIONE_DIVERSA
+                                SiDAreaFinale = SiDAreaCarico
+                                SiDSitoFinale = SiDSitoCarico
+                                SiDBuildingFinale = SiDBuildingCarico
+                                SiDPianoFinale = SiDPianoCarico
+                                SiDRoomFinale = SiDRoomCarico
+                                SiDPostazioneFinale = SiDPostazioneCarico
+                                SiDOggettoHardware = SiDOggettoPostazioneDiversa
+                                SerialHardware = SerialTemp
+                                SystemSerialNumberHardware = SystemSerialNumberTemp
+                                AssetTagHardware = AssetTagTemp
+                                NetBIOSNameHardware = NetBiosNameTemp
+                                MACAddressHardware = MACAddressTemp
+                                IdentificativoOggettoHardware = IdentificativoOggettoTemp
 
                             Else
                                 ' Verifica se l'oggetto è SIMILE e POSTAZIONE ESATTA
@@ -779,10 +792,36 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato300
 
                                 If OggettoSIMILEPresenteNelDatabaseInPostazioneEsatta(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, SiDOrganizzazioneLetto, SiDAreaCarico, SiDSitoCarico, SiDBuildingCarico, SiDPianoCarico, SiDRoomCarico, SiDPostazioneCarico, SiDOggettoSimilePostazioneEsatta, SerialHardwareAltroOggetto, SystemSerialNumberHardwareAltroOggetto, AssetTagHardwareAltroOggetto, NetBIOSNameHardwareAltroOggetto, MACAddressHardwareAltroOggetto, IdentificativoOggettoHardwareAltroOggetto) Then
                                     StatoRicerca = StatoRicercaOggettoHardware.OGGETTO_TROVATO_SIMILE_POSTAZIONE_ESATTA
+                                    SiDAreaFinale = SiDAreaCarico
+                                    SiDSitoFinale = SiDSitoCarico
+                                    SiDBuildingFinale = SiDBuildingCarico
+                                    SiDPianoFinale = SiDPianoCarico
+                                    SiDRoomFinale = SiDRoomCarico
+                                    SiDPostazioneFinale = SiDPostazioneCarico
+                                    SiDOggettoHardware = SiDOggettoSimilePostazioneEsatta
+                                    SerialHardware = SerialTemp
+                                    SystemSerialNumberHardware = SystemSerialNumberTemp
+                                    AssetTagHardware = AssetTagTemp
+                                    NetBIOSNameHardware = NetBiosNameTemp
+                                    MACAddressHardware = MACAddressTemp
+                                    IdentificativoOggettoHardware = IdentificativoOggettoTemp
                                 Else
                                     ' Verifica se l'oggetto è SIMILE e POSTAZIONE DIVERSA
                                     If OggettoSIMILEPresenteNelDatabaseInPostazioneDiversa(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, SiDOrganizzazioneLetto, SiDAreaScarico, SiDSitoScarico, SiDBuildingScarico, SiDPianoScarico, SiDRoomScarico, SiDPostazioneScarico, SiDOggettoPostazioneDiversa, SerialHardwareAltroOggetto, SystemSerialNumberHardwareAltroOggetto, AssetTagHardwareAltroOggetto, NetBIOSNameHardwareAltroOggetto, MACAddressHardwareAltroOggetto, IdentificativoOggettoHardwareAltroOggetto) Then
                                         StatoRicerca = StatoRicercaOggettoHardware.OGGETTO_TROVATO_SIMILE_POSTAZIONE_DIVERSA
+                                        SiDAreaFinale = SiDAreaCarico
+                                        SiDSitoFinale = SiDSitoCarico
+                                        SiDBuildingFinale = SiDBuildingCarico
+                                        SiDPianoFinale = SiDPianoCarico
+                                        SiDRoomFinale = SiDRoomCarico
+                                        SiDPostazioneFinale = SiDPostazioneCarico
+                                        SiDOggettoHardware = SiDOggettoPostazioneDiversa
+                                        SerialHardware = SerialTemp
+                                        SystemSerialNumberHardware = SystemSerialNumberTemp
+                                        AssetTagHardware = AssetTagTemp
+                                        NetBIOSNameHardware = NetBiosNameTemp
+                                        MACAddressHardware = MACAddressTemp
+                                        IdentificativoOggettoHardware = IdentificativoOggettoTemp
                                     Else
                                         StatoRicerca = StatoRicercaOggettoHardware.OGGETTO_NON_TROVATO
 

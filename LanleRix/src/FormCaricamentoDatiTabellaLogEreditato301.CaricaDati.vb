@@ -802,6 +802,19 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato301
                             ' similar search below. The transfer dialog and the move read them as
                             ' the location where the device already is.
                             StatoOggettoHardwareTrovatoInDB = StatoRicercaOggettoHardware.OGGETTO_TROVATO_ESATTO_POSTAZIONE_DIVERSA
+                            SIDArea_InPostazione_Originale = SIDArea_InPostazione
+                            SIDSito_InInfrastruttura_InPostazione_Originale = SIDSito_InInfrastruttura_InPostazione
+                            SIDBuilding_InPostazione_Originale = SIDBuilding_InPostazione
+                            SIDPiano_InPostazione_Originale = SIDPiano_InPostazione
+                            SIDRoom_InPostazione_Originale = SIDRoom_InPostazione
+                            SIDPostazione_Originale = SIDPostazione
+                            SIDPostazione_DaPostazioneOriginale = SIDOggettoHardwarePrecedente
+                            StringaOggettoComputerEsatto_Originale = StringaOggettoComputerEsatto
+                            StringaCodice_Originale = StringaCodice
+                            StringaTagAssetAttuale_Originale = StringaTagAssetAttuale
+                            StringaSerialNumber_Originale = StringaSerialNumber
+                            StringaNomeNetBIOS_Originale = StringaNomeNetBIOS
+                            SIDCustomValue1_Originale = SIDCustomValue1
                         Else
 
                             ' Se non è stato trovato in condizioni ESATTE
@@ -819,6 +832,19 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato301
                                                                                   StringaSerialNumberSIMILE, StringaNomeNetBIOSSIMILE, SIDCustomValue1SIMILE) Then
 
                                 StatoOggettoHardwareTrovatoInDB = StatoRicercaOggettoHardware.OGGETTO_TROVATO_SIMILE_POSTAZIONE_ESATTA
+                                SIDArea_InPostazione_Originale = SIDArea_InPostazione
+                                SIDSito_InInfrastruttura_InPostazione_Originale = SIDSito_InInfrastruttura_InPostazione
+                                SIDBuilding_InPostazione_Originale = SIDBuilding_InPostazione
+                                SIDPiano_InPostazione_Originale = SIDPiano_InPostazione
+                                SIDRoom_InPostazione_Originale = SIDRoom_InPostazione
+                                SIDPostazione_Originale = SIDPostazione
+                                SIDPostazione_DaPostazioneOriginale = SIDOggettoHardwareSimileTrovato
+                                StringaOggettoComputerEsatto_Originale = StringaOggettoComputerEsatto
+                                StringaCodice_Originale = StringaCodice
+                                StringaTagAssetAttuale_Originale = StringaTagAssetAttuale
+                                StringaSerialNumber_Originale = StringaSerialNumber
+                                StringaNomeNetBIOS_Originale = StringaNomeNetBIOS
+                                SIDCustomValue1_Originale = SIDCustomValue1
                             ElseIf OggettoSIMILEPresenteNelDatabaseInPostazioneDiversa(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, SIDOrganizzazione, _
                                                                                        SIDArea_InPostazione_Precedente, SIDSito_InInfrastruttura_InPostazione_Precedente, SIDBuilding_InPostazione_Precedente, _
                                                                                        SIDPiano_InPostazione_Precedente, SIDRoom_InPostazione_Precedente, SIDPostazione_Precedente, SIDOggettoHardwarePrecedente, _
@@ -826,6 +852,19 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato301
                                                                                        StringaSerialNumberSIMILE, StringaNomeNetBIOSSIMILE, SIDCustomValue1SIMILE) Then
 
                                 StatoOggettoHardwareTrovatoInDB = StatoRicercaOggettoHardware.OGGETTO_TROVATO_SIMILE_POSTAZIONE_DIVERSA
+                                SIDArea_InPostazione_Originale = SIDArea_InPostazione
+                                SIDSito_InInfrastruttura_InPostazione_Originale = SIDSito_InInfrastruttura_InPostazione
+                                SIDBuilding_InPostazione_Originale = SIDBuilding_InPostazione
+                                SIDPiano_InPostazione_Originale = SIDPiano_InPostazione
+                                SIDRoom_InPostazione_Originale = SIDRoom_InPostazione
+                                SIDPostazione_Originale = SIDPostazione
+                                SIDPostazione_DaPostazioneOriginale = SIDOggettoHardwarePrecedente
+                                StringaOggettoComputerEsatto_Originale = StringaOggettoComputerEsatto
+                                StringaCodice_Originale = StringaCodice
+                                StringaTagAssetAttuale_Originale = StringaTagAssetAttuale
+                                StringaSerialNumber_Originale = StringaSerialNumber
+                                StringaNomeNetBIOS_Originale = StringaNomeNetBIOS
+                                SIDCustomValue1_Originale = SIDCustomValue1
                             Else
                                 ' Nothing matched: the write creates a device at the row's
                                 ' location. The null GUID in SIDPostazione_DaPostazioneOriginale

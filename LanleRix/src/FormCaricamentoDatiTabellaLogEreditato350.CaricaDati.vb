@@ -1193,6 +1193,18 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato350
                                         NomeOggettoHardware, IdDocumentoInventarioIn,
                                         NetBIOSName, MediaAddressingControl) Then
                                 StatoRicercaHw = StatoRicercaOggettoHardware.OGGETTO_TROVATO_ESATTO_POSTAZIONE_DIVERSA
+                                IdAreaOggetto = IdAreaCarico
+                                IdSitoOggetto = IdSitoCarico
+                                IdBuildingOggetto = IdBuildingCarico
+                                IdPianoOggetto = IdPianoCarico
+                                IdStanzaOggetto = IdStanzaCarico
+                                IdPostazioneOggetto = IdPostazioneCarico
+                                IdOggettoHardware = IdOggettoDiverso
+                                SerialNumberCorrente = SerialNumber
+                                CampoCodiceIdentificativoCorrente = CampoCodiceIdentificativo
+                                ParteCodiceIdentificativoCorrente = ParteCodiceIdentificativo
+                                NomeOggettoHardwareCorrente = NomeOggettoHardware
+                                IdDocumentoInventarioCorrente = IdDocumentoInventarioIn
                             Else
                                 'Cerco un oggetto simile
 
@@ -1216,6 +1228,18 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato350
                                         ParteCodiceIdentificativoModificata, NomeOggettoHardwareModificato, IdDocumentoInventarioModificato,
                                         NetBIOSNameModificato, MediaAddressingControlModificato) Then
                                     StatoRicercaHw = StatoRicercaOggettoHardware.OGGETTO_TROVATO_SIMILE_POSTAZIONE_ESATTA
+                                    IdAreaOggetto = IdAreaCarico
+                                    IdSitoOggetto = IdSitoCarico
+                                    IdBuildingOggetto = IdBuildingCarico
+                                    IdPianoOggetto = IdPianoCarico
+                                    IdStanzaOggetto = IdStanzaCarico
+                                    IdPostazioneOggetto = IdPostazioneCarico
+                                    IdOggettoHardware = IdOggettoSimile
+                                    SerialNumberCorrente = SerialNumber
+                                    CampoCodiceIdentificativoCorrente = CampoCodiceIdentificativo
+                                    ParteCodiceIdentificativoCorrente = ParteCodiceIdentificativo
+                                    NomeOggettoHardwareCorrente = NomeOggettoHardware
+                                    IdDocumentoInventarioCorrente = IdDocumentoInventarioIn
                                 Else
                                     If OggettoSIMILEPresenteNelDatabaseInPostazioneDiversa(NomeServer, NomeDataBase, h, OrganizzazioneDestinazione,
                                         IdAreaOriginale, IdSitoOriginale, IdBuildingOriginale, IdPianoOriginale, IdStanzaOriginale,
@@ -1224,6 +1248,18 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato350
                                         ParteCodiceIdentificativoModificata, NomeOggettoHardwareModificato, IdDocumentoInventarioModificato,
                                         NetBIOSNameModificato, MediaAddressingControlModificato) Then
                                         StatoRicercaHw = StatoRicercaOggettoHardware.OGGETTO_TROVATO_SIMILE_POSTAZIONE_DIVERSA
+                                        IdAreaOggetto = IdAreaCarico
+                                        IdSitoOggetto = IdSitoCarico
+                                        IdBuildingOggetto = IdBuildingCarico
+                                        IdPianoOggetto = IdPianoCarico
+                                        IdStanzaOggetto = IdStanzaCarico
+                                        IdPostazioneOggetto = IdPostazioneCarico
+                                        IdOggettoHardware = IdOggettoDiverso
+                                        SerialNumberCorrente = SerialNumber
+                                        CampoCodiceIdentificativoCorrente = CampoCodiceIdentificativo
+                                        ParteCodiceIdentificativoCorrente = ParteCodiceIdentificativo
+                                        NomeOggettoHardwareCorrente = NomeOggettoHardware
+                                        IdDocumentoInventarioCorrente = IdDocumentoInventarioIn
                                     Else
                                         'Oggetto hardware non trovato.
                                         StatoRicercaHw = StatoRicercaOggettoHardware.OGGETTO_NON_TROVATO
