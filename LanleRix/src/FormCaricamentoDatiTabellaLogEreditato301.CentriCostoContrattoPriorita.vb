@@ -611,7 +611,11 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato301
 
                 StringaErrore = My.Resources.Resources.Creazione_contratto & " " & DescrizioneOrganizzazioneSulFileDiInput & "\" & DescrizioneContrattoSulFileDiInput & "."
                 ScriviRigaLog(RigaCorrente, TipoRigaLog.RIGA_INFO, StringaErrore)
-
+                SPTabella.SPContrattoCreaOModifica(NomeServer_internal, NomeDataBase_internal, False, Organizzazione, ModuloInizio.GUID_NULLO, ModuloInizio.GUID_NULLO, _
+                                                   DescrizioneContrattoSulFileDiInput, False, 0, ModuloInizio.DATA_DUMMY, 0, 0, False, False, False, False, 0, False, 0, False, False, 0, False, 0, _
+                                                   False, False, "", "", False, False, "", "", False, False, "", "", False, False, "", "", False, False, "", "", _
+                                                   "", "", False, False, "", "", "", "", False, False, "", "", False, False, "", "", "", _
+                                                   "", "", My.Resources.Resources.Priorità_predefinita, My.Resources.Resources.Copertura_predefinita)
 
                 If SPTabella.ErroreProcedura Then
                     GrigliaDatiVB.AutoResizeColumns()
