@@ -819,25 +819,25 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato250
                                                                                 stringaDialogOggettoSimile,
                                                                                 IconeDialogOggettoSimileSelezione.ICONA_EXCLAMATION, applicaTuttiOggettiSimili)
                                 Application.DoEvents()
-                                ' modifica lo stato di ricerca in caso di creazione di un nuovo oggetto
-                                If bottoneOggettoSimile = BottoniDialogOggettoSimile.BUTTON_CREA Then
-                                    statoRicercaHardware = StatoRicercaOggettoHardware.OGGETTO_NON_TROVATO
+                            End If
+                            ' modifica lo stato di ricerca in caso di creazione di un nuovo oggetto
+                            If bottoneOggettoSimile = BottoniDialogOggettoSimile.BUTTON_CREA Then
+                                statoRicercaHardware = StatoRicercaOggettoHardware.OGGETTO_NON_TROVATO
 
-                                    pS_idArea = poszIdArea
-                                    pS_idSito = poszIdSito
-                                    pS_idBuilding = poszIdBuilding
-                                    pS_idPiano = poszIdPiano
-                                    pS_idLocale = poszIdLocale
-                                    pS_idPostazione = idPostazione
-                                    pS_idHardware = GUID_NULLO
+                                pS_idArea = poszIdArea
+                                pS_idSito = poszIdSito
+                                pS_idBuilding = poszIdBuilding
+                                pS_idPiano = poszIdPiano
+                                pS_idLocale = poszIdLocale
+                                pS_idPostazione = idPostazione
+                                pS_idHardware = GUID_NULLO
 
-                                    pS_tagAsset = tagAssetHardware
-                                    pS_nomeNB = nomeNetBiosHardware
-                                    pS_nomeSistema = nomeSistemaHardware
-                                    pS_NumeroSeriale = numeroSerialeHardware
-                                    pS_indirizzoMAC = indirizzoMacAddress
+                                pS_tagAsset = tagAssetHardware
+                                pS_nomeNB = nomeNetBiosHardware
+                                pS_nomeSistema = nomeSistemaHardware
+                                pS_NumeroSeriale = numeroSerialeHardware
+                                pS_indirizzoMAC = indirizzoMacAddress
 
-                                End If
                             End If
 
                         End If

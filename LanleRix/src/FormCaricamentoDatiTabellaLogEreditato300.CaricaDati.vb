@@ -862,28 +862,28 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato300
                                 'Visualizzazione del dialog BOX
                                 AzioneSelezionataDialogOggettoSimile = FormOggettoSimile.ShowDialogConDati(My.Resources.Aggiornamento_hardware_simile, MessaggioOggettoSimileDaVisualizzare, IconeDialogOggettoSimileSelezione.ICONA_EXCLAMATION, StessoTipoDiImportDaEseguireSeOggettoSimile)
                                 System.Windows.Forms.Application.DoEvents()
+                            End If
 
-                                ' Choosing Create turns the row into a not-found row with the
-                                ' file's identifiers and a null object Sid, so the import-type
-                                ' rules for new objects apply.
-                                If AzioneSelezionataDialogOggettoSimile = BottoniDialogOggettoSimile.BUTTON_CREA Then
-                                    StatoRicerca = StatoRicercaOggettoHardware.OGGETTO_NON_TROVATO
+                            ' Choosing Create turns the row into a not-found row with the
+                            ' file's identifiers and a null object Sid, so the import-type
+                            ' rules for new objects apply.
+                            If AzioneSelezionataDialogOggettoSimile = BottoniDialogOggettoSimile.BUTTON_CREA Then
+                                StatoRicerca = StatoRicercaOggettoHardware.OGGETTO_NON_TROVATO
 
-                                    SiDAreaFinale = SiDAreaCarico
-                                    SiDSitoFinale = SiDSitoCarico
-                                    SiDBuildingFinale = SiDBuildingCarico
-                                    SiDPianoFinale = SiDPianoCarico
-                                    SiDRoomFinale = SiDRoomCarico
-                                    SiDPostazioneFinale = SiDPostazioneCarico
-                                    SiDOggettoHardware = GUID_NULLO
+                                SiDAreaFinale = SiDAreaCarico
+                                SiDSitoFinale = SiDSitoCarico
+                                SiDBuildingFinale = SiDBuildingCarico
+                                SiDPianoFinale = SiDPianoCarico
+                                SiDRoomFinale = SiDRoomCarico
+                                SiDPostazioneFinale = SiDPostazioneCarico
+                                SiDOggettoHardware = GUID_NULLO
 
-                                    SerialHardware = SerialTemp
-                                    SystemSerialNumberHardware = SystemSerialNumberTemp
-                                    AssetTagHardware = AssetTagTemp
-                                    NetBIOSNameHardware = NetBiosNameTemp
-                                    MACAddressHardware = MACAddressTemp
-                                    IdentificativoOggettoHardware = IdentificativoOggettoTemp
-                                End If
+                                SerialHardware = SerialTemp
+                                SystemSerialNumberHardware = SystemSerialNumberTemp
+                                AssetTagHardware = AssetTagTemp
+                                NetBIOSNameHardware = NetBiosNameTemp
+                                MACAddressHardware = MACAddressTemp
+                                IdentificativoOggettoHardware = IdentificativoOggettoTemp
                             End If
                         End If
 

@@ -906,25 +906,25 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato301
                                 BottoneSceltaOggettoSimile = FormCaricamentoDatiDialogOggettoHardwareSimileTrovato.ShowDialogConDati(My.Resources.Aggiornamento_hardware_simile, _
                                                                                                                                      StringaOggettoSimileScelta, IconeDialogOggettoSimileSelezione.ICONA_EXCLAMATION, SwImpostaValorePredefinitoOggettoSimileScelto)
                                 Application.DoEvents()
-                                ' Choosing create turns the match into the not-found case: the
-                                ' similar device is left untouched and a new one is created at the
-                                ' row's location.
-                                If BottoneSceltaOggettoSimile = BottoniDialogOggettoSimile.BUTTON_CREA Then
-                                    StatoOggettoHardwareTrovatoInDB = StatoRicercaOggettoHardware.OGGETTO_NON_TROVATO
-                                    SIDArea_InPostazione_Originale = SIDArea_InPostazione
-                                    SIDSito_InInfrastruttura_InPostazione_Originale = SIDSito_InInfrastruttura_InPostazione
-                                    SIDBuilding_InPostazione_Originale = SIDBuilding_InPostazione
-                                    SIDPiano_InPostazione_Originale = SIDPiano_InPostazione
-                                    SIDRoom_InPostazione_Originale = SIDRoom_InPostazione
-                                    SIDPostazione_Originale = SIDPostazione
-                                    SIDPostazione_DaPostazioneOriginale = ModuloInizio.GUID_NULLO
-                                    StringaOggettoComputerEsatto_Originale = StringaOggettoComputerEsatto
-                                    StringaCodice_Originale = StringaCodice
-                                    StringaTagAssetAttuale_Originale = StringaTagAssetAttuale
-                                    StringaSerialNumber_Originale = StringaSerialNumber
-                                    StringaNomeNetBIOS_Originale = StringaNomeNetBIOS
-                                    SIDCustomValue1_Originale = SIDCustomValue1
-                                End If
+                            End If
+                            ' Choosing create turns the match into the not-found case: the
+                            ' similar device is left untouched and a new one is created at the
+                            ' row's location.
+                            If BottoneSceltaOggettoSimile = BottoniDialogOggettoSimile.BUTTON_CREA Then
+                                StatoOggettoHardwareTrovatoInDB = StatoRicercaOggettoHardware.OGGETTO_NON_TROVATO
+                                SIDArea_InPostazione_Originale = SIDArea_InPostazione
+                                SIDSito_InInfrastruttura_InPostazione_Originale = SIDSito_InInfrastruttura_InPostazione
+                                SIDBuilding_InPostazione_Originale = SIDBuilding_InPostazione
+                                SIDPiano_InPostazione_Originale = SIDPiano_InPostazione
+                                SIDRoom_InPostazione_Originale = SIDRoom_InPostazione
+                                SIDPostazione_Originale = SIDPostazione
+                                SIDPostazione_DaPostazioneOriginale = ModuloInizio.GUID_NULLO
+                                StringaOggettoComputerEsatto_Originale = StringaOggettoComputerEsatto
+                                StringaCodice_Originale = StringaCodice
+                                StringaTagAssetAttuale_Originale = StringaTagAssetAttuale
+                                StringaSerialNumber_Originale = StringaSerialNumber
+                                StringaNomeNetBIOS_Originale = StringaNomeNetBIOS
+                                SIDCustomValue1_Originale = SIDCustomValue1
                             End If
                         End If
 

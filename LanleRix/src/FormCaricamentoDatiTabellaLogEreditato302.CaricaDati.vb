@@ -1232,29 +1232,29 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato302
                                 BottoneOggettoSimile = ListaDistaccabileCaricamentoDatiDialogOggettoSimile.ShowDialogConDati(My.Resources.Aggiornamento_hardware_simile, MessaggioAggiornamentoHardwareSimile, IconeDialogOggettoSimileSelezione.ICONA_EXCLAMATION, SwBottoneOggettoSimileConfermato)
 
                                 Application.DoEvents()
-                                ' Only BUTTON_CREA turns a similar match into a new object at the
-                                ' row's workstation. The other answers keep the match state, and
-                                ' the existing object is updated.
-                                If BottoneOggettoSimile = BottoniDialogOggettoSimile.BUTTON_CREA Then
-                                    OggettoEsistenteSimile = StatoRicercaOggettoHardware.OGGETTO_NON_TROVATO
+                            End If
+                            ' Only BUTTON_CREA turns a similar match into a new object at the
+                            ' row's workstation. The other answers keep the match state, and
+                            ' the existing object is updated.
+                            If BottoneOggettoSimile = BottoniDialogOggettoSimile.BUTTON_CREA Then
+                                OggettoEsistenteSimile = StatoRicercaOggettoHardware.OGGETTO_NON_TROVATO
 
-                                    OggettoAreaNew = OggettoAreaPostazione
-                                    OggettoSitoNew = OggettoSitoPostazione
-                                    OggettoBuildingNew = OggettoBuildingPostazione
-                                    OggettoPianoNew = OggettoPianoPostazione
-                                    OggettoRoomNew = OggettoRoomPostazione
-                                    OggettoPostazioneNew = OggettoPostazione
-                                    OggettoHardwareNew = GUID_NULLO
-                                    SerialeHardware = ParametroSeriale
-                                    MatricolaHardware = ParametroMatricola
-                                    CodiceHardware = ParametroCodice
-                                    NomeSystemNameNetBIOSHardware = ParametroNomeSystemNameNetBIOS
-                                    MACAddressHardware = ParametroMACAddress
-                                    IDUnivocoHardware = ParametroIDUnivoco
-
-                                End If
+                                OggettoAreaNew = OggettoAreaPostazione
+                                OggettoSitoNew = OggettoSitoPostazione
+                                OggettoBuildingNew = OggettoBuildingPostazione
+                                OggettoPianoNew = OggettoPianoPostazione
+                                OggettoRoomNew = OggettoRoomPostazione
+                                OggettoPostazioneNew = OggettoPostazione
+                                OggettoHardwareNew = GUID_NULLO
+                                SerialeHardware = ParametroSeriale
+                                MatricolaHardware = ParametroMatricola
+                                CodiceHardware = ParametroCodice
+                                NomeSystemNameNetBIOSHardware = ParametroNomeSystemNameNetBIOS
+                                MACAddressHardware = ParametroMACAddress
+                                IDUnivocoHardware = ParametroIDUnivoco
 
                             End If
+
                         End If
 
                         ' BottoneOggettoSimile is not reset per row. It keeps the last answer

@@ -1283,7 +1283,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato350
                         ' A similar match is only a candidate, and the user decides whether to
                         ' update the stored item or create a new one. Once the dialog has set
                         ' SwAggiornamentoSimileSempreFalso, later similar matches are no longer
-                        ' asked about and keep their similar-match state.
+                        ' asked about and the last answer applies to them.
                         If StatoRicercaHw = StatoRicercaOggettoHardware.OGGETTO_TROVATO_SIMILE_POSTAZIONE_ESATTA Or
                             StatoRicercaHw = StatoRicercaOggettoHardware.OGGETTO_TROVATO_SIMILE_POSTAZIONE_DIVERSA Then
                             Messaggio2 = My.Resources.L_oggetto_hardware_presente_nel_file_di_input
@@ -1300,24 +1300,24 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato350
                                                                   IconeDialogOggettoSimileSelezione.ICONA_EXCLAMATION, SwAggiornamentoSimileSempreFalso)
 
                                 Application.DoEvents()
-                                If RispostaDialogOggettoSimile = BottoniDialogOggettoSimile.BUTTON_CREA Then
-                                    ' Choosing to create means the row is treated as not found.
-                                    ' The new item goes into the loaded workstation with the
-                                    ' identifiers from the file and GUID_NULLO as item id.
-                                    StatoRicercaHw = StatoRicercaOggettoHardware.OGGETTO_NON_TROVATO
-                                    IdAreaOggetto = IdAreaCarico
-                                    IdSitoOggetto = IdSitoCarico
-                                    IdBuildingOggetto = IdBuildingCarico
-                                    IdPianoOggetto = IdPianoCarico
-                                    IdStanzaOggetto = IdStanzaCarico
-                                    IdPostazioneOggetto = IdPostazioneCarico
-                                    IdOggettoHardware = GUID_NULLO
-                                    SerialNumberCorrente = SerialNumber
-                                    CampoCodiceIdentificativoCorrente = CampoCodiceIdentificativo
-                                    ParteCodiceIdentificativoCorrente = ParteCodiceIdentificativo
-                                    NomeOggettoHardwareCorrente = NomeOggettoHardware
-                                    IdDocumentoInventarioCorrente = IdDocumentoInventarioIn
-                                End If
+                            End If
+                            If RispostaDialogOggettoSimile = BottoniDialogOggettoSimile.BUTTON_CREA Then
+                                ' Choosing to create means the row is treated as not found.
+                                ' The new item goes into the loaded workstation with the
+                                ' identifiers from the file and GUID_NULLO as item id.
+                                StatoRicercaHw = StatoRicercaOggettoHardware.OGGETTO_NON_TROVATO
+                                IdAreaOggetto = IdAreaCarico
+                                IdSitoOggetto = IdSitoCarico
+                                IdBuildingOggetto = IdBuildingCarico
+                                IdPianoOggetto = IdPianoCarico
+                                IdStanzaOggetto = IdStanzaCarico
+                                IdPostazioneOggetto = IdPostazioneCarico
+                                IdOggettoHardware = GUID_NULLO
+                                SerialNumberCorrente = SerialNumber
+                                CampoCodiceIdentificativoCorrente = CampoCodiceIdentificativo
+                                ParteCodiceIdentificativoCorrente = ParteCodiceIdentificativo
+                                NomeOggettoHardwareCorrente = NomeOggettoHardware
+                                IdDocumentoInventarioCorrente = IdDocumentoInventarioIn
                             End If
 
                         End If
