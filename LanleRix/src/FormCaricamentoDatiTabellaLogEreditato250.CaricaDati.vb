@@ -847,7 +847,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato250
                         ' associate ad un oggetto inesistente
                         ' oppure
                         ' impostazioni di import del tipo "crea soltanto" associate ad un oggetto esistente)
-                        If bottoneOggettoSimile <> BottoniDialogOggettoSimile.BUTTON_SALTA Then
+                        If bottoneOggettoSimile <> BottoniDialogOggettoSimile.BUTTON_SALTA Or (statoRicercaHardware <> StatoRicercaOggettoHardware.OGGETTO_TROVATO_SIMILE_POSTAZIONE_ESATTA And statoRicercaHardware <> StatoRicercaOggettoHardware.OGGETTO_TROVATO_SIMILE_POSTAZIONE_DIVERSA) Then
 
                             ' stringa descrittiva dell'oggetto hardware
                             messaggio = StringaOggettoHardwareEstesa(descrTipoHardware, descrProduttore, descrModello, numeroSerialeHardware,

@@ -889,9 +889,9 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato300
 
 
                         ' This holds the last answer from the similar-object dialog, kept across
-                        ' rows. Before any similar match it holds BUTTON_AGGIORNA, so rows
-                        ' proceed.
-                        If AzioneSelezionataDialogOggettoSimile <> BottoniDialogOggettoSimile.BUTTON_SALTA Then
+                        ' rows. A skip applies only to rows still found as similar; the other
+                        ' rows proceed.
+                        If AzioneSelezionataDialogOggettoSimile <> BottoniDialogOggettoSimile.BUTTON_SALTA Or (StatoRicerca <> StatoRicercaOggettoHardware.OGGETTO_TROVATO_SIMILE_POSTAZIONE_ESATTA And StatoRicerca <> StatoRicercaOggettoHardware.OGGETTO_TROVATO_SIMILE_POSTAZIONE_DIVERSA) Then
                             Stringa = StringaOggettoHardwareEstesa(NomeTipoHardware, NomeProduttoreHardware, NomeModelloHardware, NetBiosNameTemp, SerialTemp, SystemSerialNumberTemp, MACAddressTemp, IdentificativoOggettoTemp)
                             SwSkipLine = False
 

@@ -929,10 +929,9 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato301
                         End If
 
                         ' BottoneSceltaOggettoSimile keeps its value across rows and starts as
-                        ' BUTTON_AGGIORNA. Once the similar-object prompt answers BUTTON_SALTA,
-                        ' every later row takes this skip as well, exact matches included, until
-                        ' the prompt returns another answer.
-                        If BottoneSceltaOggettoSimile <> BottoniDialogOggettoSimile.BUTTON_SALTA Then
+                        ' BUTTON_AGGIORNA. A BUTTON_SALTA answer skips only rows still found as
+                        ' similar; exact matches and new objects proceed.
+                        If BottoneSceltaOggettoSimile <> BottoniDialogOggettoSimile.BUTTON_SALTA Or (StatoOggettoHardwareTrovatoInDB <> StatoRicercaOggettoHardware.OGGETTO_TROVATO_SIMILE_POSTAZIONE_ESATTA And StatoOggettoHardwareTrovatoInDB <> StatoRicercaOggettoHardware.OGGETTO_TROVATO_SIMILE_POSTAZIONE_DIVERSA) Then
                             RigaLogStorico = ModuloFunzioniStringa.StringaOggettoHardwareEstesa(StringaTipoHardware, StringaMarcaHardware, StringaModelloHardware, StringaSerialNumber, _
                                                                           StringaOggettoComputerEsatto, StringaCodice, StringaNomeNetBIOS, SIDCustomValue1)
                             ' SwOggettoComputerEsatto works here as a skip flag: True suppresses

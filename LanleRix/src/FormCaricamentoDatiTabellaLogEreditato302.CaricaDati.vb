@@ -1259,9 +1259,8 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato302
 
                         ' BottoneOggettoSimile is not reset per row. It keeps the last answer
                         ' given in the similar-object dialog, or BUTTON_AGGIORNA if none was
-                        ' given. This test applies that answer to every row, including exact
-                        ' matches and rows with no match.
-                        If BottoneOggettoSimile <> BottoniDialogOggettoSimile.BUTTON_SALTA Then
+                        ' given. A skip applies only to rows still found as similar.
+                        If BottoneOggettoSimile <> BottoniDialogOggettoSimile.BUTTON_SALTA Or (OggettoEsistenteSimile <> StatoRicercaOggettoHardware.OGGETTO_TROVATO_SIMILE_POSTAZIONE_ESATTA And OggettoEsistenteSimile <> StatoRicercaOggettoHardware.OGGETTO_TROVATO_SIMILE_POSTAZIONE_DIVERSA) Then
 
                             ' Messaggio starts as the hardware description, and every branch below
                             ' prepends its own text to it.

@@ -1322,7 +1322,7 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato350
 
                         End If
 
-                        If RispostaDialogOggettoSimile <> BottoniDialogOggettoSimile.BUTTON_SALTA Then
+                        If RispostaDialogOggettoSimile <> BottoniDialogOggettoSimile.BUTTON_SALTA Or (StatoRicercaHw <> StatoRicercaOggettoHardware.OGGETTO_TROVATO_SIMILE_POSTAZIONE_ESATTA And StatoRicercaHw <> StatoRicercaOggettoHardware.OGGETTO_TROVATO_SIMILE_POSTAZIONE_DIVERSA) Then
                             'Creo il messaggio da inserire nel file di log
                             Messaggio = StringaOggettoHardwareEstesa350(NomeTipoHardware, NomeProduttoreHardware, NomeModelloHardware,
                             NomeOggettoHardware, SerialNumber, Matricola, CampoCodiceIdentificativo,
