@@ -1009,6 +1009,12 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato250
                                                 End If
 
                                             Else
+                                                pS_idArea = pD_idArea
+                                                pS_idSito = pD_idSito
+                                                pS_idBuilding = pD_idBuilding
+                                                pS_idPiano = pD_idPiano
+                                                pS_idLocale = pD_idLocale
+                                                pS_idPostazione = pD_idPostazione
 
                                                 messaggio = My.Resources.L_oggetto_hardware_con + " " + StringaOggettoHardwareEstesa(descrTipoHardware, descrProduttore, descrModello, numeroSerialeHardware,
                                                                                             tagAssetHardware, nomeNetBiosHardware, indirizzoMacAddress, GUID_NULLO)

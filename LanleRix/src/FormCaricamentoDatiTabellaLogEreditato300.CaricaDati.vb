@@ -1017,6 +1017,12 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato300
                                                     ScriviRigaLog(NumeroRigaInErrore, TipoRigaLog.RIGA_INFO, Stringa)
                                                 End If
                                             Else
+                                                SiDAreaFinale = SiDAreaScarico
+                                                SiDSitoFinale = SiDSitoScarico
+                                                SiDBuildingFinale = SiDBuildingScarico
+                                                SiDPianoFinale = SiDPianoScarico
+                                                SiDRoomFinale = SiDRoomScarico
+                                                SiDPostazioneFinale = SiDPostazioneScarico
                                                 Stringa = My.Resources.L_oggetto_hardware_con + " " & StringaOggettoHardwareEstesa(NomeTipoHardware, NomeProduttoreHardware, NomeModelloHardware, NetBiosNameTemp, SerialTemp, SystemSerialNumberTemp, MACAddressTemp, IdentificativoOggettoTemp)
                                                 Stringa = Stringa & " " + My.Resources.non_è_stato_trasferito_dalla_postazione + " " & StringaPosizioneIdentificativa
                                                 Stringa = Stringa & " " + My.Resources.alla_postazione + " " & StringaPosizioneDaFile & " " + My.Resources.come_indicato_dal_file_di_input_ma_verrà_aggiornato_nella_posizione_preesistente

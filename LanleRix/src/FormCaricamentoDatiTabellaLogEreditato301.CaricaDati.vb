@@ -1075,6 +1075,12 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato301
                                                     ScriviRigaLog(CounterRigaCorrentePerGriglia, TipoRigaLog.RIGA_INFO, RigaLogStorico)
                                                 End If
                                             Else
+                                                SIDArea_InPostazione_Originale = SIDArea_InPostazione_Precedente
+                                                SIDSito_InInfrastruttura_InPostazione_Originale = SIDSito_InInfrastruttura_InPostazione_Precedente
+                                                SIDBuilding_InPostazione_Originale = SIDBuilding_InPostazione_Precedente
+                                                SIDPiano_InPostazione_Originale = SIDPiano_InPostazione_Precedente
+                                                SIDRoom_InPostazione_Originale = SIDRoom_InPostazione_Precedente
+                                                SIDPostazione_Originale = SIDPostazione_Precedente
                                                 RigaLogStorico = My.Resources.L_oggetto_hardware_con & " " & ModuloFunzioniStringa.StringaOggettoHardwareEstesa(StringaTipoHardware, StringaMarcaHardware, StringaModelloHardware, StringaSerialNumber, StringaOggettoComputerEsatto, StringaCodice, StringaNomeNetBIOS, SIDCustomValue1)
                                                 RigaLogStorico &= " " & My.Resources.non_è_stato_trasferito_dalla_postazione & " " & StringaVecchiaPosizionePostazione
                                                 RigaLogStorico &= " " & My.Resources.alla_postazione & " " & StringaPosizioneNuovaPostazione & " " & My.Resources.come_indicato_dal_file_di_input_ma_verrà_aggiornato_nella_posizione_preesistente

@@ -1436,6 +1436,12 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato302
 
                                                     End If
                                                 Else
+                                                    OggettoAreaNew = OggettoAreaOld
+                                                    OggettoSitoNew = OggettoSitoOld
+                                                    OggettoBuildingNew = OggettoBuildingOld
+                                                    OggettoPianoNew = OggettoPianoOld
+                                                    OggettoRoomNew = OggettoRoomOld
+                                                    OggettoPostazioneNew = OggettoPostazioneOld
 
                                                     Messaggio = My.Resources.L_oggetto_hardware_con + " " + StringaOggettoHardwareEstesa(TipoHardware, StringaProduttoreHardware, StringaModelloHardware, ParametroNomeSystemNameNetBIOS, ParametroSeriale, ParametroMatricola, ParametroMACAddress, ParametroIDUnivoco)
                                                     Messaggio = Messaggio + " " + My.Resources.non_è_stato_trasferito_dalla_postazione + " " + PosizioneDestinazioneOggetto

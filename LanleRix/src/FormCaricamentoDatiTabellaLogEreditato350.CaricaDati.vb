@@ -1488,6 +1488,12 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato350
                                                         ScriviRigaLog(i, TipoRigaLog.RIGA_INFO, Messaggio)
                                                     End If
                                                 Else
+                                                    IdAreaOggetto = IdAreaOriginale
+                                                    IdSitoOggetto = IdSitoOriginale
+                                                    IdBuildingOggetto = IdBuildingOriginale
+                                                    IdPianoOggetto = IdPianoOriginale
+                                                    IdStanzaOggetto = IdStanzaOriginale
+                                                    IdPostazioneOggetto = IdPostazioneOriginale
                                                     Messaggio = My.Resources.L_oggetto_hardware_con & " " & StringaOggettoHardwareEstesa350(NomeTipoHardware, NomeProduttoreHardware, NomeModelloHardware,
                          NomeOggettoHardware, SerialNumber, Matricola, CampoCodiceIdentificativo, IdDocumentoInventarioIn, NetBIOSName, MediaAddressingControl)
                                                     Messaggio = Messaggio & " " & My.Resources.non_è_stato_trasferito_dalla_postazione & " " & StringaPosizioneOriginale
