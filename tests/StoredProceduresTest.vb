@@ -20,6 +20,14 @@ Public Class StoredProceduresTest
         Assert.Contains("where dbo.FNIsTicketSharedWithMe(", Vista.SQLScriptServicePack(0))
     End Sub
 
+    ' The second grant of a 3.5 object names who may run it or read its rows.
+    <Fact>
+    Public Sub Schema35DaIDirittiRiservatiAiSoliRuoli()
+        Dim Schema As New Schema35
+        Dim Grant = Function(Codice As CodiceOggetto35) Schema.OggettoDataBase(Codice).SQLScriptGrant.Split(ChrW(13))(1)
+        Assert.Equal("grant execute on [dbo].[SP_UpgradeFinale_TraduciToken] to [LanleRix Supervisors]", Grant(CodiceOggetto35.SP_UpgradeFinale_TraduciToken))
+    End Sub
+
     <Fact>
     Public Sub Schema25RimandaAlloSchema30PerNomeNonPerNumero()
         Dim Schema As New Schema25

@@ -28,7 +28,7 @@ Public Class StoredProcedure_SP_UpgradeFinale_TraduciToken
         "to [" & FunzioniComuni35.UtentiPublic & "]" & vbCr
       sTmp = sTmp & "grant execute on " & _
         "[dbo].[" & NomeOggetto & "] " & _
-        "to [" & FunzioniComuni35.UtentiPublic & "]"
+        "to [" & FunzioniComuni35.SupervisoriLanleRix & "]"
 
       Return sTmp
     End Get
