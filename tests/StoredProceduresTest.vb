@@ -26,6 +26,9 @@ Public Class StoredProceduresTest
         Dim Schema As New Schema35
         Dim Grant = Function(Codice As CodiceOggetto35) Schema.OggettoDataBase(Codice).SQLScriptGrant.Split(ChrW(13))(1)
         Assert.Equal("grant execute on [dbo].[SP_UpgradeFinale_TraduciToken] to [LanleRix Supervisors]", Grant(CodiceOggetto35.SP_UpgradeFinale_TraduciToken))
+        For Each Codice In {CodiceOggetto35.TipiProblema1Documenti, CodiceOggetto35.TipiProblema2Documenti, CodiceOggetto35.TipiProblema3Documenti}
+            Assert.EndsWith("Documenti] to [LanleRix Supervisors], [LanleRix Operators], [LanleRix CallCenter]", Grant(Codice))
+        Next
     End Sub
 
     <Fact>

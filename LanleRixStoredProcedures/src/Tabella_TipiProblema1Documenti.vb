@@ -16,7 +16,7 @@ Public Class Tabella_TipiProblema1Documenti
     Get
       Dim Listato As String
       Listato = "grant view definition on [dbo].[" & NomeOggetto & "] to [" & UtentiPublic & "]" & vbCr
-      Listato = Listato & "grant select on [dbo].[" & NomeOggetto & "] to [" & UtentiPublic & "]"
+      Listato = Listato & "grant select on [dbo].[" & NomeOggetto & "] to [" & SupervisoriLanleRix & "], [" & OperatoriLanleRix & "], [" & CallCenterLanleRix & "]"
       Return Listato
     End Get
   End Property

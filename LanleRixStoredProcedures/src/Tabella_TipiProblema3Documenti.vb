@@ -14,13 +14,13 @@ Public Class Tabella_TipiProblema3Documenti
   End Sub
 
   ''' <summary>
-  ''' Both grants go to UtentiPublic only. The two statements are separated by a carriage return.
+  ''' View definition goes to UtentiPublic, select to three roles. A carriage return separates them.
   ''' </summary>
   Public Overrides ReadOnly Property ScriptGrant As String
     Get
       Dim Listato As String
       Listato = "grant view definition on [dbo].[" & NomeOggetto & "] to [" & UtentiPublic & "]" & vbCr
-      Listato = Listato & "grant select on [dbo].[" & NomeOggetto & "] to [" & UtentiPublic & "]"
+      Listato = Listato & "grant select on [dbo].[" & NomeOggetto & "] to [" & SupervisoriLanleRix & "], [" & OperatoriLanleRix & "], [" & CallCenterLanleRix & "]"
       Return Listato
     End Get
   End Property
