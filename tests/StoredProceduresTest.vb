@@ -29,6 +29,7 @@ Public Class StoredProceduresTest
         For Each Codice In {CodiceOggetto35.TipiProblema1Documenti, CodiceOggetto35.TipiProblema2Documenti, CodiceOggetto35.TipiProblema3Documenti}
             Assert.EndsWith("Documenti] to [LanleRix Supervisors], [LanleRix Operators], [LanleRix CallCenter]", Grant(Codice))
         Next
+        Assert.Equal("grant select on [dbo].[VWListOfAllTicketsAttachments] to [LanleRix Supervisors], [LanleRix Team Leaders], [LanleRix CallCenter]", Grant(CodiceOggetto35.VWListOfAllTicketsAttachments))
     End Sub
 
     <Fact>

@@ -17,10 +17,10 @@ Public Class View_VWListOfAllTicketsAttachments
     Public Overrides ReadOnly Property ScriptGrant As String
         Get
 
-            ' Both grants go to UtentiPublic, separated by vbCr, outside the CREATE VIEW script
-            ' that must stand alone in its batch.
+            ' View definition goes to UtentiPublic and select to the roles that read all tickets,
+            ' separated by vbCr, outside the CREATE VIEW script that must stand alone in its batch.
             Dim Script As String = "grant view definition on [dbo].[" & NomeOggetto & "] to [" & FunzioniComuni35.UtentiPublic & "]" & vbCr
-            Script = Script & "grant select on [dbo].[" & NomeOggetto & "] to [" & FunzioniComuni35.UtentiPublic & "]"
+            Script = Script & "grant select on [dbo].[" & NomeOggetto & "] to [" & FunzioniComuni35.SupervisoriLanleRix & "], [" & FunzioniComuni35.TeamLeadersLanleRix & "], [" & FunzioniComuni35.CallCenterLanleRix & "]"
 
             Return Script
         End Get
