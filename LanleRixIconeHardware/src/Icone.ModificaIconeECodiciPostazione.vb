@@ -339,7 +339,7 @@ Partial Public Class Icone
         Select Case VersioneDatabase
             Case Is < New Version(3, 0, 1)
                 IndiceImmagine = ImageListDinamica.Images.IndexOfKey(IMMAGINE_POSTAZIONE)
-            Case New Version(3, 0, 1) To New Version(3, 0, 3)
+            Case Is < New Version(3, 5, 0)
                 IndiceImmagine = CodiceIconaDinamicaPerSIDPostazione301(NomeServer, NomeDatabase, SIDOrganizzazione, SIDPostazione)
             Case Else
                 IndiceImmagine = CodiceIconaDinamicaPerSIDPostazione350(NomeServer, NomeDatabase, SIDOrganizzazione, SIDPostazione)
