@@ -44,4 +44,36 @@ Public Class AggiornamentiConnettoriTest
         End Using
     End Sub
 
+    ' A package whose server refuses it is reported and ends the download as failed; the wait for the
+    ' local file, deleted just before, does not go on for ever. A timer ends the wait if it does.
+    <Xunit.Theory>
+    <Xunit.InlineData("ScaricaPacchetto", LanleRix.Prodotto.LanleRixConsole)>
+    <Xunit.InlineData("ScaricaPacchetto", LanleRix.Prodotto.LanleRixConnector)>
+    <Xunit.InlineData("ScaricaPacchetto", LanleRix.Prodotto.LanleRixWebConnector)>
+    <Xunit.InlineData("ScaricaPacchetto", LanleRix.Prodotto.LanleRixPortalConnector)>
+    <Xunit.InlineData("ScaricaPacchetto", LanleRix.Prodotto.BrariDexConnector)>
+    <Xunit.InlineData("OLD_ScaricaPacchetto", LanleRix.Prodotto.LanleRixConnector)>
+    Public Sub ScaricamentoRifiutatoTerminaNonRiuscito(Metodo As String, Pacchetto As LanleRix.Prodotto)
+        Dim Cartella = IO.Path.Combine(IO.Path.GetTempPath(), "ScaricamentoRifiutato")
+        IO.Directory.CreateDirectory(Cartella)
+        Using Connettori As New LanleRix.FormGestioneConnettoriLegacy, Orologio As New Timer With {.Interval = 10000}
+            Dim Campi = Connettori.GetType().GetFields(BindingFlags.NonPublic Or BindingFlags.Instance)
+            For Each Campo In Campi.Where(Function(C) C.Name.EndsWith("InRete_internal") AndAlso C.FieldType Is GetType(String))
+                Campo.SetValue(Connettori, If(Campo.Name.StartsWith("Posizione"), ServerAggiornamenti, "Prova"))
+            Next
+            Campi.Single(Function(C) C.Name = "PercorsoDirectoryDownloadLocale_internal").SetValue(Connettori, Cartella)
+            Dim Scaduto = False, Esito As Object = True
+            AddHandler Orologio.Tick, Sub()
+                                          Orologio.Stop() : Scaduto = True
+                                          IO.File.WriteAllText(IO.Path.Combine(Cartella, "Prova.msi"), "")
+                                          Campi.Single(Function(C) C.Name = "PacchettoCorrentementeInDownload_internal").SetValue(Connettori, LanleRix.Prodotto.Nessuno)
+                                      End Sub
+            Orologio.Start()
+            Xunit.Assert.Contains("MessageBoxForm", Modali(Sub() Esito = Connettori.GetType().GetMethod(Metodo).Invoke(Connettori, {Pacchetto, ""})))
+            Xunit.Assert.False(Scaduto)
+            Xunit.Assert.False(CBool(Esito))
+        End Using
+        IO.Directory.Delete(Cartella, True)
+    End Sub
+
 End Class

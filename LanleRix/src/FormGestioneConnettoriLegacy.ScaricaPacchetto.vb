@@ -91,7 +91,7 @@ Partial Public Class FormGestioneConnettoriLegacy
                     End If
                 End If
 
-                Do While RispostaMetodo
+                Do While RispostaMetodo AndAlso PacchettoCorrentementeInDownload_internal = TipoProdotto
                     Try
                         File.ReadAllBytes(PercorsoDirectoryDownloadLocale_internal & "\" & NomeFileLanleRixConsoleInRete_internal & ".msi").GetLength(0)
                         RispostaMetodo = False
@@ -118,7 +118,7 @@ Partial Public Class FormGestioneConnettoriLegacy
                         PacchettoCorrentementeInDownload_internal = Prodotto.Nessuno
                     End If
                 End If
-                Do While RispostaMetodo
+                Do While RispostaMetodo AndAlso PacchettoCorrentementeInDownload_internal = TipoProdotto
                     Try
                         File.ReadAllBytes(PercorsoDirectoryDownloadLocale_internal & "\" & NomeFileLanleRixConnectorInRete_internal & ".msi").GetLength(0)
                         RispostaMetodo = False
@@ -145,7 +145,7 @@ Partial Public Class FormGestioneConnettoriLegacy
                         PacchettoCorrentementeInDownload_internal = Prodotto.Nessuno
                     End If
                 End If
-                Do While RispostaMetodo
+                Do While RispostaMetodo AndAlso PacchettoCorrentementeInDownload_internal = TipoProdotto
                     Try
                         File.ReadAllBytes(PercorsoDirectoryDownloadLocale_internal & "\" & NomeFileLanleRixWebConnectorInRete_internal & ".msi").GetLength(0)
                         RispostaMetodo = False
@@ -172,7 +172,7 @@ Partial Public Class FormGestioneConnettoriLegacy
                         PacchettoCorrentementeInDownload_internal = Prodotto.Nessuno
                     End If
                 End If
-                Do While RispostaMetodo
+                Do While RispostaMetodo AndAlso PacchettoCorrentementeInDownload_internal = TipoProdotto
                     Try
                         File.ReadAllBytes(PercorsoDirectoryDownloadLocale_internal & "\" & NomeFileLanleRixPortalConnectorInRete_internal & ".msi").GetLength(0)
                         RispostaMetodo = False
@@ -199,7 +199,7 @@ Partial Public Class FormGestioneConnettoriLegacy
                         PacchettoCorrentementeInDownload_internal = Prodotto.Nessuno
                     End If
                 End If
-                Do While RispostaMetodo
+                Do While RispostaMetodo AndAlso PacchettoCorrentementeInDownload_internal = TipoProdotto
                     Try
                         File.ReadAllBytes(PercorsoDirectoryDownloadLocale_internal & "\" & NomeFileLogiXSCCMConnectorInRete_internal & ".msi").GetLength(0)
                         RispostaMetodo = False
@@ -344,6 +344,7 @@ Partial Public Class FormGestioneConnettoriLegacy
         Catch ex As Exception
             SwErrori = True
             SwPacchettoScaricatoCompletamente_internal = False
+            PacchettoCorrentementeInDownload_internal = Prodotto.Nessuno
             MsgBox(ex.Message, MsgBoxStyle.Critical, My.Resources.Attenzione)
         End Try
 
