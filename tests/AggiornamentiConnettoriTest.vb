@@ -44,18 +44,21 @@ Public Class AggiornamentiConnettoriTest
         End Using
     End Sub
 
-    ' A package whose server refuses it is reported and ends the download as failed; the wait for the
-    ' local file, deleted just before, does not go on for ever. A timer ends the wait if it does.
+    ' A package whose server refuses it, or whose old copy cannot be deleted (here a folder in its place),
+    ' is reported and ends the download as failed; the wait for the local file does not go on for ever.
+    ' A timer ends the wait if it does.
     <Xunit.Theory>
-    <Xunit.InlineData("ScaricaPacchetto", LanleRix.Prodotto.LanleRixConsole)>
-    <Xunit.InlineData("ScaricaPacchetto", LanleRix.Prodotto.LanleRixConnector)>
-    <Xunit.InlineData("ScaricaPacchetto", LanleRix.Prodotto.LanleRixWebConnector)>
-    <Xunit.InlineData("ScaricaPacchetto", LanleRix.Prodotto.LanleRixPortalConnector)>
-    <Xunit.InlineData("ScaricaPacchetto", LanleRix.Prodotto.BrariDexConnector)>
-    <Xunit.InlineData("OLD_ScaricaPacchetto", LanleRix.Prodotto.LanleRixConnector)>
-    Public Sub ScaricamentoRifiutatoTerminaNonRiuscito(Metodo As String, Pacchetto As LanleRix.Prodotto)
-        Dim Cartella = IO.Path.Combine(IO.Path.GetTempPath(), "ScaricamentoRifiutato")
-        IO.Directory.CreateDirectory(Cartella)
+    <Xunit.InlineData("ScaricaPacchetto", LanleRix.Prodotto.LanleRixConsole, False)>
+    <Xunit.InlineData("ScaricaPacchetto", LanleRix.Prodotto.LanleRixConnector, False)>
+    <Xunit.InlineData("ScaricaPacchetto", LanleRix.Prodotto.LanleRixWebConnector, False)>
+    <Xunit.InlineData("ScaricaPacchetto", LanleRix.Prodotto.LanleRixPortalConnector, False)>
+    <Xunit.InlineData("ScaricaPacchetto", LanleRix.Prodotto.BrariDexConnector, False)>
+    <Xunit.InlineData("OLD_ScaricaPacchetto", LanleRix.Prodotto.LanleRixConnector, False)>
+    <Xunit.InlineData("ScaricaPacchetto", LanleRix.Prodotto.LanleRixConnector, True)>
+    <Xunit.InlineData("OLD_ScaricaPacchetto", LanleRix.Prodotto.LanleRixConnector, True)>
+    Public Sub ScaricamentoNonAvviatoTerminaNonRiuscito(Metodo As String, Pacchetto As LanleRix.Prodotto, NonEliminabile As Boolean)
+        Dim Cartella = IO.Path.Combine(IO.Path.GetTempPath(), IO.Path.GetRandomFileName()), Msi = IO.Path.Combine(Cartella, "Prova.msi")
+        IO.Directory.CreateDirectory(If(NonEliminabile, IO.Path.Combine(Cartella, If(Metodo = "ScaricaPacchetto", "Prova.msi", "Prova")), Cartella))
         Using Connettori As New LanleRix.FormGestioneConnettoriLegacy, Orologio As New Timer With {.Interval = 10000}
             Dim Campi = Connettori.GetType().GetFields(BindingFlags.NonPublic Or BindingFlags.Instance)
             For Each Campo In Campi.Where(Function(C) C.Name.EndsWith("InRete_internal") AndAlso C.FieldType Is GetType(String))
@@ -65,7 +68,7 @@ Public Class AggiornamentiConnettoriTest
             Dim Scaduto = False, Esito As Object = True
             AddHandler Orologio.Tick, Sub()
                                           Orologio.Stop() : Scaduto = True
-                                          IO.File.WriteAllText(IO.Path.Combine(Cartella, "Prova.msi"), "")
+                                          If Not IO.Directory.Exists(Msi) Then IO.File.WriteAllText(Msi, "")
                                           Campi.Single(Function(C) C.Name = "PacchettoCorrentementeInDownload_internal").SetValue(Connettori, LanleRix.Prodotto.Nessuno)
                                       End Sub
             Orologio.Start()

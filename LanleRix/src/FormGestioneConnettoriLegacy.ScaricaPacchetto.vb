@@ -80,6 +80,7 @@ Partial Public Class FormGestioneConnettoriLegacy
                     File.Delete(PercorsoDirectoryDownloadLocale_internal & "\" & NomeFileLanleRixConsoleInRete_internal & ".msi")
                 Catch ex As Exception
                     SwPacchettoEliminatoCorrettamente_internal = False
+                    PacchettoCorrentementeInDownload_internal = Prodotto.Nessuno
                     MsgBox(ex.Message, MsgBoxStyle.Critical, My.Resources.Attenzione)
                 End Try
 
@@ -108,6 +109,7 @@ Partial Public Class FormGestioneConnettoriLegacy
                     File.Delete(PercorsoDirectoryDownloadLocale_internal & "\" & NomeFileLanleRixConnectorInRete_internal & ".msi")
                 Catch ex As Exception
                     SwPacchettoEliminatoCorrettamente_internal = False
+                    PacchettoCorrentementeInDownload_internal = Prodotto.Nessuno
                     MsgBox(ex.Message, MsgBoxStyle.Critical, My.Resources.Attenzione)
                 End Try
 
@@ -135,6 +137,7 @@ Partial Public Class FormGestioneConnettoriLegacy
                     File.Delete(PercorsoDirectoryDownloadLocale_internal & "\" & NomeFileLanleRixWebConnectorInRete_internal & ".msi")
                 Catch ex As Exception
                     SwPacchettoEliminatoCorrettamente_internal = False
+                    PacchettoCorrentementeInDownload_internal = Prodotto.Nessuno
                     MsgBox(ex.Message, MsgBoxStyle.Critical, My.Resources.Attenzione)
                 End Try
 
@@ -162,6 +165,7 @@ Partial Public Class FormGestioneConnettoriLegacy
                     File.Delete(PercorsoDirectoryDownloadLocale_internal & "\" & NomeFileLanleRixPortalConnectorInRete_internal & ".msi")
                 Catch ex As Exception
                     SwPacchettoEliminatoCorrettamente_internal = False
+                    PacchettoCorrentementeInDownload_internal = Prodotto.Nessuno
                     MsgBox(ex.Message, MsgBoxStyle.Critical, My.Resources.Attenzione)
                 End Try
 
@@ -189,6 +193,7 @@ Partial Public Class FormGestioneConnettoriLegacy
                     File.Delete(PercorsoDirectoryDownloadLocale_internal & "\" & NomeFileLogiXSCCMConnectorInRete_internal & ".msi")
                 Catch ex As Exception
                     SwPacchettoEliminatoCorrettamente_internal = False
+                    PacchettoCorrentementeInDownload_internal = Prodotto.Nessuno
                     MsgBox(ex.Message, MsgBoxStyle.Critical, My.Resources.Attenzione)
                 End Try
 
@@ -237,6 +242,7 @@ Partial Public Class FormGestioneConnettoriLegacy
                     File.Delete(PercorsoDirectoryDownloadLocale_internal & "\" & NomeFileLanleRixConsoleInRete_internal)
                 Catch ex As Exception
                     SwPacchettoEliminatoCorrettamente_internal = False
+                    PacchettoCorrentementeInDownload_internal = Prodotto.Nessuno
                     MsgBox(ex.Message, MsgBoxStyle.Critical, My.Resources.Attenzione)
                 End Try
 
@@ -252,6 +258,7 @@ Partial Public Class FormGestioneConnettoriLegacy
                     File.Delete(PercorsoDirectoryDownloadLocale_internal & "\" & NomeFileLanleRixConnectorInRete_internal)
                 Catch ex As Exception
                     SwPacchettoEliminatoCorrettamente_internal = False
+                    PacchettoCorrentementeInDownload_internal = Prodotto.Nessuno
                     MsgBox(ex.Message, MsgBoxStyle.Critical, My.Resources.Attenzione)
                 End Try
 
@@ -267,6 +274,7 @@ Partial Public Class FormGestioneConnettoriLegacy
                     File.Delete(PercorsoDirectoryDownloadLocale_internal & "\" & NomeFileLanleRixWebConnectorInRete_internal)
                 Catch ex As Exception
                     SwPacchettoEliminatoCorrettamente_internal = False
+                    PacchettoCorrentementeInDownload_internal = Prodotto.Nessuno
                     MsgBox(ex.Message, MsgBoxStyle.Critical, My.Resources.Attenzione)
                 End Try
 
@@ -282,6 +290,7 @@ Partial Public Class FormGestioneConnettoriLegacy
                     File.Delete(PercorsoDirectoryDownloadLocale_internal & "\" & NomeFileLanleRixPortalConnectorInRete_internal)
                 Catch ex As Exception
                     SwPacchettoEliminatoCorrettamente_internal = False
+                    PacchettoCorrentementeInDownload_internal = Prodotto.Nessuno
                     MsgBox(ex.Message, MsgBoxStyle.Critical, My.Resources.Attenzione)
                 End Try
 
@@ -297,6 +306,7 @@ Partial Public Class FormGestioneConnettoriLegacy
                     File.Delete(PercorsoDirectoryDownloadLocale_internal & "\" & NomeFileLogiXSCCMConnectorInRete_internal)
                 Catch ex As Exception
                     SwPacchettoEliminatoCorrettamente_internal = False
+                    PacchettoCorrentementeInDownload_internal = Prodotto.Nessuno
                     MsgBox(ex.Message, MsgBoxStyle.Critical, My.Resources.Attenzione)
                 End Try
 
