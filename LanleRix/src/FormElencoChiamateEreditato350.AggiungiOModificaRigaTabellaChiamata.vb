@@ -962,9 +962,9 @@ Partial Public Class FormElencoChiamateEreditato350
 					Dim SIDTIPOPOSTAZIONE350 As Guid = GUID_NULLO
 
 					If SwChiamateAperte Then
-						CellaConTesto = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaChiamateChiuse_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.DESCRIZIONE_POSTAZIONE_CONTATTO).NomeColonna)).Index, NumeroRiga)
-					Else
 						CellaConTesto = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaChiamateAperte_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.DESCRIZIONE_POSTAZIONE_CONTATTO).NomeColonna)).Index, NumeroRiga)
+					Else
+						CellaConTesto = GrigliaDatiVB(GrigliaDatiVB.Columns(UCase(TabellaChiamateChiuse_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.DESCRIZIONE_POSTAZIONE_CONTATTO).NomeColonna)).Index, NumeroRiga)
 					End If
 
 					DescrizioneTabellare1 = ""
@@ -995,9 +995,9 @@ Partial Public Class FormElencoChiamateEreditato350
 							(Not SwChiamateAperte And TabellaChiamateChiuse_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.NOME_CONTATTO_ALTERNATIVO).SwMostraColonna) Then        ' 20050101
 
 					If SwChiamateAperte Then
-						Casella = GrigliaDatiVB.Item(GrigliaDatiVB.Columns(UCase(TabellaChiamateChiuse_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.NOME_CONTATTO_ALTERNATIVO).NomeColonna)).Index, NumeroRiga)
-					Else
 						Casella = GrigliaDatiVB.Item(GrigliaDatiVB.Columns(UCase(TabellaChiamateAperte_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.NOME_CONTATTO_ALTERNATIVO).NomeColonna)).Index, NumeroRiga)
+					Else
+						Casella = GrigliaDatiVB.Item(GrigliaDatiVB.Columns(UCase(TabellaChiamateChiuse_internal.ColonnaPerIndice(IndiceColonnaTabellaChiamate.NOME_CONTATTO_ALTERNATIVO).NomeColonna)).Index, NumeroRiga)
 					End If
 
 					' Contact fields are trimmed before display. A Nothing value here throws
