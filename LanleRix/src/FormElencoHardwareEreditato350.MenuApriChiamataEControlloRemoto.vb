@@ -616,9 +616,9 @@ Partial Public Class FormElencoHardwareEreditato350
 
             '----------------------------------------------------------------------------
             ' Configura elenco elementi hardware scaricati
-            MsgBox(My.Resources.Resources.Vuoi_includere_anche_gli_elementi_scaricati_nell_elenco, _
+            Dim IncludiScaricati As Boolean = MsgBox(My.Resources.Resources.Vuoi_includere_anche_gli_elementi_scaricati_nell_elenco, _
                    MsgBoxStyle.YesNo + MsgBoxStyle.Question, _
-                   My.Resources.Resources.Attenzione)
+                   My.Resources.Resources.Attenzione) = MsgBoxResult.Yes
 
             '---------------------------------------------------------------------------
             ' Legge la stringa identificativa dell'oggetto Hardware corrente
@@ -740,6 +740,7 @@ Partial Public Class FormElencoHardwareEreditato350
                                             SIDProduttoreHardware.ToString & "'"
                         QueryBuilderW &= "   and ModelliHardwareAccessori.SIDModelloHardware = '" & _
                                             SIDModelloHardware.ToString & "'"
+                        If Not IncludiScaricati Then QueryBuilderW &= " and Hardware.SIDPostazione <> '" & ModuloInizio.GUID_POSTAZIONE_SCARICO_250.ToString & "'"
 
                         ' La selezione di nuovi elementi deve necessariamente fare reimpostare i parametri specifici del nuovo OggettoHardware 
                         '   (del tipo scaricato scelto) 
