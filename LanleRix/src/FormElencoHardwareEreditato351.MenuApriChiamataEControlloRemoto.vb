@@ -370,7 +370,7 @@ Partial Public Class FormElencoHardwareEreditato351
         ' The search runs only after the user accepts the warning about its duration.
         If MsgBox(My.Resources.Questa_è_una_lista_che_può_richiedere_molto_tempo_per_essere_elaborata_Vuoi_procedere, MsgBoxStyle.Question + MsgBoxStyle.YesNo, My.Resources.Attenzione) = MsgBoxResult.Yes Then
 
-            MsgBox(My.Resources.Vuoi_includere_anche_gli_elementi_scaricati_nell_elenco, MsgBoxStyle.Question + MsgBoxStyle.YesNo, My.Resources.Attenzione)
+            Dim IncludiScaricati As Boolean = MsgBox(My.Resources.Vuoi_includere_anche_gli_elementi_scaricati_nell_elenco, MsgBoxStyle.Question + MsgBoxStyle.YesNo, My.Resources.Attenzione) = MsgBoxResult.Yes
 
             PH = DirectCast(GrigliaDatiVB.SelectedRows(0).Tag, StoredProcedures.PuntatoreOggettoHardware)
             ' GeneraStringaEstesaDescrizioneOggettoHardware fills StringaHardwareCorrente, so the
@@ -458,6 +458,7 @@ Partial Public Class FormElencoHardwareEreditato351
                         OrdinamentoQuery = OrdinamentoQuery + "   and ModelliHardwareAccessori.SIDTipoHardware = '" + SIDTipoHardware.ToString + "'"
                         OrdinamentoQuery = OrdinamentoQuery + "   and ModelliHardwareAccessori.SIDProduttoreHardware = '" + SIDProduttoreHardware.ToString + "'"
                         OrdinamentoQuery = OrdinamentoQuery + "   and ModelliHardwareAccessori.SIDModelloHardware = '" + SIDModelloHardware.ToString + "'"
+                        If Not IncludiScaricati Then OrdinamentoQuery = OrdinamentoQuery + " and Hardware.SIDPostazione <> '" + ModuloInizio.GUID_POSTAZIONE_SCARICO_250.ToString + "'"
                         ' The rows are loaded only when ShowNoDialogConDati returns True.
                         If FEH.ShowNoDialogConDati(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, VersioneDataBase_internal, SelezioneModalità, InizioQuery, FiltroQuery, OrdinamentoQuery, ProgressBarCaricamentoDati_internal, TitoloNodo, ModuloInizio.FinestraMDIMain_global.Asset1, False) = True Then
                             FEH.CaricaTabellaHardwareAsincrona()
