@@ -63,7 +63,7 @@ Partial Public Class FormElencoHardwareEreditato300
     ''' SortedList keeps its keys ordered. Adding a key that is already present raises
     ''' ArgumentException, and a Nothing key raises ArgumentNullException.
     ''' </summary>
-    Private ListaSIDHardware As SortedList
+    Private ListaSIDHardware As New SortedList
     Private SIDTipoHardware As Guid
     Private SIDProduttoreHardware As Guid
     Private SIDModelloHardware As Guid
