@@ -69,4 +69,36 @@ Public Class ElencoHardwareATest
         End Using
     End Sub
 
+    ' Two items of one organization, transferred or written off after an item of another one was
+    ' worked on, go to the transfer with their own organization.
+    <Xunit.Theory>
+    <Xunit.InlineData(GetType(LanleRix.FormElencoHardwareEreditato250), "MenuStripHardwareTrasferisci_Click")>
+    <Xunit.InlineData(GetType(LanleRix.FormElencoHardwareEreditato250), "MenuStripHardwareScarica_Click")>
+    <Xunit.InlineData(GetType(LanleRix.FormElencoHardwareEreditato300), "MenuStripHardwareTrasferisci_Click")>
+    <Xunit.InlineData(GetType(LanleRix.FormElencoHardwareEreditato300), "MenuStripHardwareScarica_Click")>
+    Public Sub PiuOggettiVannoConLaLoroOrganizzazione(Tipo As Type, Comando As String)
+        Using Finestra As New LanleRix.FormMDIMain, Barra As New ProgressBar, Elenco = Apri(Tipo, Finestra, Barra), Orologio As New Timer With {.Interval = 100}
+            Dim Organizzazione = Guid.NewGuid, Passata = Guid.Empty, Viste As New List(Of Form)
+            Campo(Elenco, "SIDOrganizzazione").SetValue(Elenco, Guid.NewGuid)
+            CallByName(Elenco, "AggiungiTestataTabellaHardware", CallType.Method)
+            Dim Griglia = DirectCast(Elenco.Controls.Find("GrigliaDatiVB", True)(0), DataGridView)
+            For Riga = 0 To 1
+                Griglia.Rows(Griglia.Rows.Add()).Tag = New LanleRix.StoredProcedures.PuntatoreOggettoHardware(Organizzazione, Guid.NewGuid)
+                Griglia.Rows(Riga).Selected = True
+            Next
+            ' The user picks a workstation and confirms the reason; the log and the messages are closed.
+            AddHandler Orologio.Tick, Sub()
+                                          For Each F In Application.OpenForms.Cast(Of Form)().Where(Function(A) A.Modal AndAlso Not Viste.Contains(A)).ToList()
+                                              Viste.Add(F)
+                                              If TypeOf F Is LanleRix.FormTrasferimentiHardwareMultipliSfogliaStruttura Then Campo(F, "SIDPostazioneSelezionata").SetValue(F, Guid.NewGuid)
+                                              If TypeOf F Is LanleRix.FormTrasferimentiHardwareMultipliLog250 Then Passata = CType(Campo(F, "SIDOrganizzazione").GetValue(F), Guid)
+                                              F.BeginInvoke(New MethodInvoker(Sub() If TypeOf F Is LanleRix.FormTrasferimentiHardwareCausale Then Premi(F, "ButtonOK") Else F.Close()))
+                                          Next
+                                      End Sub
+            Orologio.Start()
+            Tipo.GetMethod(Comando, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Elenco, {Elenco, EventArgs.Empty})
+            Xunit.Assert.Equal(Organizzazione, Passata)
+        End Using
+    End Sub
+
 End Class

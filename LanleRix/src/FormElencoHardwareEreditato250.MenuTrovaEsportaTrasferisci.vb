@@ -313,7 +313,7 @@ Partial Public Class FormElencoHardwareEreditato250
             ' Cancelling the reason dialog leaves every item where it was.
             RichiestaUtente = (FinestraCausaleTrasferimento.ShowDialogConDati(CausaleTrasferimento) = Windows.Forms.DialogResult.OK)
             If RichiestaUtente Then
-                FinestraLogOperazioneMultipla.ShowDialogConDati(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, VersioneDataBase_internal, ListaSIDHardware, SIDOrganizzazione, SIDAreaPartenza, SIDSitoPartenza, SIDBuildingPartenza, SIDPianoPartenza, SIDRoomPartenza, SIDPostazionePartenza, CausaleTrasferimento, ProgressBarCaricamentoDati)
+                FinestraLogOperazioneMultipla.ShowDialogConDati(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, VersioneDataBase_internal, ListaSIDHardware, SIDOrganizzazioneBis, SIDAreaPartenza, SIDSitoPartenza, SIDBuildingPartenza, SIDPianoPartenza, SIDRoomPartenza, SIDPostazionePartenza, CausaleTrasferimento, ProgressBarCaricamentoDati)
                 ' Many rows may have moved, so the whole table is reloaded rather than single
                 ' rows.
                 CaricaTabellaHardwareAsincrona()
@@ -374,7 +374,7 @@ Partial Public Class FormElencoHardwareEreditato250
                 ' Disposal reuses the multiple-transfer window. Every level above the post is
                 ' GUID_SISTEMA and the destination post is GUID_POSTAZIONE_SCARICO_250, so no
                 ' structure browse is needed here.
-                FinestraLogOperazioneMultipla.ShowDialogConDati(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, VersioneDataBase_internal, ListaSIDHardware, SIDOrganizzazione, GUID_SISTEMA, GUID_SISTEMA, GUID_SISTEMA, GUID_SISTEMA, GUID_SISTEMA, GUID_POSTAZIONE_SCARICO_250, CausaleTrasferimento, ProgressBarCaricamentoDati)
+                FinestraLogOperazioneMultipla.ShowDialogConDati(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, VersioneDataBase_internal, ListaSIDHardware, SIDOrganizzazioneBis, GUID_SISTEMA, GUID_SISTEMA, GUID_SISTEMA, GUID_SISTEMA, GUID_SISTEMA, GUID_POSTAZIONE_SCARICO_250, CausaleTrasferimento, ProgressBarCaricamentoDati)
                 ' Disposed items change location, so the whole table is reloaded.
                 CaricaTabellaHardwareAsincrona()
             End If
