@@ -5,7 +5,8 @@ Imports LanleRix.ImageControls
 
 ''' <summary>
 ''' 007 Forms: the remote-control panel, the call flags, the workstation picker and the
-''' external-support contract labels when the database (here a server that fails at once) is out of reach.
+''' external-support contract labels when the database (here a server that fails at once) is out of reach,
+''' and the cost-centre lists' change notice.
 ''' </summary>
 Public Class ControlliVariTest
 
@@ -73,6 +74,24 @@ Public Class ControlliVariTest
             Xunit.Assert.Equal(2, Viste.Count)
             For Each Etichetta In {"LabelTipoContratto", "LabelMinutiResponse", "LabelMinutiFix"}
                 Xunit.Assert.Equal("", Trova(Of Label)(Supporto, Etichetta).Text)
+            Next
+        End Using
+    End Sub
+
+    ' A listener of the change notice reads the cost centre just picked on each of the three levels.
+    <Xunit.Fact>
+    Public Sub CentriCostoNotificanoLaNuovaScelta()
+        Using Centri As New ControlloCentriCosto250
+            Centri.CaricaDati(True, SERVER, "LanleRix", 5, Guid.NewGuid, ModuloFunzioni.GUID_NULLO, ModuloFunzioni.GUID_NULLO, ModuloFunzioni.GUID_NULLO)
+            Dim Letti As New List(Of Guid)
+            AddHandler Centri.ValoriModificati, Sub() Letti.AddRange({Centri.SIDCentroCostoSelezionato, Centri.SIDCentroSubCostoSelezionato, Centri.SIDCentroSubSubCostoSelezionato})
+            For Livello = 0 To 2
+                Dim Scelto = Guid.NewGuid
+                Dim Combo = Trova(Of ImageComboBox)(Centri, {"ImageComboCentriCosto", "ImageComboCentriSubCosto", "ImageComboCentriSubSubCosto"}(Livello))
+                Combo.AddItem(New ImageControlItem With {.Text = "Centro", .Tag = Scelto})
+                Letti.Clear()
+                Modali(Sub() Combo.SelectedIndex = 0)
+                Xunit.Assert.Equal(Scelto, Letti(Livello))
             Next
         End Using
     End Sub

@@ -499,9 +499,6 @@ Public Class ControlloCentriCosto250
     ) _
     Handles ImageComboCentriCosto.SelectedIndexChanged
         If Not SwControlloInCaricamento_internal Then
-            ' The event is raised before the stored GUID is updated, so a ValoriModificati handler
-            ' that reads SIDCentroCostoSelezionato still sees the previous value.
-            ModificaValori()
             SIDCentroCostoSelezionato_internal = ImageComboCentriCosto.SelectedItem.Tag
             If CaricaCentriSubCosto(SIDCentroCostoSelezionato_internal, GUID_NULLO) Then
                 ' Read only after a successful load. After a failure the list holds the untagged
@@ -509,6 +506,9 @@ Public Class ControlloCentriCosto250
                 SIDCentroSubCostoSelezionato_internal = ImageComboCentriSubCosto.SelectedItem.Tag
                 CaricaCentriSubSubCosto(SIDCentroCostoSelezionato_internal, SIDCentroSubCostoSelezionato_internal, GUID_NULLO)
             End If
+            ' Raised after the stored GUIDs are updated, so a ValoriModificati handler reads the
+            ' new selection.
+            ModificaValori()
         End If
     End Sub
 #End Region
@@ -529,13 +529,13 @@ Public Class ControlloCentriCosto250
     ) _
     Handles ImageComboCentriSubCosto.SelectedIndexChanged
         If Not SwControlloInCaricamento_internal Then
-            ModificaValori()
             SIDCentroSubCostoSelezionato_internal = ImageComboCentriSubCosto.SelectedItem.Tag
             ' Level 3 is reloaded with GUID_NULLO, so its first entry becomes the selection. The
             ' stored GUID is updated only if the load succeeds.
             If CaricaCentriSubSubCosto(SIDCentroCostoSelezionato_internal, SIDCentroSubCostoSelezionato_internal, GUID_NULLO) Then
                 SIDCentroSubSubCostoSelezionato_internal = ImageComboCentriSubSubCosto.SelectedItem.Tag
             End If
+            ModificaValori()
         End If
     End Sub
 #End Region
@@ -556,9 +556,9 @@ Public Class ControlloCentriCosto250
     ) _
     Handles ImageComboCentriSubSubCosto.SelectedIndexChanged
         If Not SwControlloInCaricamento_internal Then
-            ModificaValori()
             ' The last level has no dependants, so only the stored GUID changes.
             SIDCentroSubSubCostoSelezionato_internal = ImageComboCentriSubSubCosto.SelectedItem.Tag
+            ModificaValori()
         End If
     End Sub
 #End Region
