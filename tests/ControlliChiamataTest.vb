@@ -5,7 +5,7 @@ Imports LanleRix.Forms
 ''' <summary>
 ''' 007 LanleRix.Forms: the ticket panels (ControlloChiamataEreditato*) with no SQL Server:
 ''' the completion bar's snapping, the flag table's layout, the object change seen by the problem-type
-''' panel, and what a failed load leaves behind.
+''' panel, what a failed load leaves behind, and the contact stored before its change notice.
 ''' </summary>
 Public Class ControlliChiamataTest
 
@@ -89,6 +89,45 @@ Public Class ControlliChiamataTest
             Modali(Sub() Pannello.CaricaComboBoxTipiSospensione(Guid.Empty))
             Xunit.Assert.False(CBool(Flag.GetValue(Pannello)))
         End Using
+    End Sub
+
+    ' A listener of the change notice reads the workstation just picked as the contact, in each contact
+    ' panel, and the empty contact once the main contact is removed.
+    <Xunit.Fact>
+    Public Sub ContattoNotificaLaPostazioneScelta()
+        Dim Nullo = ModuloFunzioni.GUID_NULLO, Aperta = LanleRix.StoredProcedures.StatusChiamata.APERTA
+        Dim Contatto As New ControlloChiamataEreditatoContatto350, Principale As New ControlloChiamataEreditatoContattoPrincipale350, Principale351 As New ControlloChiamataEreditatoContattoPrincipale351
+        Modali(Sub()
+                   Contatto.CaricaDati("np:nessuno", "LanleRix", 5, Guid.NewGuid, Guid.NewGuid, 2024, 1, Aperta, LanleRix.StoredProcedures.TipoContattoChiamata.NESSUNO, Nullo, "", "", "", "", "")
+                   Principale.CaricaDati("np:nessuno", "LanleRix", 5, Guid.NewGuid, Guid.NewGuid, 2024, 1, Aperta, Nullo)
+                   Principale351.CaricaDati("np:nessuno", "LanleRix", 5, Guid.NewGuid, Guid.NewGuid, 2024, 1, Aperta, Nullo)
+               End Sub)
+        For Each Caso In {Tuple.Create(CType(Contatto, _ControlloChiamataGenerico), "ButtonSfogliaContatto", "SIDPostazioneContattoSelezionato"), Tuple.Create(CType(Principale, _ControlloChiamataGenerico), "ButtonSfogliaPostazioneContatto", "SIDPostazioneContatto"), Tuple.Create(CType(Principale351, _ControlloChiamataGenerico), "ButtonSfogliaPostazioneContatto", "SIDPostazioneContatto")}
+            Dim Scelta = Guid.NewGuid, Letta = Nullo, Gestite As New List(Of Form)
+            AddHandler Caso.Item1.ValoriModificati, Sub() Letta = CType(CallByName(Caso.Item1, Caso.Item3, CallType.Get), Guid)
+            Using Orologio As New Timer With {.Interval = 100}
+                AddHandler Orologio.Tick, Sub()
+                                              For Each F As Form In Application.OpenForms.Cast(Of Form)().Where(Function(A) A.Modal AndAlso Not Gestite.Contains(A)).ToList()
+                                                  Gestite.Add(F)
+                                                  If TypeOf F Is FormSceltaTipoContattoDaSelezionare Then
+                                                      F.BeginInvoke(New MethodInvoker(Sub() Premi(F, "ButtonSelezionaPostazione")))
+                                                  ElseIf TypeOf F Is FormSelezionaOggettoInChiamata250 Then
+                                                      F.BeginInvoke(New MethodInvoker(Sub() F.GetType().GetMethod("OggettoSfogliaStruttura_Evento_PostazioneSelezionata", Tutti).Invoke(F, {Nullo, Nullo, Nullo, Nullo, Nullo, Scelta})))
+                                                  Else
+                                                      F.BeginInvoke(New MethodInvoker(Sub() F.Close()))
+                                                  End If
+                                              Next
+                                          End Sub
+                Orologio.Start()
+                Premi(Caso.Item1, Caso.Item2)
+            End Using
+            Xunit.Assert.Equal(Scelta, Letta)
+            If Caso.Item1 IsNot Contatto Then
+                Modali(Sub() Premi(Caso.Item1, "ButtonRimuoviPostazioneContatto"), DialogResult.Yes)
+                Xunit.Assert.Equal(Nullo, Letta)
+            End If
+            Caso.Item1.Dispose()
+        Next
     End Sub
 
 End Class

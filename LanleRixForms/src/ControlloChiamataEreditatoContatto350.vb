@@ -233,11 +233,10 @@ Public Class ControlloChiamataEreditatoContatto350
                 Else
 
                     TipoContattoSelezionato_internal = TipoContattoChiamata.POSTAZIONE
-                    ' Raised only when a workstation is picked. A cancelled pick, or one that
-                    ' returns GUID_NULLO, changes nothing and raises nothing.
-                    EseguiEventoClasseBaseValoriModificati()
-
                     SIDPostazioneContattoSelezionato_internal = SIDPostazioneSelezionata
+                    ' Raised only when a workstation is picked, after it is stored. A cancelled
+                    ' pick, or one that returns GUID_NULLO, changes nothing and raises nothing.
+                    EseguiEventoClasseBaseValoriModificati()
 
                     ' Forces CaricaOggettoDaDatabase to run again, because RenderizzaControllo
                     ' reloads only while this flag is set.

@@ -101,10 +101,10 @@ Public Class ControlloChiamataEreditatoContattoPrincipale350
         ' below.
         SIDPostazioneSelezionata = FormSfogliaChiamate.ShowDialogConDati(Me.NomeServer_inherited, Me.NomeDatabase_inherited, ConnectionTimeOut_inherited, Me.SIDOrganizzazione_inherited, TipoRicerca.CERCA_POSTAZIONE)
         FormSfogliaChiamate.Dispose()
-        Me.EseguiEventoClasseBaseValoriModificati()
 
 
         Me.SIDPostazioneContatto_internal = SIDPostazioneSelezionata
+        Me.EseguiEventoClasseBaseValoriModificati()
         ' Forces the next render to push the newly loaded fields into the child.
         Me.SwControlloDaAggiornare_inherited = True
         ' CARICAMENTO DEI DATI DEL CONTROLLO
@@ -155,11 +155,10 @@ Public Class ControlloChiamataEreditatoContattoPrincipale350
     Private Sub ButtonRimuoviPostazioneContatto_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonRimuoviPostazioneContatto.Click
 
         If MsgBox(My.Resources.Confermi_la_rimozione_del_contatto_principale_dal_ticket, MsgBoxStyle.Question + MsgBoxStyle.YesNo, My.Resources.Attenzione) = MsgBoxResult.Yes Then
-            Me.EseguiEventoClasseBaseValoriModificati()
-
             ' Setting GUID_NULLO makes CaricaDatiControllo blank the fields without querying the
             ' database.
             Me.SIDPostazioneContatto_internal = GUID_NULLO
+            Me.EseguiEventoClasseBaseValoriModificati()
             Me.SwControlloDaAggiornare_inherited = True
             ' CARICAMENTO DEI DATI DEL CONTROLLO
             Me.CaricaDatiControllo()

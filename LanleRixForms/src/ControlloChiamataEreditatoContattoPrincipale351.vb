@@ -131,11 +131,10 @@ Public Class ControlloChiamataEreditatoContattoPrincipale351
         SIDPostazionelocale = FormSfogliaContattoLocale.ShowDialogConDati(Me.NomeServer_inherited, Me.NomeDatabase_inherited, Me.ConnectionTimeOut_inherited, Me.SIDOrganizzazione_inherited, TipoRicerca.CERCA_POSTAZIONE)
         FormSfogliaContattoLocale.Dispose()
 
-        ' The base-class change notification runs before the SID is replaced and the panel
+        Me.SIDPostazioneContatto_internal = SIDPostazionelocale
+        ' The base-class change notification runs after the SID is replaced, before the panel is
         ' reloaded.
         Me.EseguiEventoClasseBaseValoriModificati()
-
-        Me.SIDPostazioneContatto_internal = SIDPostazionelocale
         Me.SwControlloDaAggiornare_inherited = True
 
         Me.CaricaDatiControllo()
@@ -199,11 +198,10 @@ Public Class ControlloChiamataEreditatoContattoPrincipale351
         ' Anything but Yes, including closing the box, cancels the removal.
         If Risposta <> MsgBoxResult.Yes Then Exit Sub
 
-        Me.EseguiEventoClasseBaseValoriModificati()
-
         ' With GUID_NULLO, CaricaDatiControllo resets every field to its default instead of
         ' querying.
         Me.SIDPostazioneContatto_internal = GUID_NULLO
+        Me.EseguiEventoClasseBaseValoriModificati()
         Me.SwControlloDaAggiornare_inherited = True
 
         Me.CaricaDatiControllo()

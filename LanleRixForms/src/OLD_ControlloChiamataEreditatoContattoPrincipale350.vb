@@ -126,12 +126,12 @@ Public Class OLD_ControlloChiamataEreditatoContattoPrincipale350
         'Setta la postazione
         If SIDPostazione <> GUID_NULLO Then
 
-            'Esegue l'evento di modifica dei controlli della chiamate
-            EseguiEventoClasseBaseValoriModificati()
-
             ' The modification event runs only for a non-empty selection, so an empty result
             ' leaves the current workstation unchanged.
             SIDPostazioneContatto_internal = SIDPostazione
+
+            'Esegue l'evento di modifica dei controlli della chiamate
+            EseguiEventoClasseBaseValoriModificati()
 
             'Refresha la data
             SwControlloDaAggiornare_inherited = True
@@ -217,18 +217,18 @@ Public Class OLD_ControlloChiamataEreditatoContattoPrincipale350
 
     ''' <summary>
     ''' Clears the contact workstation only after the user confirms. The ticket is marked modified
-    ''' before the value changes.
+    ''' after the value changes.
     ''' </summary>
     Private Sub ButtonRimuoviPostazioneContatto_Click(sender As Object, e As EventArgs) Handles ButtonRimuoviPostazioneContatto.Click
 
         'Chiede conferma della rimozione
         If MsgBox(My.Resources.Confermi_la_rimozione_del_contatto_principale_dal_ticket, vbQuestion Or vbYesNo, My.Resources.Attenzione) = MsgBoxResult.Yes Then
 
-            'Esegue l'evento di modifica dei controlli della chiamate
-            EseguiEventoClasseBaseValoriModificati()
-
             'Cancella la postazione
             SIDPostazioneContatto_internal = GUID_NULLO
+
+            'Esegue l'evento di modifica dei controlli della chiamate
+            EseguiEventoClasseBaseValoriModificati()
 
             'Refresha la data
             SwControlloDaAggiornare_inherited = True
