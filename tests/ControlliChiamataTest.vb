@@ -5,7 +5,8 @@ Imports LanleRix.Forms
 ''' <summary>
 ''' 007 LanleRix.Forms: the ticket panels (ControlloChiamataEreditato*) with no SQL Server:
 ''' the completion bar's snapping, the flag table's layout, the object change seen by the problem-type
-''' panel, what a failed load leaves behind, and the contact stored before its change notice.
+''' panel, what a failed load leaves behind, the contact stored before its change notice, and the
+''' suspend and reactivate buttons by status.
 ''' </summary>
 Public Class ControlliChiamataTest
 
@@ -127,6 +128,20 @@ Public Class ControlliChiamataTest
                 Xunit.Assert.Equal(Nullo, Letta)
             End If
             Caso.Item1.Dispose()
+        Next
+    End Sub
+
+    ' A ticket suspended with an ordinary type can be reactivated and not suspended again; a closed one neither.
+    <Xunit.Fact>
+    Public Sub SospensioneBottoniSecondoLoStato()
+        For Each Caso In {Tuple.Create(LanleRix.StoredProcedures.StatusChiamata.APERTA_SOSPESA, False, True), Tuple.Create(LanleRix.StoredProcedures.StatusChiamata.CHIUSA, False, False)}
+            Using Pannello As New ControlloChiamataEreditatoTipoSospensione350
+                Dim Nullo = ModuloFunzioni.GUID_NULLO
+                Pannello.SwControlloVisibile = True
+                Modali(Sub() Pannello.CaricaDati("np:nessuno", "LanleRix", 5, Guid.NewGuid, Guid.NewGuid, 2024, 1, Caso.Item1, Nullo, Nullo, Nullo))
+                Xunit.Assert.Equal(Caso.Item2, Trova(Of Button)(Pannello, "ButtonSospendiChiamata").Enabled)
+                Xunit.Assert.Equal(Caso.Item3, Trova(Of Button)(Pannello, "ButtonRiattivaChiamata").Enabled)
+            End Using
         Next
     End Sub
 

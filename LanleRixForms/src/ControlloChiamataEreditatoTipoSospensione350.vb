@@ -166,24 +166,25 @@ Public Class ControlloChiamataEreditatoTipoSospensione350
     Private Sub ConfiguraBottoniSospensione()
 
         Select Case StatusChiamata_inherited
-            ' Statuses 1 to 9, including the suspended ones, allow a new suspension but not
-            ' reactivation. Statuses 10 and 11 allow reactivation only. Any other status disables
+            ' Statuses 1 to 9, the open ones not suspended, allow a new suspension but not
+            ' reactivation. Statuses 10 and 11, suspended with an ordinary type, allow
+            ' reactivation only. Any other status, the system suspension 12 included, disables
             ' both buttons.
-            Case StatusChiamata.APERTA_APPROVATA, _
+            Case StatusChiamata.APERTA, _
+                 StatusChiamata.APERTA_IN_ATTESA_DI_APPROVAZIONE, _
+                 StatusChiamata.APERTA_APPROVATA, _
                  StatusChiamata.APERTA_ASSEGNATA, _
-                 StatusChiamata.APERTA_ASSEGNATA, _
+                 StatusChiamata.APERTA_IN_ATTESA_DI_APPROVAZIONE_ASSEGNATA, _
+                 StatusChiamata.APERTA_APPROVATA_ASSEGNATA, _
                  StatusChiamata.APERTA_ASSEGNATA_IN_LAVORAZIONE, _
-                 StatusChiamata.APERTA_SOSPESA, _
-                 StatusChiamata.APERTA_SOSPESA, _
-                 StatusChiamata.APERTA_SOSPESA, _
-                 StatusChiamata.APERTA_SOSPESA, _
-                 StatusChiamata.APERTA_SOSPESA
+                 StatusChiamata.APERTA_IN_ATTESA_DI_APPROVAZIONE_ASSEGNATA_IN_LAVORAZIONE, _
+                 StatusChiamata.APERTA_APPROVATA_ASSEGNATA_IN_LAVORAZIONE
 
                 ButtonSospendiChiamata.Enabled = True
                 ButtonRiattivaChiamata.Enabled = False
 
-            Case StatusChiamata.CHIUSA, _
-                 StatusChiamata.CHIUSA
+            Case StatusChiamata.APERTA_SOSPESA, _
+                 StatusChiamata.APERTA_ASSEGNATA_SOSPESA
 
                 ButtonSospendiChiamata.Enabled = False
                 ButtonRiattivaChiamata.Enabled = True
