@@ -5,8 +5,8 @@ Imports LanleRix.Forms
 ''' <summary>
 ''' 007 LanleRix.Forms: the ticket panels (ControlloChiamataEreditato*) with no SQL Server:
 ''' the completion bar's snapping, the flag table's layout, the object change seen by the problem-type
-''' panel, what a failed load leaves behind, the contact stored before its change notice, and the
-''' suspend and reactivate buttons by status.
+''' panel, what a failed load leaves behind, the contact stored before its change notice and kept when
+''' the pick is cancelled, and the suspend and reactivate buttons by status.
 ''' </summary>
 Public Class ControlliChiamataTest
 
@@ -129,6 +129,22 @@ Public Class ControlliChiamataTest
             End If
             Caso.Item1.Dispose()
         Next
+    End Sub
+
+    ' Cancelling the workstation picker keeps the main contact in both main-contact panels.
+    <Xunit.Fact>
+    Public Sub ContattoPrincipaleTenutoSeLaSceltaEAnnullata()
+        Dim Contatto = Guid.NewGuid, Aperta = LanleRix.StoredProcedures.StatusChiamata.APERTA
+        Using Principale As New ControlloChiamataEreditatoContattoPrincipale350, Principale351 As New ControlloChiamataEreditatoContattoPrincipale351
+            Modali(Sub()
+                       Principale.CaricaDati("np:nessuno", "LanleRix", 5, Guid.NewGuid, Guid.NewGuid, 2024, 1, Aperta, Contatto)
+                       Principale351.CaricaDati("np:nessuno", "LanleRix", 5, Guid.NewGuid, Guid.NewGuid, 2024, 1, Aperta, Contatto)
+                       Premi(Principale, "ButtonSfogliaPostazioneContatto")
+                       Premi(Principale351, "ButtonSfogliaPostazioneContatto")
+                   End Sub)
+            Xunit.Assert.Equal(Contatto, Principale.SIDPostazioneContatto)
+            Xunit.Assert.Equal(Contatto, Principale351.SIDPostazioneContatto)
+        End Using
     End Sub
 
     ' A ticket suspended with an ordinary type can be reactivated and not suspended again; a closed one neither.

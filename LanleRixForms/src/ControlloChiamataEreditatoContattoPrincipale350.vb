@@ -98,9 +98,10 @@ Public Class ControlloChiamataEreditatoContattoPrincipale350
         Dim SIDPostazioneSelezionata As Guid
 
         ' Returns the GUID of the workstation chosen in the dialog. It becomes the new contact
-        ' below.
+        ' below; GUID_NULLO, a cancelled pick, leaves the contact as it is.
         SIDPostazioneSelezionata = FormSfogliaChiamate.ShowDialogConDati(Me.NomeServer_inherited, Me.NomeDatabase_inherited, ConnectionTimeOut_inherited, Me.SIDOrganizzazione_inherited, TipoRicerca.CERCA_POSTAZIONE)
         FormSfogliaChiamate.Dispose()
+        If SIDPostazioneSelezionata = GUID_NULLO Then Exit Sub
 
 
         Me.SIDPostazioneContatto_internal = SIDPostazioneSelezionata

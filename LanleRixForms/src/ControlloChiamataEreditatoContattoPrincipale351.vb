@@ -130,6 +130,8 @@ Public Class ControlloChiamataEreditatoContattoPrincipale351
 
         SIDPostazionelocale = FormSfogliaContattoLocale.ShowDialogConDati(Me.NomeServer_inherited, Me.NomeDatabase_inherited, Me.ConnectionTimeOut_inherited, Me.SIDOrganizzazione_inherited, TipoRicerca.CERCA_POSTAZIONE)
         FormSfogliaContattoLocale.Dispose()
+        ' GUID_NULLO is a cancelled pick: the contact stays as it is.
+        If SIDPostazionelocale = GUID_NULLO Then Exit Sub
 
         Me.SIDPostazioneContatto_internal = SIDPostazionelocale
         ' The base-class change notification runs after the SID is replaced, before the panel is
