@@ -4,7 +4,7 @@ Imports LanleRix.Forms
 Imports LanleRix.ImageControls
 
 ''' <summary>
-''' 007 Forms: the remote-control panel, the call flags, the workstation picker and the
+''' 007 Forms: the remote-control panel, the call and hardware flags, the workstation picker and the
 ''' external-support contract labels when the database (here a server that fails at once) is out of reach,
 ''' and the cost-centre lists' change notice.
 ''' </summary>
@@ -40,6 +40,17 @@ Public Class ControlliVariTest
         Using Flag As New ControlloFlagChiamata250
             Dim Viste = Modali(Sub() Flag.CaricaDati(True, SERVER, "LanleRix", 5, Guid.NewGuid, ModuloFunzioni.GUID_SISTEMA, "", ModuloFunzioni.GUID_SISTEMA, "", ModuloFunzioni.GUID_SISTEMA, ""))
             Xunit.Assert.Equal(3, Viste.Count)
+        End Using
+    End Sub
+
+    ' The hardware flags' lists are read on the first load of undefined flags, and again for another organisation.
+    <Xunit.Fact>
+    Public Sub FlagHardwarePrimoCaricamentoENuovaOrganizzazioneLeggonoLeListe()
+        Dim S = ModuloFunzioni.GUID_SISTEMA
+        Using Flag As New ControlloFlagHardware302
+            For Each Org In {Guid.NewGuid, Guid.NewGuid}
+                Xunit.Assert.Equal(3, Modali(Sub() Flag.CaricaDati(True, SERVER, "LanleRix", 5, Org, S, "", S, "", S, "")).Count)
+            Next
         End Using
     End Sub
 

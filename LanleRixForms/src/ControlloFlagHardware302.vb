@@ -101,6 +101,8 @@ Public Class ControlloFlagHardware302
         NomeDatabase_internal = NomeDatabase
         ConnectionTimeOut_internal = ConnectionTimeOut
 
+        Dim SwNuovaOrganizzazione As Boolean = Not SIDOrganizzazione_internal = SIDOrganizzazione
+
         SIDOrganizzazione_internal = SIDOrganizzazione
 
         ' Must be set before the lists are loaded and the notes assigned. Those steps fire
@@ -108,9 +110,9 @@ Public Class ControlloFlagHardware302
         ' overwrite the stored SIDs.
         SwControlloInCaricamento_internal = True
 
-        ' The list is rebuilt only when the incoming SID differs from the stored one. An unchanged
-        ' SID keeps the current items and selection.
-        If Not SIDFlag1HardwareSelezionato_internal = SIDFlag1HardwareSelezionato Then
+        ' The list is rebuilt for a new organisation (the first call included) or when the incoming
+        ' SID differs from the stored one. Otherwise the current items and selection stay.
+        If SwNuovaOrganizzazione Or Not SIDFlag1HardwareSelezionato_internal = SIDFlag1HardwareSelezionato Then
 
             SIDFlag1HardwareSelezionato_internal = SIDFlag1HardwareSelezionato
 
@@ -118,7 +120,7 @@ Public Class ControlloFlagHardware302
 
         End If
 
-        If Not SIDFlag2HardwareSelezionato_internal = SIDFlag2HardwareSelezionato Then
+        If SwNuovaOrganizzazione Or Not SIDFlag2HardwareSelezionato_internal = SIDFlag2HardwareSelezionato Then
 
             SIDFlag2HardwareSelezionato_internal = SIDFlag2HardwareSelezionato
 
@@ -126,7 +128,7 @@ Public Class ControlloFlagHardware302
 
         End If
 
-        If Not SIDFlag3HardwareSelezionato_internal = SIDFlag3HardwareSelezionato Then
+        If SwNuovaOrganizzazione Or Not SIDFlag3HardwareSelezionato_internal = SIDFlag3HardwareSelezionato Then
 
             SIDFlag3HardwareSelezionato_internal = SIDFlag3HardwareSelezionato
 
