@@ -104,6 +104,17 @@ Public Class OggettoHardwareTest
         Next
     End Sub
 
+    ' Ticking the hardware assistance box is stored on the card.
+    <Xunit.Fact>
+    Public Sub AssistenzaHardwareSpuntataVieneRegistrata()
+        For Each Card In Schede(New ControlloOggettoHardware302)
+            Poni(Card, "FinestraInCaricamento", False)
+            Trova(Of CheckBox)(Card, "CheckBoxAttivaAssistenzaHardware").Checked = True
+            Xunit.Assert.True(CBool(Leggi(Card, "AttivaAssistenzaHardware")), Card.GetType().Name)
+            Card.Dispose()
+        Next
+    End Sub
+
     ' A type with no description and no NetBIOS name gives the type alone, with no trailing space.
     <Xunit.Fact>
     Public Sub StringaEstesaSenzaDescrizioneNonFinisceConUnoSpazio()
