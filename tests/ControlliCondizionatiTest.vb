@@ -63,8 +63,8 @@ Public Class ControlliCondizionatiTest
         End Using
     End Sub
 
-    ' After the render the user picks another item; changing the problem type (all checks pass)
-    ' or the action must keep that choice, not the SID the control was loaded with.
+    ' After the render the user picks another item; changing the action (internal support) and
+    ' the problem type (all checks pass) must keep that choice, not the SID the control was loaded with.
     <Xunit.Theory>
     <Xunit.InlineData(GetType(ControlloCondizionatoEreditatoSelezioneSupportoEsterno350), "ImageComboBoxFornitoriSupporto", "SIDFornitoreSupportoSelezionato")>
     <Xunit.InlineData(GetType(ControlloCondizionatoEreditatoSelezioneSupportoEsterno350_light), "ImageComboBoxFornitoriSupporto", "SIDFornitoreSupportoSelezionato")>
@@ -87,9 +87,9 @@ Public Class ControlliCondizionatiTest
             Aggiungi(C, Combo, Tag, True)
             If Proprieta = "SIDTipoGruppoSupporto1Selezionato" Then
                 Modali(Sub() CallByName(C, "CambiaTipoSelezioneGruppoSupporto", CallType.Method, TipoAutorizzazioneGruppoSupporto.CHIUSURA))
-            Else
-                Modali(Sub() CallByName(C, "ModificaTipoProblemaInChiamataCorrente", CallType.Method, Guid.NewGuid, Guid.NewGuid, Guid.NewGuid))
+                Xunit.Assert.Equal(Scelto, CallByName(C, Proprieta, CallType.Get))
             End If
+            Modali(Sub() CallByName(C, "ModificaTipoProblemaInChiamataCorrente", CallType.Method, Guid.NewGuid, Guid.NewGuid, Guid.NewGuid))
             Xunit.Assert.Equal(Scelto, CallByName(C, Proprieta, CallType.Get))
         End Using
     End Sub

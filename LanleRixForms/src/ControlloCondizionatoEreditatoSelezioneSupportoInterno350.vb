@@ -223,9 +223,15 @@ Public Class ControlloCondizionatoEreditatoSelezioneSupportoInterno350
         Me.SIDTipoProblema2_inherited = SIDTipoProblema2
         Me.SIDTipoProblema3_inherited = SIDTipoProblema3
 
-        ' With the flag set, the Selezionato properties return the stored initial SIDs. The checks
-        ' below compare against those values and may overwrite them with the first authorized
-        ' entry. The next Renderizza loads the combos from the overwritten values.
+        ' On a rendered control the current selection becomes the stored initial SIDs. With the
+        ' flag set, the Selezionato properties return them. The checks below compare against
+        ' those values and may overwrite them with the first authorized entry. The next
+        ' Renderizza loads the combos from the overwritten values.
+        If Not SwControlloMaiRenderizzato_inherited Then
+            Me.SIDTipoGruppoSupporto1SelezionatoIniziale = Me.SIDTipoGruppoSupporto1Selezionato
+            Me.SIDTipoGruppoSupporto2SelezionatoIniziale = Me.SIDTipoGruppoSupporto2Selezionato
+            Me.SIDGruppoSupportoSelezionatoIniziale = Me.SIDGruppoSupportoSelezionato
+        End If
         SwControlloMaiRenderizzato_inherited = True
 
         ' Rereads, for the new problem types, the per-mode flags. These let the object's default

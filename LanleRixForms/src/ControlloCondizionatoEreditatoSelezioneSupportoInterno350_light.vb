@@ -344,10 +344,16 @@ Public Class ControlloCondizionatoEreditatoSelezioneSupportoInterno350_light
         Me.SIDTipoProblema2_inherited = SIDTipoProblema2
         Me.SIDTipoProblema3_inherited = SIDTipoProblema3
 
-        ' This is set before the checks below on purpose. With the flag on,
+        ' This is set before the checks below on purpose. On a rendered control the current
+        ' selection first becomes the stored starting ids. With the flag on,
         ' SIDTipoGruppoSupporto1Selezionato and SIDTipoGruppoSupporto2Selezionato return the
         ' stored starting ids. So when the first-level check replaces its starting id, the lower
         ' checks query against that new value and not against what the list still shows.
+        If Me.SwControlloMaiRenderizzato_inherited = False Then
+            Me.SIDTipoGruppoSupporto1SelezionatoIniziale_internal = Me.SIDTipoGruppoSupporto1Selezionato
+            Me.SIDTipoGruppoSupporto2SelezionatoIniziale_internal = Me.SIDTipoGruppoSupporto2Selezionato
+            Me.SIDGruppoSupportoSelezionatoIniziale_internal = Me.SIDGruppoSupportoSelezionato
+        End If
         Me.SwControlloMaiRenderizzato_inherited = True
 
         ' The three assignment, closure and approval flags are passed to this call for the new

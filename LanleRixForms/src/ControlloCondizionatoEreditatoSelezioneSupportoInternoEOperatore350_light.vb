@@ -138,6 +138,12 @@ Public Class ControlloCondizionatoEreditatoSelezioneSupportoInternoEOperatore350
         SIDTipoProblema1_inherited = SIDTipoProblema1
         SIDTipoProblema2_inherited = SIDTipoProblema2
         SIDTipoProblema3_inherited = SIDTipoProblema3
+        If SwControlloMaiRenderizzato_inherited = False Then
+            SIDTipoGruppoSupporto1SelezionatoIniziale_internal = SIDTipoGruppoSupporto1Selezionato
+            SIDTipoGruppoSupporto2SelezionatoIniziale_internal = SIDTipoGruppoSupporto2Selezionato
+            SIDGruppoSupportoSelezionatoIniziale_internal = SIDGruppoSupportoSelezionato
+            SIDOperatoreNTSelezionatoIniziale_internal = SIDOperatoreNTSelezionato
+        End If
         SwControlloMaiRenderizzato_inherited = True
         SwStoppaMessaggiDiErroreSuccessivi_internal = False
 
