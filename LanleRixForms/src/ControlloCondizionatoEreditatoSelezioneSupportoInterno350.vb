@@ -42,7 +42,7 @@ Public Class ControlloCondizionatoEreditatoSelezioneSupportoInterno350
     Private SIDGruppoSupportoPredefinitoSuOggetto As Guid
     ''' <summary>
     ''' Set on the first authorization mismatch or empty level. It suppresses further messages and
-    ''' replacements in the checks.
+    ''' replacements in the checks until the next problem-type change clears it.
     ''' </summary>
     Private SwStoppaMessaggiDiErroreSuccessivi As Boolean = False
 
@@ -223,6 +223,7 @@ Public Class ControlloCondizionatoEreditatoSelezioneSupportoInterno350
         Me.SIDTipoProblema2_inherited = SIDTipoProblema2
         Me.SIDTipoProblema3_inherited = SIDTipoProblema3
 
+        SwStoppaMessaggiDiErroreSuccessivi = False
         ' On a rendered control the current selection becomes the stored initial SIDs. With the
         ' flag set, the Selezionato properties return them. The checks below compare against
         ' those values and may overwrite them with the first authorized entry. The next

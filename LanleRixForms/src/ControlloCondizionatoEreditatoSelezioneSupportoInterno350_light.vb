@@ -43,8 +43,8 @@ Public Class ControlloCondizionatoEreditatoSelezioneSupportoInterno350_light
     Private SIDTipoGruppoSupporto2PredefinitoSuOggetto_internal As Guid
     Private SIDGruppoSupportoPredefinitoSuOggetto_internal As Guid
     ''' <summary>
-    ''' Set by the first authorisation warning and never cleared in this class, so later checks stay
-    ''' silent.
+    ''' Set by the first authorisation warning and cleared by the next problem-type change, so the
+    ''' later checks of the same change stay silent.
     ''' </summary>
     Private SwStoppaMessaggiDiErroreSuccessivi_internal As Boolean = False
 
@@ -344,6 +344,7 @@ Public Class ControlloCondizionatoEreditatoSelezioneSupportoInterno350_light
         Me.SIDTipoProblema2_inherited = SIDTipoProblema2
         Me.SIDTipoProblema3_inherited = SIDTipoProblema3
 
+        Me.SwStoppaMessaggiDiErroreSuccessivi_internal = False
         ' This is set before the checks below on purpose. On a rendered control the current
         ' selection first becomes the stored starting ids. With the flag on,
         ' SIDTipoGruppoSupporto1Selezionato and SIDTipoGruppoSupporto2Selezionato return the
@@ -2378,9 +2379,10 @@ Public Class ControlloCondizionatoEreditatoSelezioneSupportoInterno350_light
                 Else
 
                     SwAutorizzato = False
-                    ' SwStoppaMessaggiDiErroreSuccessivi_internal is only ever set to True in this
-                    ' class. After the first warning from any of the three checks, later checks
-                    ' still return False but show no message and replace no starting id.
+                    ' SwStoppaMessaggiDiErroreSuccessivi_internal is cleared only by
+                    ' ModificaTipoProblemaInChiamataCorrente. After the first warning from any of
+                    ' the three checks, later checks of the same change still return False but show
+                    ' no message and replace no starting id.
                     If Not Me.SwStoppaMessaggiDiErroreSuccessivi_internal = True Then
                         Me.SwStoppaMessaggiDiErroreSuccessivi_internal = True
                         If SwMostraMessaggi = True Then
@@ -2394,7 +2396,7 @@ Public Class ControlloCondizionatoEreditatoSelezioneSupportoInterno350_light
 
                         ' These run with messages off. SwStoppaMessaggiDiErroreSuccessivi_internal
                         ' is already set a few lines above, so no further warning from these
-                        ' checks is shown in this control's lifetime.
+                        ' checks is shown for this problem-type change.
                         Call Me.ControllaSIDTipoGruppoSupporto2AutorizzatoPerNuovoTipoProblema(False)
                         Call Me.ControllaSIDGruppoSupportoAutorizzatoPerNuovoTipoProblema(False)
                     End If
