@@ -537,15 +537,15 @@ Public Class OLD_ControlloPostazione350_Light
         Dim FormRicerca As New FormRicercaPostazione
 
 
-        ' The returned ID replaces the stored one before the check. A GUID_NULLO result therefore
-        ' clears SIDPostazione while the fields still show the previous workstation, and no event
-        ' is raised.
-        SIDPostazione_internal = FormRicerca.ShowDialogConDati(NomeServer_internal, _
+        ' The returned ID replaces the stored one only when it is not GUID_NULLO; a cancelled
+        ' search keeps the previous workstation and its fields, and raises no event.
+        Dim SIDPostazioneScelta As Guid = FormRicerca.ShowDialogConDati(NomeServer_internal, _
                                                             NomeDatabase_internal, _
                                                             ConnectionTimeOut_internal, _
                                                             SIDOrganizzazione_internal)
 
-        If Not (SIDPostazione_internal = GUID_NULLO) Then
+        If Not (SIDPostazioneScelta = GUID_NULLO) Then
+            SIDPostazione_internal = SIDPostazioneScelta
             CaricaControlli()
             RaiseEvent ValoriModificati()
         End If
