@@ -35,6 +35,19 @@ Public Class PianiOperativiTest
         End Using
     End Sub
 
+    ' A second start step is refused with a warning, also when the list holds another step as well.
+    <Xunit.Fact>
+    Public Sub ListaOperazioniRifiutaUnSecondoPuntoDiAvvio()
+        Using Padre As New System.Windows.Forms.Panel, Lista As New ListaOperazioniControlloScorrevole
+            Padre.Controls.Add(Lista)
+            Lista.CaricaDati(SERVER, "LanleRix", 5, Guid.NewGuid)
+            Lista.AggiungiOggettoControlloIniziale(0, 0)
+            Lista.Controls.Add(New ListaOperazioniControlloContenuto_virtual(1, TipoOperazionePianoOperativo.OPERAZIONE_TICKET_IT, SERVER, "LanleRix", 5, Guid.NewGuid))
+            Xunit.Assert.Equal(1, Messaggi(Sub() Lista.AggiungiOggettoControlloIniziale(0, 0)).Count)
+            Xunit.Assert.Equal(2, Lista.Controls.Count)
+        End Using
+    End Sub
+
     ' A load stopped once (the window closed mid-load) does not stop every later load at once.
     <Xunit.Fact>
     Public Sub PermessiInterruzioneNonBloccaIlCaricamentoSuccessivo()

@@ -108,11 +108,11 @@ Public Class ListaOperazioniControlloScorrevole
             For i = 0 To Me.Controls.Count - 1
                 If CType(Me.Controls.Item(i), ListaOperazioniControlloContenuto_virtual).TipoControllo = TipoOperazionePianoOperativo.OPERAZIONE_START Then
                     MsgBox(My.Resources.La_bozza_contiene_già_un_punto_di_avvio, MsgBoxStyle.Critical, My.Resources.Attenzione)
-                Else
-                    Me.Controls.Add(ControlloOperazione)
-                    RicalcolaEImpostaNuovaAltezzaListaControlliInterna()
+                    Return ControlloOperazione
                 End If
             Next
+            Me.Controls.Add(ControlloOperazione)
+            RicalcolaEImpostaNuovaAltezzaListaControlliInterna()
         End If
         Return ControlloOperazione
     End Function
