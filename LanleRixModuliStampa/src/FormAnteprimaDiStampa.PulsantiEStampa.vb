@@ -308,6 +308,9 @@ Partial Public Class FormAnteprimaDiStampa
                 SwPrimaEsecuzioneStampa_internal = True
                 Exit Sub
             End If
+        Else
+            'Nulla da stampare: la prossima anteprima o stampa ricarica le pagine.
+            SwPrimaEsecuzioneStampa_internal = True
         End If
     End Sub
 
