@@ -119,6 +119,15 @@ Public Class ModuliStampaTest
     End Sub
 
     <Xunit.Fact>
+    Public Sub StanzaDellaPostazioneManagerNonSiMostraComeIlPiano()
+        Using Stanza As New OggettoTextBoxPostazioneManagerDescrizioneRoom, Piano As New OggettoTextBoxPostazioneManagerDescrizionePiano
+            Stanza.InizializzaOggetto(New Version(3, 5, 0), TipoModulo.MODULO_STAMPA_POSTAZIONE, "")
+            Piano.InizializzaOggetto(New Version(3, 5, 0), TipoModulo.MODULO_STAMPA_POSTAZIONE, "")
+            Xunit.Assert.NotEqual(Piano.NomeElemento, Stanza.NomeElemento)
+        End Using
+    End Sub
+
+    <Xunit.Fact>
     Public Sub TestoStampatoÈQuelloCheL_EtichettaMostra()
         Xunit.Assert.Equal("Rossi & Figli", FunzioniDiStampa.FormattaStringaPerStampa("Rossi && Figli"))
         Xunit.Assert.Equal("Note", FunzioniDiStampa.FormattaStringaPerStampa("&Note"))

@@ -1,10 +1,10 @@
 ''' <summary>
-''' Text field for the floor description in workstation templates. In this class it only shows the
+''' Text field for the room description in workstation templates. In this class it only shows the
 ''' element name, with no data lookup.
 ''' </summary>
 Public Class OggettoTextBoxPostazioneManagerDescrizioneRoom
     'CARATTERISTICHE DELL'OGGETTO
-    Private NOME_ELEMENTO As String = "[" & PREFISSO_WSM & ": " & My.Resources.Descrizione_piano.ToUpper & "]"
+    Private NOME_ELEMENTO As String = "[" & PREFISSO_WSM & ": " & My.Resources.Descrizione_room.ToUpper & "]"
     Private TIPO_ELEMENTO_VIRTUALE As TipoElementoVirtuale = TipoElementoVirtuale.TEXTBOX
     Private TIPO_ELEMENTO As LanleRix.StoredProcedures.TipoElementoModuloStampa = StoredProcedures.TipoElementoModuloStampa.MWSM_DESCRIZIONE_ROOM
     Private CONTROLLO_AUTOMATICO As Boolean = True
