@@ -2,9 +2,11 @@ Imports System.Reflection
 Imports LanleRix.StoredProcedures
 
 ''' <summary>
-''' 011's version dispatch (SP.HardwareCreaOModifica, SP.Postazione, SP.ChiamataWorkinfoEGuid): on a database of a version the old
+''' 011's version dispatch (SP.HardwareCreaOModifica, SP.Postazione, SP.ChiamataWorkinfoEGuid,
+''' SP.ServiziEnterprise): on a database of a version the old
 ''' dispatch let through without calling a procedure, the call now reaches one and reports what
-''' happened. The database here is a server that fails at once, so the procedure reports an error.
+''' happened, or reports a procedure that version dropped as not available. The database here is
+''' a server that fails at once, so the procedure reports an error.
 ''' </summary>
 Public Class ProcedureTest
 
@@ -43,6 +45,18 @@ Public Class ProcedureTest
                                           Guid.Empty, Guid.Empty, Guid.Empty, True, False, Guid.Empty, Guid.Empty, Guid.Empty, Guid.Empty, Guid.Empty,
                                           Guid.Empty, Guid.Empty, Guid.Empty, Guid.Empty, "", Guid.Empty, "", Guid.Empty, "", "", Date.Today, New XElement("CustomValues"))
         Xunit.Assert.True(Oggetto.ErroreProcedura)
+    End Sub
+
+    ' Creating or deleting a WorkInfo type on a 3.5 database, which no longer has its procedures,
+    ' is not reported as done.
+    <Xunit.Fact>
+    Public Sub TipoWorkInfoSu350RiportaLErrore()
+        Dim Crea = Procedure(New Version(3, 5, 0))
+        Crea.SPTipoWorkInfoCreaOModifica(SERVER, "LanleRix", Guid.NewGuid, Guid.Empty, "Tipo")
+        Xunit.Assert.True(Crea.ErroreProcedura)
+        Dim Elimina = Procedure(New Version(3, 5, 0))
+        Elimina.SPTipoWorkInfoElimina(SERVER, "LanleRix", Guid.NewGuid, Guid.NewGuid)
+        Xunit.Assert.True(Elimina.ErroreProcedura)
     End Sub
 
 End Class

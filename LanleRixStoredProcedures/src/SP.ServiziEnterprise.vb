@@ -986,6 +986,10 @@ Partial Public Class SP
                                             objSP30.DescrizioneErrore, _
                                             objSP30.NumeroErroreProcedura)
 
+            ' The procedure was dropped at 3.5.0.
+            Case Else
+                ImpostaValoriDiErrore(True, My.Resources.Procedura_non_disponibile_per_questa_versione, 0)
+
         End Select
 
     End Sub
@@ -1031,6 +1035,10 @@ Partial Public Class SP
                 ImpostaValoriDiErrore(objSP30.ErroreProcedura, _
                                             objSP30.DescrizioneErrore, _
                                             objSP30.NumeroErroreProcedura)
+
+            ' The procedure was dropped at 3.5.0.
+            Case Else
+                ImpostaValoriDiErrore(True, My.Resources.Procedura_non_disponibile_per_questa_versione, 0)
 
         End Select
 
