@@ -3,7 +3,7 @@ Imports LanleRix.StoredProcedures
 
 ''' <summary>
 ''' 011's version dispatch (SP.HardwareCreaOModifica, SP.Postazione, SP.ChiamataWorkinfoEGuid,
-''' SP.ServiziEnterprise): on a database of a version the old
+''' SP.ServiziEnterprise, SP.OrganizzazioneConfiguraMail): on a database of a version the old
 ''' dispatch let through without calling a procedure, the call now reaches one and reports what
 ''' happened, or reports a procedure that version dropped as not available. The database here is
 ''' a server that fails at once, so the procedure reports an error.
@@ -57,6 +57,20 @@ Public Class ProcedureTest
         Dim Elimina = Procedure(New Version(3, 5, 0))
         Elimina.SPTipoWorkInfoElimina(SERVER, "LanleRix", Guid.NewGuid, Guid.NewGuid)
         Xunit.Assert.True(Elimina.ErroreProcedura)
+    End Sub
+
+    ' An organisation's mail, reference-year and print-template settings saved on a 3.5 database,
+    ' which no longer has their procedures, are not reported as saved.
+    <Xunit.Fact>
+    Public Sub ImpostazioniOrganizzazioneSu350RiportanoLErrore()
+        For Each Nome In {"SPOrganizzazioneConfiguraMail", "SPOrganizzazioneModificaAnnoRiferimentoManuale", "SPOrganizzazioneModificaAutomatismoAnnoRiferimento",
+                          "SPOrganizzazioneModuloStampaChiamateModifica", "SPOrganizzazioneModuloStampaHardwareModifica"}
+            Dim Oggetto = Procedure(New Version(3, 5, 0))
+            Dim Metodo = GetType(SP).GetMethod(Nome)
+            ' Each argument is its type's empty value: "" for text, False, 0 or the empty Guid.
+            Metodo.Invoke(Oggetto, Metodo.GetParameters.Select(Function(A) If(A.ParameterType Is GetType(String), "", Activator.CreateInstance(A.ParameterType))).ToArray)
+            Xunit.Assert.True(Oggetto.ErroreProcedura, Nome)
+        Next
     End Sub
 
 End Class

@@ -338,6 +338,10 @@ ByVal NomeUtente As String)
                 SPMigratore.SPOrganizzazioneConfiguraMail303(Server, DataBase, SIDOrganizzazione, InviaMailInserimentoCarico, InviaMailInserimentoCaricocomeHTML, IndirizzoMailInserimentoCaricoA, TestoFallBackOggettoInserimentoCarico, TestoFallBackMailInserimentoCarico, StringaFallBackFormatoNumericoPerMail, StringaFallBackFormatoDataPerMail)
                 ImpostaValoriDiErrore(SPMigratore.ErroreProcedura, SPMigratore.DescrizioneErrore, SPMigratore.NumeroErroreProcedura)
 
+            ' The procedure was dropped at 3.5.0.
+            Case Else
+                ImpostaValoriDiErrore(True, My.Resources.Procedura_non_disponibile_per_questa_versione, 0)
+
         End Select
 
     End Sub
@@ -374,6 +378,10 @@ ByVal NomeUtente As String)
                 SPMigratore.SPOrganizzazioneModificaAnnoRiferimentoManuale303(Server, DataBase, Organizzazione, NuovoAnno)
                 ImpostaValoriDiErrore(SPMigratore.ErroreProcedura, SPMigratore.DescrizioneErrore, SPMigratore.NumeroErroreProcedura)
 
+            ' The procedure was dropped at 3.5.0.
+            Case Else
+                ImpostaValoriDiErrore(True, My.Resources.Procedura_non_disponibile_per_questa_versione, 0)
+
         End Select
 
     End Sub
@@ -408,6 +416,10 @@ ByVal NomeUtente As String)
                 Dim SPMigratore As New SP30(ConnectionTimeOut_internal)
                 SPMigratore.SPOrganizzazioneModificaAutomatismoAnnoRiferimento303(Server, DataBase, Organizzazione, ModificaAnnoRiferimentoAutomaticamente)
                 ImpostaValoriDiErrore(SPMigratore.ErroreProcedura, SPMigratore.DescrizioneErrore, SPMigratore.NumeroErroreProcedura)
+
+            ' The procedure was dropped at 3.5.0.
+            Case Else
+                ImpostaValoriDiErrore(True, My.Resources.Procedura_non_disponibile_per_questa_versione, 0)
 
         End Select
 
@@ -445,6 +457,10 @@ ByVal NomeUtente As String)
                 SPMigratore.SPOrganizzazioneModuloStampaChiamateModifica303(Server, DataBase, SIDOrganizzazione, SIDModuloStampaChiamate, ModuloStampaChiamateBloccato)
                 ImpostaValoriDiErrore(SPMigratore.ErroreProcedura, SPMigratore.DescrizioneErrore, SPMigratore.NumeroErroreProcedura)
 
+            ' The procedure was dropped at 3.5.0.
+            Case Else
+                ImpostaValoriDiErrore(True, My.Resources.Procedura_non_disponibile_per_questa_versione, 0)
+
         End Select
 
     End Sub
@@ -479,6 +495,10 @@ ByVal NomeUtente As String)
                 Dim SPMigratore As New SP30(ConnectionTimeOut_internal)
                 SPMigratore.SPOrganizzazioneModuloStampaHardwareModifica303(Server, DataBase, SIDOrganizzazione, SIDModuloStampaHardware, ModuloStampaHardwareBloccato)
                 ImpostaValoriDiErrore(SPMigratore.ErroreProcedura, SPMigratore.DescrizioneErrore, SPMigratore.NumeroErroreProcedura)
+
+            ' The procedure was dropped at 3.5.0.
+            Case Else
+                ImpostaValoriDiErrore(True, My.Resources.Procedura_non_disponibile_per_questa_versione, 0)
 
         End Select
 
