@@ -292,7 +292,7 @@ Partial Public Class SP35
 
         ' Creates or updates one page of a form, using the same steps as
         ' SPModuloStampaPaginaElimina350. SIDPagina is passed in as @I_SIDPagina and replaced by
-        ' the procedure's @O_SIDPagina.
+        ' the procedure's @O_SIDPagina when that is not NULL.
         NomeComando_internal = Schema_internal.OggettoDataBase(CodiceOggetto35.SPModuloStampaPaginaCreaOModifica).NomeOggetto
 
         ErroreFunzione_internal = False
@@ -489,11 +489,16 @@ Partial Public Class SP35
                         StringaErrore_internal = e.Message
 
                     End Try
-                    ' SIDPagina is ByRef. After an execution without exception it is overwritten
-                    ' with @O_SIDPagina, even when @Ritorno reports an error. This read has no
-                    ' Try, so the cast needs a non-NULL output value; a NULL reaches the caller as
-                    ' an exception.
-                    SIDPagina = CType(oCmd.Parameters("@O_SIDPagina").Value, Guid)
+                    ' SIDPagina is ByRef. After an execution without exception it takes
+                    ' @O_SIDPagina, even when @Ritorno reports an error. A NULL output value makes
+                    ' the cast throw; SIDPagina then keeps the value passed in.
+                    Try
+
+                        SIDPagina = CType(oCmd.Parameters("@O_SIDPagina").Value, Guid)
+
+                    Catch e As Exception
+
+                    End Try
 
                     Try
 
