@@ -20,6 +20,12 @@ Public Class StoredProceduresTest
         Assert.Contains("where dbo.FNIsTicketSharedWithMe(", Vista.SQLScriptServicePack(0))
     End Sub
 
+    <Fact>
+    Public Sub Schema35ElencaIDocumentiDeiServiziCondivisiAlPubblico()
+        Dim Vista = New Schema35().OggettoDataBase(CodiceOggetto35.VWListOfEnterpriseServicesSharedToThePublicDocuments)
+        Assert.Contains("where dbo.FNIsAPublicEnterpriseService(SIDOrganizzazione, SIDServizioEnterprise) = 1", Vista.SQLScriptServicePack(0))
+    End Sub
+
     ' The second grant of a 3.5 object names who may run it or read its rows.
     <Fact>
     Public Sub Schema35DaIDirittiRiservatiAiSoliRuoli()

@@ -33,7 +33,7 @@ Public Class View_VWListOfEnterpriseServicesSharedToThePublicDocuments
 
     Public Overrides Function ScriptCreazioneParametri_3_5_0() As String
         Dim Stringa As String
-        ' Rows are kept only where dbo.FNIsAnEnterpriseServiceIOwn returns exactly 1 for the row's
+        ' Rows are kept only where dbo.FNIsAPublicEnterpriseService returns exactly 1 for the row's
         ' organization and enterprise service keys. NULL or any other result drops the row. The
         ' columns match the other document views.
         Stringa = " AS" & _
@@ -47,7 +47,7 @@ Public Class View_VWListOfEnterpriseServicesSharedToThePublicDocuments
                   "   SIDOperatoreModifica," & _
                   "   DataModifica" & _
                   " from SEGruppiDiServiziServiziEnterpriseDocumenti" & _
-                  " where dbo.FNIsAnEnterpriseServiceIOwn(SIDOrganizzazione, SIDServizioEnterprise) = 1"
+                  " where dbo.FNIsAPublicEnterpriseService(SIDOrganizzazione, SIDServizioEnterprise) = 1"
 
         Return Stringa
     End Function
