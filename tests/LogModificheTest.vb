@@ -109,4 +109,17 @@ Public Class LogModificheTest
         End Sub)
     End Sub
 
+    ' Refreshing the ticket's status and assignment log reloads that log, not the work-info list.
+    <Xunit.Fact>
+    Public Sub AggiornaIlLogDiStatoRicaricaLoStesso()
+        ConChiaveRipristinata("Software\GarbeVo\DimensioneFinestre\FinestraLog", Sub()
+            Using Finestra As New FormLogModifiche
+                Modali(Sub() Finestra.ShowDialogConDatiElencoLogStatoEAssegnazioni(SERVER, "LanleRix", 1, Guid.NewGuid, Guid.NewGuid, 2024, 1))
+                Dim Titolo = Finestra.Text
+                Modali(Sub() CType(Finestra.Controls("ToolStripMenu"), ToolStrip).Items("ToolStripButtonAggiorna").PerformClick())
+                Xunit.Assert.Equal(Titolo, Finestra.Text)
+            End Using
+        End Sub)
+    End Sub
+
 End Class

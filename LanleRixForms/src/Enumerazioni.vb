@@ -421,6 +421,7 @@ Friend Enum TipoElencoModifiche As Byte
     LOG_SOSPENSIONI_TICKET
     LOG_LAVORAZIONI_TICKET
     LOG_WORKINFO
+    LOG_STATO_E_ASSEGNAZIONI
 End Enum
 
 ''' <summary>

@@ -68,6 +68,8 @@ Partial Public Class FormLogModifiche
                 CaricaDatiLavorazioniChiamata()
             Case TipoElencoModifiche.LOG_WORKINFO
                 CaricaDatiWorkinfoChiamata()
+            Case TipoElencoModifiche.LOG_STATO_E_ASSEGNAZIONI
+                CaricaDatiLogStatoEAssegnazioni()
         End Select
     End Sub
 
@@ -82,7 +84,7 @@ Partial Public Class FormLogModifiche
                 Dim FormPeriodo As New FormInserimentoPeriodoLavorazioneManuale
                 FormPeriodo.ShowDialogConDati(NomeServer_internal, NomeDatabase_internal, ConnectionTimeOut_internal,
                                               SIDOrganizzazione_internal, SIDTipoChiamata_internal, AnnoRiferimento_internal, NumeroChiamata_internal)
-            Case TipoElencoModifiche.LOG_WORKINFO
+            Case TipoElencoModifiche.LOG_WORKINFO, TipoElencoModifiche.LOG_STATO_E_ASSEGNAZIONI
                 Dim FormNota As New FormInserimentoWorkinfo350
                 Dim TestoNota As String = ""
                 Dim SwPublic As Boolean = False

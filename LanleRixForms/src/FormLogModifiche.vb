@@ -310,7 +310,7 @@ Partial Public Class FormLogModifiche
         SIDTipoChiamata_internal = SIDTipoChiamata
         AnnoRiferimento_internal = AnnoRiferimento
         NumeroChiamata_internal = NumeroChiamata
-        TipoElenco_internal = TipoElencoModifiche.LOG_WORKINFO
+        TipoElenco_internal = TipoElencoModifiche.LOG_STATO_E_ASSEGNAZIONI
 
         ToolStripButtonCancellaModifiche.Enabled = False
         ToolStripButtonAggiungi.Enabled = True
