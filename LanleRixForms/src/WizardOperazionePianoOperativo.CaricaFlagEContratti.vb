@@ -563,6 +563,7 @@ Partial Public Class WizardOperazionePianoOperativo
                             iOggettoComboItem = New LanleRix.ImageControls.ImageControlItem
                             iOggettoComboItem.Image = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_CONTRATTO)
                             iOggettoComboItem.Text = DescrizioneContratto
+                            iOggettoComboItem.Tag = New OggettoContratto350(GUID_NULLO, SIDContratto, DescrizioneContratto, 0, DATA_DUMMY, 0, 0)
                             ImageComboContratti.AddItem(iOggettoComboItem)
 
                             If SIDContratto = SIDContrattoSelezionato_internal Then
@@ -622,6 +623,7 @@ Partial Public Class WizardOperazionePianoOperativo
                                     iOggettoComboItem = New LanleRix.ImageControls.ImageControlItem
                                     iOggettoComboItem.Image = Icone_internal.ImageListDinamica.Images(Icone_internal.IMMAGINE_CONTRATTO)
                                     iOggettoComboItem.Text = DescrizioneContratto
+                                    iOggettoComboItem.Tag = New OggettoContratto350(GUID_NULLO, SIDContratto, DescrizioneContratto, 0, DATA_DUMMY, 0, 0)
                                     ImageComboContratti.AddItem(iOggettoComboItem)
 
                                     If SIDContratto = SIDContrattoSelezionato_internal Then
