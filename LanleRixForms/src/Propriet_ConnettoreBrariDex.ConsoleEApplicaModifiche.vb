@@ -351,7 +351,7 @@ Partial Public Class ProprietàConnettoreBrariDex
                             Try
                                 ServiceControllerBrariDex.Start()
                                 Application.DoEvents()
-                                ServiceControllerBrariDex.WaitForStatus(ServiceControllerStatus.Running)
+                                ServiceControllerBrariDex.WaitForStatus(ServiceControllerStatus.Running, TimeSpan.FromSeconds(30))
                             Catch objException As Exception
                                 flErrore = True
                             End Try
@@ -367,7 +367,7 @@ Partial Public Class ProprietàConnettoreBrariDex
                         Try
                             ServiceControllerBrariDex.Continue()
                             Application.DoEvents()
-                            ServiceControllerBrariDex.WaitForStatus(ServiceControllerStatus.Running)
+                            ServiceControllerBrariDex.WaitForStatus(ServiceControllerStatus.Running, TimeSpan.FromSeconds(30))
                         Catch objException As Exception
                             flErrore = True
                         End Try
@@ -377,7 +377,7 @@ Partial Public Class ProprietàConnettoreBrariDex
                             Try
                                 ServiceControllerBrariDex.Stop()
                                 Application.DoEvents()
-                                ServiceControllerBrariDex.WaitForStatus(ServiceControllerStatus.Stopped)
+                                ServiceControllerBrariDex.WaitForStatus(ServiceControllerStatus.Stopped, TimeSpan.FromSeconds(30))
                             Catch objException As Exception
                                 flErrore = True
                             End Try
@@ -387,7 +387,7 @@ Partial Public Class ProprietàConnettoreBrariDex
                                 Try
                                     ServiceControllerBrariDex.Start()
                                     Application.DoEvents()
-                                    ServiceControllerBrariDex.WaitForStatus(ServiceControllerStatus.Running)
+                                    ServiceControllerBrariDex.WaitForStatus(ServiceControllerStatus.Running, TimeSpan.FromSeconds(30))
                                 Catch objException As Exception
                                     flErrore = True
                                 End Try
@@ -402,7 +402,7 @@ Partial Public Class ProprietàConnettoreBrariDex
                         Try
                             ServiceControllerBrariDex.Start()
                             Application.DoEvents()
-                            ServiceControllerBrariDex.WaitForStatus(ServiceControllerStatus.Running)
+                            ServiceControllerBrariDex.WaitForStatus(ServiceControllerStatus.Running, TimeSpan.FromSeconds(30))
                         Catch objException As Exception
                             flErrore = True
                         End Try

@@ -143,7 +143,7 @@ Partial Public Class ProprietàConnettoreBrariDex
                                     Try
                                         Me.ServiceControllerBrariDex.Start()
                                         Application.DoEvents()
-                                        Me.ServiceControllerBrariDex.WaitForStatus(ServiceControllerStatus.Running)
+                                        Me.ServiceControllerBrariDex.WaitForStatus(ServiceControllerStatus.Running, TimeSpan.FromSeconds(30))
                                     Catch ex As Exception
                                         WaitForStatusError = True
                                     End Try
@@ -160,7 +160,7 @@ Partial Public Class ProprietàConnettoreBrariDex
                                 Try
                                     Me.ServiceControllerBrariDex.Continue()
                                     Application.DoEvents()
-                                    Me.ServiceControllerBrariDex.WaitForStatus(ServiceControllerStatus.Running)
+                                    Me.ServiceControllerBrariDex.WaitForStatus(ServiceControllerStatus.Running, TimeSpan.FromSeconds(30))
                                 Catch ex As Exception
                                     WaitForStatusError = True
                                 End Try
@@ -172,7 +172,7 @@ Partial Public Class ProprietàConnettoreBrariDex
                                     Try
                                         Me.ServiceControllerBrariDex.Stop()
                                         Application.DoEvents()
-                                        Me.ServiceControllerBrariDex.WaitForStatus(ServiceControllerStatus.Stopped)
+                                        Me.ServiceControllerBrariDex.WaitForStatus(ServiceControllerStatus.Stopped, TimeSpan.FromSeconds(30))
                                     Catch ex As Exception
                                         WaitForStatusError = True
                                     End Try
@@ -182,7 +182,7 @@ Partial Public Class ProprietàConnettoreBrariDex
                                         Try
                                             Me.ServiceControllerBrariDex.Start()
                                             Application.DoEvents()
-                                            Me.ServiceControllerBrariDex.WaitForStatus(ServiceControllerStatus.Running)
+                                            Me.ServiceControllerBrariDex.WaitForStatus(ServiceControllerStatus.Running, TimeSpan.FromSeconds(30))
                                         Catch ex As Exception
                                             WaitForStatusError = True
                                         End Try
@@ -198,7 +198,7 @@ Partial Public Class ProprietàConnettoreBrariDex
                                 Try
                                     Me.ServiceControllerBrariDex.Start()
                                     Application.DoEvents()
-                                    Me.ServiceControllerBrariDex.WaitForStatus(ServiceControllerStatus.Running)
+                                    Me.ServiceControllerBrariDex.WaitForStatus(ServiceControllerStatus.Running, TimeSpan.FromSeconds(30))
                                 Catch ex As Exception
                                     WaitForStatusError = True
                                 End Try

@@ -308,7 +308,7 @@ Partial Public Class ProprietàConnettoreBrariDex
                                         Try
                                             ServiceControllerBrariDex.Start()
                                             System.Windows.Forms.Application.DoEvents()
-                                            ServiceControllerBrariDex.WaitForStatus(ServiceControllerStatus.Running)
+                                            ServiceControllerBrariDex.WaitForStatus(ServiceControllerStatus.Running, TimeSpan.FromSeconds(30))
                                         Catch ex As Exception
                                             SwErroreComunicazione = True
                                         End Try
@@ -324,7 +324,7 @@ Partial Public Class ProprietàConnettoreBrariDex
                                     Try
                                         ServiceControllerBrariDex.[Continue]()
                                         System.Windows.Forms.Application.DoEvents()
-                                        ServiceControllerBrariDex.WaitForStatus(ServiceControllerStatus.Running)
+                                        ServiceControllerBrariDex.WaitForStatus(ServiceControllerStatus.Running, TimeSpan.FromSeconds(30))
                                     Catch ex As Exception
                                         SwErroreComunicazione = True
                                     End Try
@@ -334,7 +334,7 @@ Partial Public Class ProprietàConnettoreBrariDex
                                         Try
                                             ServiceControllerBrariDex.Stop()
                                             System.Windows.Forms.Application.DoEvents()
-                                            ServiceControllerBrariDex.WaitForStatus(ServiceControllerStatus.Stopped)
+                                            ServiceControllerBrariDex.WaitForStatus(ServiceControllerStatus.Stopped, TimeSpan.FromSeconds(30))
                                         Catch ex As Exception
                                             SwErroreComunicazione = True
                                         End Try
@@ -344,7 +344,7 @@ Partial Public Class ProprietàConnettoreBrariDex
                                             Try
                                                 ServiceControllerBrariDex.Start()
                                                 System.Windows.Forms.Application.DoEvents()
-                                                ServiceControllerBrariDex.WaitForStatus(ServiceControllerStatus.Running)
+                                                ServiceControllerBrariDex.WaitForStatus(ServiceControllerStatus.Running, TimeSpan.FromSeconds(30))
                                             Catch ex As Exception
                                                 SwErroreComunicazione = True
                                             End Try
@@ -359,7 +359,7 @@ Partial Public Class ProprietàConnettoreBrariDex
                                     Try
                                         ServiceControllerBrariDex.Start()
                                         System.Windows.Forms.Application.DoEvents()
-                                        ServiceControllerBrariDex.WaitForStatus(ServiceControllerStatus.Running)
+                                        ServiceControllerBrariDex.WaitForStatus(ServiceControllerStatus.Running, TimeSpan.FromSeconds(30))
                                     Catch ex As Exception
                                         SwErroreComunicazione = True
                                     End Try

@@ -184,7 +184,7 @@ Partial Public Class ProprietàConnettoreLanleRixCon
                     Try ' Servizio stoppato lo riavvia 
                         ServiceControllerLanleRixCon.Start()
                         Application.DoEvents()
-                        ServiceControllerLanleRixCon.WaitForStatus(ServiceControllerStatus.Running)
+                        ServiceControllerLanleRixCon.WaitForStatus(ServiceControllerStatus.Running, TimeSpan.FromSeconds(30))
                     Catch Errore
                         SwErroreAvvioServizio = True
                     End Try
@@ -205,7 +205,7 @@ Partial Public Class ProprietàConnettoreLanleRixCon
                 Try ' Il servizio mette in run 
                     ServiceControllerLanleRixCon.Continue()
                     Application.DoEvents()
-                    ServiceControllerLanleRixCon.WaitForStatus(ServiceControllerStatus.Running)
+                    ServiceControllerLanleRixCon.WaitForStatus(ServiceControllerStatus.Running, TimeSpan.FromSeconds(30))
                 Catch Errore
                     SwErroreAvvioServizio = True
                 End Try
@@ -215,7 +215,7 @@ Partial Public Class ProprietàConnettoreLanleRixCon
                     Try ' Servizio attivo lo stoppa 
                         ServiceControllerLanleRixCon.Stop()
                         Application.DoEvents()
-                        ServiceControllerLanleRixCon.WaitForStatus(ServiceControllerStatus.Stopped)
+                        ServiceControllerLanleRixCon.WaitForStatus(ServiceControllerStatus.Stopped, TimeSpan.FromSeconds(30))
                     Catch Errore
                         SwErroreAvvioServizio = True
                     End Try
@@ -225,7 +225,7 @@ Partial Public Class ProprietàConnettoreLanleRixCon
                         Try
                             ServiceControllerLanleRixCon.Start()
                             Application.DoEvents()
-                            ServiceControllerLanleRixCon.WaitForStatus(ServiceControllerStatus.Running)
+                            ServiceControllerLanleRixCon.WaitForStatus(ServiceControllerStatus.Running, TimeSpan.FromSeconds(30))
                         Catch Errore
                             SwErroreAvvioServizio = True
                         End Try
@@ -242,7 +242,7 @@ Partial Public Class ProprietàConnettoreLanleRixCon
                 Try ' Avvia il servizio
                     ServiceControllerLanleRixCon.Start()
                     Application.DoEvents()
-                    ServiceControllerLanleRixCon.WaitForStatus(ServiceControllerStatus.Running)
+                    ServiceControllerLanleRixCon.WaitForStatus(ServiceControllerStatus.Running, TimeSpan.FromSeconds(30))
                 Catch Errore
                     SwErroreAvvioServizio = True
                 End Try
@@ -545,7 +545,7 @@ Partial Public Class ProprietàConnettoreLanleRixCon
                     Try ' Servizio stoppato lo riavvia 
                         ServiceControllerLanleRixCon.Start()
                         Application.DoEvents()
-                        ServiceControllerLanleRixCon.WaitForStatus(ServiceControllerStatus.Running)
+                        ServiceControllerLanleRixCon.WaitForStatus(ServiceControllerStatus.Running, TimeSpan.FromSeconds(30))
                     Catch Errore
                         SwErroreAvvioServizio = True
                     End Try
@@ -565,7 +565,7 @@ Partial Public Class ProprietàConnettoreLanleRixCon
                 Try ' Il servizio mette in run 
                     ServiceControllerLanleRixCon.Continue()
                     Application.DoEvents()
-                    ServiceControllerLanleRixCon.WaitForStatus(ServiceControllerStatus.Running)
+                    ServiceControllerLanleRixCon.WaitForStatus(ServiceControllerStatus.Running, TimeSpan.FromSeconds(30))
                 Catch Errore
                     SwErroreAvvioServizio = True
                 End Try
@@ -575,7 +575,7 @@ Partial Public Class ProprietàConnettoreLanleRixCon
                     Try ' Servizio attivo lo stoppa 
                         ServiceControllerLanleRixCon.Stop()
                         Application.DoEvents()
-                        ServiceControllerLanleRixCon.WaitForStatus(ServiceControllerStatus.Stopped)
+                        ServiceControllerLanleRixCon.WaitForStatus(ServiceControllerStatus.Stopped, TimeSpan.FromSeconds(30))
                     Catch Errore
                         SwErroreAvvioServizio = True
                     End Try
@@ -585,7 +585,7 @@ Partial Public Class ProprietàConnettoreLanleRixCon
                         Try
                             ServiceControllerLanleRixCon.Start()
                             Application.DoEvents()
-                            ServiceControllerLanleRixCon.WaitForStatus(ServiceControllerStatus.Running)
+                            ServiceControllerLanleRixCon.WaitForStatus(ServiceControllerStatus.Running, TimeSpan.FromSeconds(30))
                         Catch Errore
                             SwErroreAvvioServizio = True
                         End Try
@@ -603,7 +603,7 @@ Partial Public Class ProprietàConnettoreLanleRixCon
                 Try ' Avvia il servizio
                     ServiceControllerLanleRixCon.Start()
                     Application.DoEvents()
-                    ServiceControllerLanleRixCon.WaitForStatus(ServiceControllerStatus.Running)
+                    ServiceControllerLanleRixCon.WaitForStatus(ServiceControllerStatus.Running, TimeSpan.FromSeconds(30))
                 Catch Errore
                     SwErroreAvvioServizio = True
                 End Try
