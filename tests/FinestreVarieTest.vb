@@ -35,6 +35,17 @@ Public Class FinestreVarieTest
         End Using
     End Sub
 
+    ' A contract loaded into the panel after a new one can have documents added and deleted again.
+    <Xunit.Fact>
+    Public Sub ContrattoEsistenteDopoUnNuovoRiattivaIDocumenti()
+        Using Contratto As New ProprietàContratto350
+            Contratto.CaricaDati(SERVER, "LanleRix", 5, Guid.NewGuid, Guid.NewGuid, Guid.Empty)
+            Messaggi(Sub() Contratto.CaricaDati(SERVER, "LanleRix", 5, Guid.NewGuid, Guid.NewGuid, Guid.NewGuid))
+            Xunit.Assert.True(Trova(Of Button)(Contratto, "ButtonAggiungiDocumentoAContratto").Enabled)
+            Xunit.Assert.True(Trova(Of Button)(Contratto, "ButtonEliminaDocumentoDaContratto").Enabled)
+        End Using
+    End Sub
+
     ' A period shorter than a minute reads as minutes, and a nudge that brings the end onto the start
     ' leaves the end one minute after it.
     <Xunit.Fact>

@@ -232,6 +232,8 @@ Public Class ProprietàContratto350
         ' GUID_NULLO as the contract SID means a new contract.
         If SIDContratto_internal <> GUID_NULLO Then
             ''contratto esistente
+            ButtonAggiungiDocumentoAContratto.Enabled = True
+            ButtonEliminaDocumentoDaContratto.Enabled = True
             ErroreLettura = CaricaDatiContratto()
         Else
             ' For a new contract this True is the return value, which the caller reads as success.
@@ -466,7 +468,8 @@ Public Class ProprietàContratto350
 
     ''' <summary>
     ''' Only ControllaTipoContratto and ControllaVisualizzazioneControlli set controls enabled
-    ''' again, and they cover just the type-dependent and option-dependent fields.
+    ''' again, and they cover just the type-dependent and option-dependent fields. The document
+    ''' buttons are enabled again when CaricaDati loads an existing contract.
     ''' </summary>
     Private Sub DisattivaControllo()
         'disattiva tutti i controlli
