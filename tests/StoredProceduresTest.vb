@@ -26,6 +26,16 @@ Public Class StoredProceduresTest
         Assert.Contains("where dbo.FNIsAPublicEnterpriseService(SIDOrganizzazione, SIDServizioEnterprise) = 1", Vista.SQLScriptServicePack(0))
     End Sub
 
+    ' A work-log view on tickets about objects keeps the tickets whose object the caller owns or
+    ' assists, with the same filter as the attachment view on those tickets.
+    <Fact>
+    Public Sub Schema35ElencaIWorkLogSulleStesseChiamateDegliAllegati()
+        Dim Schema As New Schema35
+        Dim Filtro = Function(Nome As String) Schema.OggettoDataBase(CType([Enum].Parse(GetType(CodiceOggetto35), Nome), CodiceOggetto35)).SQLScriptServicePack(0).Split({" where "}, StringSplitOptions.None)(1).Split({"   and"}, StringSplitOptions.None)(0)
+        For Each Nome In [Enum].GetNames(GetType(CodiceOggetto35)).Where(Function(N) N.StartsWith("VWListOfTicketsOn") AndAlso N.EndsWith("WorkLog"))
+            Assert.Equal(Filtro(Nome.Replace("PublicWorkLog", "Attachments").Replace("WorkLog", "Attachments")), Filtro(Nome))
+        Next
+    End Sub
     ' The second grant of a 3.5 object names who may run it or read its rows.
     <Fact>
     Public Sub Schema35DaIDirittiRiservatiAiSoliRuoli()

@@ -450,7 +450,7 @@ End Class
 
 
 ''' <summary>
-''' Schema element created at 3.5.0; its filter is on the assigned operator and on public
+''' Schema element created at 3.5.0; its filter is on the ticket's object and on public
 ''' notes.
 ''' </summary>
 Public Class View_VWListOfTicketsOnHardwareObjectsIAssistPublicWorkLog
@@ -478,8 +478,8 @@ Public Class View_VWListOfTicketsOnHardwareObjectsIAssistPublicWorkLog
 
 
     Public Overrides Function ScriptCreazioneParametri_3_5_0() As String
-        ' Rows are kept only when the ticket is assigned to the caller's original login
-        ' and the note has SwPublic = 1.
+        ' Rows are kept only when the function returns 1 for the ticket's object and the
+        ' note has SwPublic = 1.
         Return " AS" & _
 " select StoricoChiamate.SIDOrganizzazione," & _
 "   StoricoChiamate.SIDTipoChiamata," & _
@@ -497,7 +497,7 @@ Public Class View_VWListOfTicketsOnHardwareObjectsIAssistPublicWorkLog
 "   and StoricoChiamate.SIDTipoChiamata = StoricoChiamateWorkLog.SIDTipoChiamata" & _
 "   and StoricoChiamate.AnnoRiferimento = StoricoChiamateWorkLog.AnnoRiferimento" & _
 "   and StoricoChiamate.NumeroChiamata = StoricoChiamateWorkLog.NumeroChiamata" & _
-" where StoricoChiamate.SIDOperatoreAssegnato = suser_sid(original_login())" & _
+" where dbo.FNIsAnHardwareObjectIAssist(StoricoChiamate.SIDOrganizzazione, StoricoChiamate.SIDOggetto) = 1" & _
 "   and StoricoChiamateWorklog.SwPublic = 1"
     End Function
 
@@ -508,7 +508,7 @@ End Class
 
 
 ''' <summary>
-''' Schema element created at 3.5.0; its filter is on the assigned operator and on public
+''' Schema element created at 3.5.0; its filter is on the ticket's object and on public
 ''' notes.
 ''' </summary>
 Public Class View_VWListOfTicketsOnHardwareObjectsIOwnPublicWorkLog
@@ -536,8 +536,8 @@ Public Class View_VWListOfTicketsOnHardwareObjectsIOwnPublicWorkLog
 
 
     Public Overrides Function ScriptCreazioneParametri_3_5_0() As String
-        ' Rows are kept only when the ticket is assigned to the caller's original login
-        ' and the note has SwPublic = 1.
+        ' Rows are kept only when the function returns 1 for the ticket's object and the
+        ' note has SwPublic = 1.
         Return " AS" & _
 " select StoricoChiamate.SIDOrganizzazione," & _
 "   StoricoChiamate.SIDTipoChiamata," & _
@@ -555,7 +555,7 @@ Public Class View_VWListOfTicketsOnHardwareObjectsIOwnPublicWorkLog
 "   and StoricoChiamate.SIDTipoChiamata = StoricoChiamateWorkLog.SIDTipoChiamata" & _
 "   and StoricoChiamate.AnnoRiferimento = StoricoChiamateWorkLog.AnnoRiferimento" & _
 "   and StoricoChiamate.NumeroChiamata = StoricoChiamateWorkLog.NumeroChiamata" & _
-" where StoricoChiamate.SIDOperatoreAssegnato = suser_sid(original_login())" & _
+" where dbo.FNIsAnHardwareObjectIOwn(StoricoChiamate.SIDOrganizzazione, StoricoChiamate.SIDOggetto) = 1" & _
 "   and StoricoChiamateWorklog.SwPublic = 1"
     End Function
 
@@ -566,7 +566,7 @@ End Class
 
 
 ''' <summary>
-''' Schema element created at 3.5.0; its filter is on the assigned operator and on public
+''' Schema element created at 3.5.0; its filter is on the ticket's object and on public
 ''' notes.
 ''' </summary>
 Public Class View_VWListOfTicketsOnHardwareObjectsInWorkstationsIAssistPublicWorkLog
@@ -594,8 +594,8 @@ Public Class View_VWListOfTicketsOnHardwareObjectsInWorkstationsIAssistPublicWor
 
 
     Public Overrides Function ScriptCreazioneParametri_3_5_0() As String
-        ' Rows are kept only when the ticket is assigned to the caller's original login
-        ' and the note has SwPublic = 1.
+        ' Rows are kept only when the function returns 1 for the ticket's object and the
+        ' note has SwPublic = 1.
         Return " AS" & _
 " select StoricoChiamate.SIDOrganizzazione," & _
 "   StoricoChiamate.SIDTipoChiamata," & _
@@ -613,7 +613,7 @@ Public Class View_VWListOfTicketsOnHardwareObjectsInWorkstationsIAssistPublicWor
 "   and StoricoChiamate.SIDTipoChiamata = StoricoChiamateWorkLog.SIDTipoChiamata" & _
 "   and StoricoChiamate.AnnoRiferimento = StoricoChiamateWorkLog.AnnoRiferimento" & _
 "   and StoricoChiamate.NumeroChiamata = StoricoChiamateWorkLog.NumeroChiamata" & _
-" where StoricoChiamate.SIDOperatoreAssegnato = suser_sid(original_login())" & _
+" where dbo.FNIsAnHardwareObjectInAWorkstationIAssist(StoricoChiamate.SIDOrganizzazione, StoricoChiamate.SIDOggetto) = 1" & _
 "   and StoricoChiamateWorklog.SwPublic = 1"
     End Function
 
@@ -624,7 +624,7 @@ End Class
 
 
 ''' <summary>
-''' Schema element created at 3.5.0; its filter is on the assigned operator and on public
+''' Schema element created at 3.5.0; its filter is on the ticket's object and on public
 ''' notes.
 ''' </summary>
 Public Class View_VWListOfTicketsOnWorkstationsIOwnPublicWorkLog
@@ -652,8 +652,8 @@ Public Class View_VWListOfTicketsOnWorkstationsIOwnPublicWorkLog
 
 
     Public Overrides Function ScriptCreazioneParametri_3_5_0() As String
-        ' Rows are kept only when the ticket is assigned to the caller's original login
-        ' and the note has SwPublic = 1.
+        ' Rows are kept only when the function returns 1 for the ticket's object and the
+        ' note has SwPublic = 1.
         Return " AS" & _
 " select StoricoChiamate.SIDOrganizzazione," & _
 "   StoricoChiamate.SIDTipoChiamata," & _
@@ -671,7 +671,7 @@ Public Class View_VWListOfTicketsOnWorkstationsIOwnPublicWorkLog
 "   and StoricoChiamate.SIDTipoChiamata = StoricoChiamateWorkLog.SIDTipoChiamata" & _
 "   and StoricoChiamate.AnnoRiferimento = StoricoChiamateWorkLog.AnnoRiferimento" & _
 "   and StoricoChiamate.NumeroChiamata = StoricoChiamateWorkLog.NumeroChiamata" & _
-" where StoricoChiamate.SIDOperatoreAssegnato = suser_sid(original_login())" & _
+" where dbo.FNIsAWorkstationIOwn(StoricoChiamate.SIDOrganizzazione, StoricoChiamate.SIDOggetto) = 1" & _
 "   and StoricoChiamateWorklog.SwPublic = 1"
     End Function
 

@@ -60,9 +60,8 @@ Public Class View_VWListOfTicketsOnEnterpriseServicesIOwnPublicWorkLog : Inherit
     SP &= "   and StoricoChiamate.AnnoRiferimento = StoricoChiamateWorkLog.AnnoRiferimento"
     SP &= "   and StoricoChiamate.NumeroChiamata = StoricoChiamateWorkLog.NumeroChiamata"
 
-    ' This matches the SID of the login that opened the session, not an impersonated one, so
-    ' EXECUTE AS does not widen or narrow the rows. Unassigned tickets are never listed.
-    SP &= " where StoricoChiamate.SIDOperatoreAssegnato = suser_sid(original_login())"
+    ' Only tickets on an enterprise service the caller owns are kept; a 0 or NULL result drops the row.
+    SP &= " where dbo.FNIsAnEnterpriseServiceIOwn(StoricoChiamate.SIDOrganizzazione, StoricoChiamate.SIDOggetto) = 1"
     SP &= "   and StoricoChiamateWorklog.SwPublic = 1"
 
     Return SP

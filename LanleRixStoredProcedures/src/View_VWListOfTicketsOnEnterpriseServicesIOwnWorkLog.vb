@@ -1,6 +1,6 @@
 ''' <summary>
-''' Builds the script for a view listing work-log entries of tickets whose assigned operator is
-''' the caller.
+''' Builds the script for a view listing work-log entries of tickets on enterprise services the
+''' caller owns.
 ''' </summary>
 Public Class View_VWListOfTicketsOnEnterpriseServicesIOwnWorkLog
     Inherits ElementoDatabaseGenerico
@@ -30,8 +30,8 @@ Public Class View_VWListOfTicketsOnEnterpriseServicesIOwnWorkLog
     End Property
 
     Public Overrides Function ScriptCreazioneParametri_3_5_0() As String
-        ' No rows appear for tickets that have no work-log entries or a NULL assigned
-        ' operator. The text begins with a space so it can follow the view name directly.
+        ' No rows appear for tickets that have no work-log entries or whose service the caller
+        ' does not own. The text begins with a space so it can follow the view name directly.
         Return " AS" &
             " select StoricoChiamate.SIDOrganizzazione," &
             "   StoricoChiamate.SIDTipoChiamata," &
@@ -49,7 +49,7 @@ Public Class View_VWListOfTicketsOnEnterpriseServicesIOwnWorkLog
             "   and StoricoChiamate.SIDTipoChiamata = StoricoChiamateWorkLog.SIDTipoChiamata" &
             "   and StoricoChiamate.AnnoRiferimento = StoricoChiamateWorkLog.AnnoRiferimento" &
             "   and StoricoChiamate.NumeroChiamata = StoricoChiamateWorkLog.NumeroChiamata" &
-            " where StoricoChiamate.SIDOperatoreAssegnato = suser_sid(original_login())"
+            " where dbo.FNIsAnEnterpriseServiceIOwn(StoricoChiamate.SIDOrganizzazione, StoricoChiamate.SIDOggetto) = 1"
     End Function
 
     Public Overrides Function ScriptServicePack_3_5_0() As String

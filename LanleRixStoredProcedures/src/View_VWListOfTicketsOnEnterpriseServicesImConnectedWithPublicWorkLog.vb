@@ -59,9 +59,8 @@ Public Class View_VWListOfTicketsOnEnterpriseServicesImConnectedWithPublicWorkLo
     SP &= "   and StoricoChiamate.AnnoRiferimento = StoricoChiamateWorkLog.AnnoRiferimento"
     SP &= "   and StoricoChiamate.NumeroChiamata = StoricoChiamateWorkLog.NumeroChiamata"
 
-    ' original_login() ignores context switches, so the row set follows the connecting login even
-    ' under EXECUTE AS. A null assignee yields no match.
-    SP &= " where StoricoChiamate.SIDOperatoreAssegnato = suser_sid(original_login())"
+    ' Only tickets on an enterprise service the caller is connected with are kept; 0 or NULL drops the row.
+    SP &= " where dbo.FNIsAnEnterpriseServiceImConnectedWith(StoricoChiamate.SIDOrganizzazione, StoricoChiamate.SIDOggetto) = 1"
     ' Private entries are excluded, and so are any whose SwPublic is null.
     SP &= "   and StoricoChiamateWorklog.SwPublic = 1"
 

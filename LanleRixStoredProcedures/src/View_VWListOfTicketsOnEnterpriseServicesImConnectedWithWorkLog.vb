@@ -1,5 +1,6 @@
 ''' <summary>
-''' Builds the script for a view of work-log entries on tickets assigned to the current login.
+''' Builds the script for a view of work-log entries on tickets on enterprise services the caller
+''' is connected with.
 ''' </summary>
 Public Class View_VWListOfTicketsOnEnterpriseServicesImConnectedWithWorkLog
     Inherits ElementoDatabaseGenerico
@@ -30,8 +31,7 @@ Public Class View_VWListOfTicketsOnEnterpriseServicesImConnectedWithWorkLog
 
     Public Overrides Function ScriptCreazioneParametri_3_5_0() As String
         ' The four-column join matches each entry to its ticket by organization, type, year
-        ' and number. Because original_login() is used, EXECUTE AS does not change which rows
-        ' are returned.
+        ' and number.
         Return " AS" &
             " select StoricoChiamate.SIDOrganizzazione," &
             "   StoricoChiamate.SIDTipoChiamata," &
@@ -49,7 +49,7 @@ Public Class View_VWListOfTicketsOnEnterpriseServicesImConnectedWithWorkLog
             "   and StoricoChiamate.SIDTipoChiamata = StoricoChiamateWorkLog.SIDTipoChiamata" &
             "   and StoricoChiamate.AnnoRiferimento = StoricoChiamateWorkLog.AnnoRiferimento" &
             "   and StoricoChiamate.NumeroChiamata = StoricoChiamateWorkLog.NumeroChiamata" &
-            " where StoricoChiamate.SIDOperatoreAssegnato = suser_sid(original_login())"
+            " where dbo.FNIsAnEnterpriseServiceImConnectedWith(StoricoChiamate.SIDOrganizzazione, StoricoChiamate.SIDOggetto) = 1"
     End Function
 
     Public Overrides Function ScriptServicePack_3_5_0() As String

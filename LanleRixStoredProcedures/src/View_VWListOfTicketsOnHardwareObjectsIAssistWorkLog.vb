@@ -60,9 +60,9 @@ Public Class View_VWListOfTicketsOnHardwareObjectsIAssistWorkLog : Inherits Elem
     SP &= "   and StoricoChiamate.AnnoRiferimento = StoricoChiamateWorkLog.AnnoRiferimento"
     SP &= "   and StoricoChiamate.NumeroChiamata = StoricoChiamateWorkLog.NumeroChiamata"
 
-    ' There is no SwPublic filter here, so private entries of assigned tickets are returned too.
-    ' The login comes from original_login() and is unaffected by EXECUTE AS.
-    SP &= " where StoricoChiamate.SIDOperatoreAssegnato = suser_sid(original_login())"
+    ' There is no SwPublic filter here, so private entries are returned too. Only tickets on a
+    ' hardware object the caller assists are kept; a 0 or NULL result drops the row.
+    SP &= " where dbo.FNIsAnHardwareObjectIAssist(StoricoChiamate.SIDOrganizzazione, StoricoChiamate.SIDOggetto) = 1"
 
     Return SP
   End Function

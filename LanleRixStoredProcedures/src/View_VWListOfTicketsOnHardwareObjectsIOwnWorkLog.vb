@@ -1,6 +1,6 @@
 ''' <summary>
-''' Builds the script for a view listing work-log entries of tickets whose assigned operator is
-''' the caller's login.
+''' Builds the script for a view listing work-log entries of tickets on hardware objects the
+''' caller owns.
 ''' </summary>
 Public Class View_VWListOfTicketsOnHardwareObjectsIOwnWorkLog
     Inherits ElementoDatabaseGenerico
@@ -50,7 +50,7 @@ Public Class View_VWListOfTicketsOnHardwareObjectsIOwnWorkLog
             "   and StoricoChiamate.SIDTipoChiamata = StoricoChiamateWorkLog.SIDTipoChiamata" &
             "   and StoricoChiamate.AnnoRiferimento = StoricoChiamateWorkLog.AnnoRiferimento" &
             "   and StoricoChiamate.NumeroChiamata = StoricoChiamateWorkLog.NumeroChiamata" &
-            " where StoricoChiamate.SIDOperatoreAssegnato = suser_sid(original_login())"
+            " where dbo.FNIsAnHardwareObjectIOwn(StoricoChiamate.SIDOrganizzazione, StoricoChiamate.SIDOggetto) = 1"
     End Function
 
     Public Overrides Function ScriptServicePack_3_5_0() As String

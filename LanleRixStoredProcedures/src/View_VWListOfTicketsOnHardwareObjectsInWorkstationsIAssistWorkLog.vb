@@ -62,9 +62,9 @@ Public Class View_VWListOfTicketsOnHardwareObjectsInWorkstationsIAssistWorkLog :
     SP &= "   and StoricoChiamate.AnnoRiferimento = StoricoChiamateWorkLog.AnnoRiferimento"
     SP &= "   and StoricoChiamate.NumeroChiamata = StoricoChiamateWorkLog.NumeroChiamata"
 
-    ' Unlike the public views, no SwPublic test follows, so all entries of tickets assigned to the
-    ' connecting login are listed. Null assignees never match.
-    SP &= " where StoricoChiamate.SIDOperatoreAssegnato = suser_sid(original_login())"
+    ' Unlike the public views, no SwPublic test follows, so all entries of tickets on hardware objects
+    ' in workstations the caller assists are listed. A 0 or NULL result drops the row.
+    SP &= " where dbo.FNIsAnHardwareObjectInAWorkstationIAssist(StoricoChiamate.SIDOrganizzazione, StoricoChiamate.SIDOggetto) = 1"
 
     Return SP
   End Function

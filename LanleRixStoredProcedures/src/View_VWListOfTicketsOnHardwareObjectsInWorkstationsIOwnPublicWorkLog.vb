@@ -61,9 +61,8 @@ Public Class View_VWListOfTicketsOnHardwareObjectsInWorkstationsIOwnPublicWorkLo
     SP &= "   and StoricoChiamate.AnnoRiferimento = StoricoChiamateWorkLog.AnnoRiferimento"
     SP &= "   and StoricoChiamate.NumeroChiamata = StoricoChiamateWorkLog.NumeroChiamata"
 
-    ' This is compared with suser_sid(original_login()), so the caller sees only tickets assigned
-    ' to the login that opened the connection. EXECUTE AS does not change which ones.
-    SP &= " where StoricoChiamate.SIDOperatoreAssegnato = suser_sid(original_login())"
+    ' Only tickets on a hardware object in a workstation the caller owns are kept; 0 or NULL drops the row.
+    SP &= " where dbo.FNIsAnHardwareObjectInAWorkstationIOwn(StoricoChiamate.SIDOrganizzazione, StoricoChiamate.SIDOggetto) = 1"
     ' SwPublic must equal 1; rows where it is null or 0 are not returned.
     SP &= "   and StoricoChiamateWorklog.SwPublic = 1"
 

@@ -1,6 +1,6 @@
 ''' <summary>
-''' Builds the script for a view with one row per work-log entry of tickets assigned to the
-''' current login.
+''' Builds the script for a view with one row per work-log entry of tickets on hardware objects
+''' in workstations the caller owns.
 ''' </summary>
 Public Class View_VWListOfTicketsOnHardwareObjectsInWorkstationsIOwnWorkLog
     Inherits ElementoDatabaseGenerico
@@ -30,9 +30,7 @@ Public Class View_VWListOfTicketsOnHardwareObjectsInWorkstationsIOwnWorkLog
     End Property
 
     Public Overrides Function ScriptCreazioneParametri_3_5_0() As String
-        ' The inner join skips tickets without work-log entries. original_login() keeps the
-        ' filter on the connecting login under EXECUTE AS. NULL assigned operators never
-        ' match.
+        ' The inner join skips tickets without work-log entries.
         Return " AS" &
             " select StoricoChiamate.SIDOrganizzazione," &
             "   StoricoChiamate.SIDTipoChiamata," &
@@ -50,7 +48,7 @@ Public Class View_VWListOfTicketsOnHardwareObjectsInWorkstationsIOwnWorkLog
             "   and StoricoChiamate.SIDTipoChiamata = StoricoChiamateWorkLog.SIDTipoChiamata" &
             "   and StoricoChiamate.AnnoRiferimento = StoricoChiamateWorkLog.AnnoRiferimento" &
             "   and StoricoChiamate.NumeroChiamata = StoricoChiamateWorkLog.NumeroChiamata" &
-            " where StoricoChiamate.SIDOperatoreAssegnato = suser_sid(original_login())"
+            " where dbo.FNIsAnHardwareObjectInAWorkstationIOwn(StoricoChiamate.SIDOrganizzazione, StoricoChiamate.SIDOggetto) = 1"
     End Function
 
     Public Overrides Function ScriptServicePack_3_5_0() As String

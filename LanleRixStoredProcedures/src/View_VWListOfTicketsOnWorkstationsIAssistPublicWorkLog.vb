@@ -59,10 +59,8 @@ Public Class View_VWListOfTicketsOnWorkstationsIAssistPublicWorkLog : Inherits E
     SP &= "   and StoricoChiamate.AnnoRiferimento = StoricoChiamateWorkLog.AnnoRiferimento"
     SP &= "   and StoricoChiamate.NumeroChiamata = StoricoChiamateWorkLog.NumeroChiamata"
 
-    ' original_login() returns the login that opened the connection and ignores any EXECUTE AS
-    ' switch, so impersonation does not change the rows. A ticket with a null assignee never
-    ' matches.
-    SP &= " where StoricoChiamate.SIDOperatoreAssegnato = suser_sid(original_login())"
+    ' Only tickets on a workstation the caller assists are kept; a 0 or NULL result drops the row.
+    SP &= " where dbo.FNIsAWorkstationIAssist(StoricoChiamate.SIDOrganizzazione, StoricoChiamate.SIDOggetto) = 1"
     ' Only entries with SwPublic equal to 1 are kept; 0 or null are left out.
     SP &= "   and StoricoChiamateWorklog.SwPublic = 1"
 

@@ -1,5 +1,5 @@
 ''' <summary>
-''' Builds the script for a view of work-log entries on tickets assigned to the current login.
+''' Builds the script for a view of work-log entries on tickets on workstations the caller assists.
 ''' </summary>
 Public Class View_VWListOfTicketsOnWorkstationsIAssistWorkLog
     Inherits ElementoDatabaseGenerico
@@ -30,8 +30,7 @@ Public Class View_VWListOfTicketsOnWorkstationsIAssistWorkLog
 
     Public Overrides Function ScriptCreazioneParametri_3_5_0() As String
         ' Because of the inner join, a ticket with two entries gives two rows and one with
-        ' none gives nothing. original_login() keeps rows tied to the connecting login even
-        ' under impersonation.
+        ' none gives nothing.
         Return " AS" &
             " select StoricoChiamate.SIDOrganizzazione," &
             "   StoricoChiamate.SIDTipoChiamata," &
@@ -49,7 +48,7 @@ Public Class View_VWListOfTicketsOnWorkstationsIAssistWorkLog
             "   and StoricoChiamate.SIDTipoChiamata = StoricoChiamateWorkLog.SIDTipoChiamata" &
             "   and StoricoChiamate.AnnoRiferimento = StoricoChiamateWorkLog.AnnoRiferimento" &
             "   and StoricoChiamate.NumeroChiamata = StoricoChiamateWorkLog.NumeroChiamata" &
-            " where StoricoChiamate.SIDOperatoreAssegnato = suser_sid(original_login())"
+            " where dbo.FNIsAWorkstationIAssist(StoricoChiamate.SIDOrganizzazione, StoricoChiamate.SIDOggetto) = 1"
     End Function
 
     Public Overrides Function ScriptServicePack_3_5_0() As String

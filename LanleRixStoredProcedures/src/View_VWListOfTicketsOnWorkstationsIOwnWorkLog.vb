@@ -1,6 +1,5 @@
 ''' <summary>
-''' Builds the script for a view of work-log entries on tickets whose assigned operator matches
-''' suser_sid(original_login()).
+''' Builds the script for a view of work-log entries on tickets on workstations the caller owns.
 ''' </summary>
 Public Class View_VWListOfTicketsOnWorkstationsIOwnWorkLog
     Inherits ElementoDatabaseGenerico
@@ -30,9 +29,8 @@ Public Class View_VWListOfTicketsOnWorkstationsIOwnWorkLog
     End Property
 
     Public Overrides Function ScriptCreazioneParametri_3_5_0() As String
-        ' Each fragment starts with a space or tab so concatenated tokens never fuse. Rows
-        ' follow the login that opened the connection, not an impersonated one. Tickets
-        ' without an assigned operator never appear.
+        ' Each fragment starts with a space or tab so concatenated tokens never fuse. Only
+        ' tickets on a workstation the caller owns appear.
         Return " AS" &
             " select StoricoChiamate.SIDOrganizzazione," &
             "   StoricoChiamate.SIDTipoChiamata," &
@@ -50,7 +48,7 @@ Public Class View_VWListOfTicketsOnWorkstationsIOwnWorkLog
             "   and StoricoChiamate.SIDTipoChiamata = StoricoChiamateWorkLog.SIDTipoChiamata" &
             "   and StoricoChiamate.AnnoRiferimento = StoricoChiamateWorkLog.AnnoRiferimento" &
             "   and StoricoChiamate.NumeroChiamata = StoricoChiamateWorkLog.NumeroChiamata" &
-            " where StoricoChiamate.SIDOperatoreAssegnato = suser_sid(original_login())"
+            " where dbo.FNIsAWorkstationIOwn(StoricoChiamate.SIDOrganizzazione, StoricoChiamate.SIDOggetto) = 1"
     End Function
 
     Public Overrides Function ScriptServicePack_3_5_0() As String
