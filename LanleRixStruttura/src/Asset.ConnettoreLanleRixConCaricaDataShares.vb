@@ -181,7 +181,9 @@ Partial Public Class Asset
                             End Try
                         End If
 
-                        ReturnGestioneDataShare = MetodiRemoti20.LeggiDataShare(NumeroProgressivoShare, NomeDataShare)
+                        ' When both calls fail, the list ends here instead of adding the previous
+                        ' share again.
+                        If ErroreRemoting = True Then Exit While
                         If ReturnGestioneDataShare = LanleRixCon.MetodiRemoti.ReturnGestioneDataShare.LETTURA_VALORE_DATASHARE_ESEGUITA Then
                             NodoFiglioLanleRix = NodoPadre.Nodes.Add(NomeDataShare)
 
