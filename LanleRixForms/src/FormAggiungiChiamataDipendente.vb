@@ -315,6 +315,7 @@ Public Class FormAggiungiChiamataDipendente
                 SwErrore = True
                 Dim MessaggioErrore As String
                 MessaggioErrore = ex.Message
+                MsgBox(MessaggioErrore, MsgBoxStyle.Critical, My.Resources.Attenzione)
             End Try
             If Not SwErrore Then
                 With Reader
@@ -403,9 +404,10 @@ Public Class FormAggiungiChiamataDipendente
             AnnoRiferimentoChiamataDaAggiungere = CType(Val(TextBoxAnnoRiferimento.Text), Short)
             NumeroChiamataDaAggiungere = CType(Val(TextBoxNumeroChiamata.Text), Integer)
             ' Unlike the type, a failure to read the suspension shows the exception message and
-            ' skips the save.
+            ' skips the save; so does the placeholder shown when the types could not be read, whose
+            ' Tag is Nothing.
             Try
-                SIDSOspensioneChiamataDipendente = CType(ImageComboBoxTipiSospensione.SelectedItem.Tag, Guid)
+                SIDSOspensioneChiamataDipendente = DirectCast(ImageComboBoxTipiSospensione.SelectedItem.Tag, Guid)
             Catch ex As Exception
                 SwErrore = True
                 MsgBox(ex.Message, MsgBoxStyle.Critical, My.Resources.Attenzione)
