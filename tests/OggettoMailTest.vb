@@ -43,4 +43,29 @@ Public Class OggettoMailTest
         Assert.Null(Errore)
     End Sub
 
+    ''' <summary>
+    ''' The previous-value assistance and automatic-update placeholders show the previous record's
+    ''' flags, not the current ones. The previous values are set as loaded; the current ones are not.
+    ''' </summary>
+    <Theory>
+    <InlineData("HOO")>
+    <InlineData("WS")>
+    <InlineData("WSM")>
+    <InlineData("STC")>
+    <InlineData("ESO")>
+    Public Sub EspandiTemplate_FlagValoriPrecedenti(Prefisso As String)
+        Dim Mail = NuovaMail(Guid.NewGuid)
+        Dim Campi = BindingFlags.NonPublic Or BindingFlags.Instance
+        For Each Campo In Mail.GetType().GetFields(Campi)
+            If Campo.FieldType Is GetType(Boolean) AndAlso Campo.Name.Contains("_VP_Sw") Then Campo.SetValue(Mail, True)
+        Next
+        For Each Nome In {"AttivaAssistenza", "AttivaAggiornamentoAutomatico"}
+            Dim Campo = Mail.GetType().GetField(Prefisso & "_VP_" & Nome & "_internal", Campi)
+            Campo.SetValue(Mail, If(Campo.FieldType Is GetType(SqlBoolean), CObj(SqlBoolean.True), CObj(True)))
+        Next
+        Dim Modello = String.Format("[[{0}_VP_AttivaAssistenza]] [[{0}_VP_AttivaAggiornamentoAutomatico]]", Prefisso)
+        Dim Risultato = CStr(Mail.GetType().GetMethod("EspandiTemplate").Invoke(Mail, New Object() {Modello, "0", "dd/MM/yyyy", False}))
+        Assert.Equal("True True", Risultato)
+    End Sub
+
 End Class

@@ -116,10 +116,10 @@ Partial Friend Class OggettoMail
                 TestoEspanso = CType(ESO_VP_DescrizioneCentroSubSubCosto, String)
 
             Case TOKEN_ESO_VP_AttivaAssistenza.ToUpper
-                TestoEspanso = ESO_AttivaAssistenza.ToString
+                TestoEspanso = ESO_VP_AttivaAssistenza.ToString
 
             Case TOKEN_ESO_VP_AttivaAggiornamentoAutomatico.ToUpper
-                TestoEspanso = ESO_AttivaAggiornamentoAutomatico.ToString
+                TestoEspanso = ESO_VP_AttivaAggiornamentoAutomatico.ToString
             Case TOKEN_ESO_VP_DataUltimoAggiornamentoAutomatico.ToUpper
                 ' DATA_DUMMY marks a date that has no real value. The sentinel is turned into
                 ' an empty string instead of being formatted into the message. The contract

@@ -48,8 +48,8 @@ Partial Class OggettoMail
             Case Is = TOKEN_HOO_VP_DescrizioneCentroSubCosto.ToUpper : RitornoFunzione = HOO_VP_DescrizioneCentroSubCosto
             Case Is = TOKEN_HOO_VP_SIDCentroSubSubCosto.ToUpper : RitornoFunzione = HOO_VP_SIDCentroSubSubCosto.ToString
             Case Is = TOKEN_HOO_VP_DescrizioneCentroSubSubCosto.ToUpper : RitornoFunzione = HOO_VP_DescrizioneCentroSubSubCosto
-            Case Is = TOKEN_HOO_VP_AttivaAssistenza.ToUpper : RitornoFunzione = HOO_AttivaAssistenza.ToString
-            Case Is = TOKEN_HOO_VP_AttivaAggiornamentoAutomatico.ToUpper : RitornoFunzione = HOO_AttivaAggiornamentoAutomatico.ToString
+            Case Is = TOKEN_HOO_VP_AttivaAssistenza.ToUpper : RitornoFunzione = HOO_VP_AttivaAssistenza.ToString
+            Case Is = TOKEN_HOO_VP_AttivaAggiornamentoAutomatico.ToUpper : RitornoFunzione = HOO_VP_AttivaAggiornamentoAutomatico.ToString
             Case Is = TOKEN_HOO_VP_DataUltimoAggiornamentoAutomatico.ToUpper
                 ' DATA_DUMMY means no date is set. The placeholder then becomes an empty string
                 ' rather than that dummy date printed in the mail.

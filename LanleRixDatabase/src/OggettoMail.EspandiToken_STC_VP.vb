@@ -265,14 +265,14 @@ Partial Friend Class OggettoMail
                 ' *****************************************
             Case TOKEN_STC_VP_AttivaAssistenza.ToUpper
                 ' Assistance flag, rendered through ToString of the field as stored.
-                StringaTrasformata = STC_AttivaAssistenza.ToString
+                StringaTrasformata = STC_VP_AttivaAssistenza.ToString
 
                 ' *****************************************
                 ' TOKEN_STC_VP_AttivaAggiornamentoAutomatico
                 ' *****************************************
             Case TOKEN_STC_VP_AttivaAggiornamentoAutomatico.ToUpper
                 ' Automatic update flag, rendered through ToString like the assistance flag.
-                StringaTrasformata = STC_AttivaAggiornamentoAutomatico.ToString
+                StringaTrasformata = STC_VP_AttivaAggiornamentoAutomatico.ToString
 
                 ' *****************************************
                 ' TOKEN_STC_VP_DataUltimoAggiornamentoAutomatico

@@ -108,9 +108,9 @@ Partial Class OggettoMail
             Case TOKEN_WSM_VP_DescrizioneCentroSubSubCosto.ToUpper
                 Ris = WSM_VP_DescrizioneCentroSubSubCosto
             Case TOKEN_WSM_VP_AttivaAssistenza.ToUpper
-                Ris = WSM_AttivaAssistenza.ToString
+                Ris = WSM_VP_AttivaAssistenza.ToString
             Case TOKEN_WSM_VP_AttivaAggiornamentoAutomatico.ToUpper
-                Ris = WSM_AttivaAggiornamentoAutomatico.ToString
+                Ris = WSM_VP_AttivaAggiornamentoAutomatico.ToString
             Case TOKEN_WSM_VP_DataUltimoAggiornamentoAutomatico.ToUpper
                 ' DATA_DUMMY marks "no date". It is turned into an empty string so the
                 ' sentinel value never shows up formatted in the mail.

@@ -104,9 +104,9 @@ Partial Friend Class OggettoMail
                 Case TOKEN_WS_VP_DescrizioneCentroSubSubCosto.ToUpper
                     EspandiToken_WS_VP = WS_VP_DescrizioneCentroSubSubCosto
                 Case TOKEN_WS_VP_AttivaAssistenza.ToUpper
-                    EspandiToken_WS_VP = WS_AttivaAssistenza.ToString
+                    EspandiToken_WS_VP = WS_VP_AttivaAssistenza.ToString
                 Case TOKEN_WS_VP_AttivaAggiornamentoAutomatico.ToUpper
-                    EspandiToken_WS_VP = WS_AttivaAggiornamentoAutomatico.ToString
+                    EspandiToken_WS_VP = WS_VP_AttivaAggiornamentoAutomatico.ToString
                 Case TOKEN_WS_VP_DataUltimoAggiornamentoAutomatico.ToUpper
                     ' DATA_DUMMY marks "no date recorded". Here it becomes an empty string instead
                     ' of the sentinel being printed as a real date.
