@@ -68,4 +68,24 @@ Public Class OggettoMailTest
         Assert.Equal("True True", Risultato)
     End Sub
 
+    ''' <summary>
+    ''' Reading the previous service's flag description neither returns nor overwrites the current
+    ''' description already loaded.
+    ''' </summary>
+    <Theory>
+    <InlineData(1)>
+    <InlineData(2)>
+    <InlineData(3)>
+    Public Sub DescrizioneFlagServizioPrecedenteNonToccaLAttuale(Numero As Integer)
+        Dim Mail = NuovaMail(Guid.NewGuid)
+        Dim Campi = BindingFlags.NonPublic Or BindingFlags.Instance
+        Mail.GetType().GetField("ES_SwDatiServizioEnterpriseCaricati_internal", Campi).SetValue(Mail, True)
+        Mail.GetType().GetField("ES_VP_SIDServizioEnterprise_internal", Campi).SetValue(Mail, New SqlGuid(Guid.NewGuid))
+        Mail.GetType().GetField("ES_SwDatiFlag" & Numero & "ServizioEnterpriseCaricati_internal", Campi).SetValue(Mail, True)
+        Mail.GetType().GetField("ES_DescrizioneFlag" & Numero & "ServizioEnterprise_internal", Campi).SetValue(Mail, "Attuale")
+        Dim Precedente = Mail.GetType().GetProperty("ES_VP_DescrizioneFlag" & Numero & "ServizioEnterprise").GetValue(Mail)
+        Assert.NotEqual("Attuale", Precedente)
+        Assert.Equal("Attuale", Mail.GetType().GetProperty("ES_DescrizioneFlag" & Numero & "ServizioEnterprise").GetValue(Mail))
+    End Sub
+
 End Class

@@ -1607,6 +1607,9 @@ Partial Friend Class OggettoMail
     Private ES_VP_DescrizioneContratto_internal As System.Data.SqlTypes.SqlString
     Private ES_VP_DescrizioneCopertura_internal As String
     Private ES_VP_DescrizioneEstesaServizioEnterprise_internal As System.Data.SqlTypes.SqlString
+    Private ES_VP_DescrizioneFlag1ServizioEnterprise_internal As String
+    Private ES_VP_DescrizioneFlag2ServizioEnterprise_internal As String
+    Private ES_VP_DescrizioneFlag3ServizioEnterprise_internal As String
     Private ES_VP_DescrizioneFornitoreSupporto_internal As String
     Private ES_VP_DescrizioneGruppoDiServizi_internal As System.Data.SqlTypes.SqlString
     Private ES_VP_DescrizioneGruppoSupporto_internal As String

@@ -113,12 +113,12 @@ Partial Friend Class OggettoMail
     End Property
     Public ReadOnly Property ES_VP_DescrizioneFlag1ServizioEnterprise() As String
         Get
-            Call CaricaDatiServizioEnterprise()
+            Call CaricaDatiServizioEnterprise_ValoriPrecedenti()
             If Not ES_VP_SwDatiFlag1ServizioEnterpriseCaricati_internal Then
                 ES_VP_SwDatiFlag1ServizioEnterpriseCaricati_internal = True
-                Call CaricaDatiFlag1Hardware(GB_SIDOrganizzazione_internal, ES_SIDFlag1ServizioEnterprise_internal, ES_DescrizioneFlag1ServizioEnterprise_internal)
+                Call CaricaDatiFlag1ServizioEnterprise(GB_SIDOrganizzazione_internal, ES_VP_SIDFlag1ServizioEnterprise_internal, ES_VP_DescrizioneFlag1ServizioEnterprise_internal)
             End If
-            Return ES_DescrizioneFlag1ServizioEnterprise_internal
+            Return ES_VP_DescrizioneFlag1ServizioEnterprise_internal
         End Get
     End Property
 
@@ -160,12 +160,12 @@ Partial Friend Class OggettoMail
     End Property
     Public ReadOnly Property ES_VP_DescrizioneFlag2ServizioEnterprise() As String
         Get
-            Call CaricaDatiServizioEnterprise()
+            Call CaricaDatiServizioEnterprise_ValoriPrecedenti()
             If Not ES_VP_SwDatiFlag2ServizioEnterpriseCaricati_internal Then
                 ES_VP_SwDatiFlag2ServizioEnterpriseCaricati_internal = True
-                Call CaricaDatiFlag2Hardware(GB_SIDOrganizzazione_internal, ES_SIDFlag2ServizioEnterprise_internal, ES_DescrizioneFlag2ServizioEnterprise_internal)
+                Call CaricaDatiFlag2ServizioEnterprise(GB_SIDOrganizzazione_internal, ES_VP_SIDFlag2ServizioEnterprise_internal, ES_VP_DescrizioneFlag2ServizioEnterprise_internal)
             End If
-            Return ES_DescrizioneFlag2ServizioEnterprise_internal
+            Return ES_VP_DescrizioneFlag2ServizioEnterprise_internal
         End Get
     End Property
 
@@ -207,12 +207,12 @@ Partial Friend Class OggettoMail
     End Property
     Public ReadOnly Property ES_VP_DescrizioneFlag3ServizioEnterprise() As String
         Get
-            Call CaricaDatiServizioEnterprise()
+            Call CaricaDatiServizioEnterprise_ValoriPrecedenti()
             If Not ES_VP_SwDatiFlag3ServizioEnterpriseCaricati_internal Then
                 ES_VP_SwDatiFlag3ServizioEnterpriseCaricati_internal = True
-                Call CaricaDatiFlag3Hardware(GB_SIDOrganizzazione_internal, ES_SIDFlag3ServizioEnterprise_internal, ES_DescrizioneFlag3ServizioEnterprise_internal)
+                Call CaricaDatiFlag3ServizioEnterprise(GB_SIDOrganizzazione_internal, ES_VP_SIDFlag3ServizioEnterprise_internal, ES_VP_DescrizioneFlag3ServizioEnterprise_internal)
             End If
-            Return ES_DescrizioneFlag3ServizioEnterprise_internal
+            Return ES_VP_DescrizioneFlag3ServizioEnterprise_internal
         End Get
     End Property
 
