@@ -6,9 +6,9 @@ Imports Microsoft.SqlServer.Server
 Partial Public Class UserDefinedFunctions
 
     ''' <summary>
-    ''' Returns True only when a row exists for the organization and workstation and the SIDHardware
-    ''' of the first row read equals SIDPostazione. Returns False when there is no row or the query
-    ''' fails.
+    ''' Returns True only when a row exists for the organization, enterprise service and workstation
+    ''' and the SIDPostazione of the first row read equals SIDPostazione. Returns False when there is
+    ''' no row or the query fails.
     ''' </summary>
     <SqlFunction(DataAccess:=DataAccessKind.Read)> _
     Public Shared _
@@ -30,16 +30,19 @@ Partial Public Class UserDefinedFunctions
         ' at all.
         objSQLConnessione = New SqlConnection("context connection=true")
         objSQLConnessione.Open()
-        comando = "select SIDHardware"
+        comando = "select SIDPostazione"
         comando += _
             " from SEGruppiDiServiziServiziEnterpriseRuoliTecniciPostazioni"
         comando += _
             " where SIDOrganizzazione = @SIDOrganizzazione"
         comando += _
             "   and SIDPostazione = @SIDPostazione"
+        comando += _
+            "   and SIDServizioEnterprise = @SIDServizioEnterprise"
         objSQLComando = New SqlCommand(comando, objSQLConnessione)
         objSQLComando.Parameters.AddWithValue("@SIDOrganizzazione", SIDOrganizzazione)
         objSQLComando.Parameters.AddWithValue("@SIDPostazione", SIDPostazione)
+        objSQLComando.Parameters.AddWithValue("@SIDServizioEnterprise", SIDServizioEnterprise)
         Try
             objDbReaderHardware = objSQLComando.ExecuteReader
         Catch ex As Exception
@@ -49,8 +52,8 @@ Partial Public Class UserDefinedFunctions
         If errore = False Then
             With objDbReaderHardware
                 If .HasRows = True Then
-                    ' With several rows and no order by, a single arbitrary row decides the
-                    ' result.
+                    ' Several rows (one per service group and technical role) all hold this
+                    ' workstation, so whichever row comes first decides the same result.
                     .Read()
                     progressivo = 0
                     SIDHardware = .GetGuid(progressivo)

@@ -1120,8 +1120,8 @@ Partial Public Class UserDefinedFunctions
 
     ''' <summary>
     ''' True when the hardware appears in any row of
-    ''' SEGruppiDiServiziServiziEnterpriseGruppiDiOggettiOggettiHardware for the organisation. A
-    ''' failed query returns False.
+    ''' SEGruppiDiServiziServiziEnterpriseGruppiDiOggettiOggettiHardware for the organisation and
+    ''' enterprise service. A failed query returns False.
     ''' </summary>
     <SqlFunction(DataAccess:=DataAccessKind.Read)> _
     Public Shared Function FNOggettoHardwareContenutoInServizioEnterprise( _
@@ -1180,8 +1180,10 @@ Partial Public Class UserDefinedFunctions
         comando = comando & " from SEGruppiDiServiziServiziEnterpriseGruppiDiOggettiOggettiHardware"
         comando = comando & " where SIDOrganizzazione = '" & SIDOrganizzazione.ToString & "'"
         comando = comando & "   and SIDHardware = '" & SIDHardware.ToString & "'"
+        comando = comando & "   and SIDServizioEnterprise = @SIDServizioEnterprise"
 
         SQLCmd = New SqlCommand(comando, ConnessioneSQL)
+        SQLCmd.Parameters.AddWithValue("@SIDServizioEnterprise", SIDServizioEnterprise)
 
         Try
             SQLDR = SQLCmd.ExecuteReader
