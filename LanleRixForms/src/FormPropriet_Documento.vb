@@ -3264,6 +3264,38 @@ Public Class FormProprietàDocumento
                 MessaggioErrore = Ex.Message
             End Try
 
+            If ErroreRilevato = True Then
+                If StringaSQLFallback1.Trim <> "" Then
+
+                    'Carica la query di fallback
+                    ErroreRilevato = False
+                    SqlComando = New SqlCommand(StringaSQLFallback1, SqlConnessione)
+                    Try
+                        SqlLettore = SqlComando.ExecuteReader
+                    Catch Ex As Exception
+                        ErroreRilevato = True
+                        MessaggioErrore = Ex.Message
+                    End Try
+
+                    If ErroreRilevato = True Then
+                        If StringaSQLFallback2.Trim <> "" Then
+
+                            'Carica la query di fallback
+                            ErroreRilevato = False
+                            SqlComando = New SqlCommand(StringaSQLFallback2, SqlConnessione)
+                            Try
+                                SqlLettore = SqlComando.ExecuteReader
+                            Catch Ex As Exception
+                                ErroreRilevato = True
+                                MessaggioErrore = Ex.Message
+                            End Try
+
+                        End If
+                    End If
+
+                End If
+            End If
+
             'Legge il risultato
             If Not ErroreRilevato Then
 

@@ -2619,6 +2619,35 @@ Public Class OLD_FormProprietàDocumento
                 DescrizioneErrore = ex.Message()
             End Try
 
+            'Se la chiamata alla procedura è fallita ed è stata fornita la Stringa fallback 1, eseguila
+            If SwErrore = True Then
+                If StringaSQLFallback1.Trim() <> "" Then
+                    SwErrore = False
+                    Comando = New SqlCommand(StringaSQLFallback1, Connessione)
+                    Try
+                        Reader = Comando.ExecuteReader()
+                    Catch ex As Exception
+                        SwErrore = True
+                        DescrizioneErrore = ex.Message
+                    End Try
+
+                    'Se la chiamata alla procedura è fallita ed è stata fornita la Stringa fallback 2, eseguila
+                    If SwErrore = True Then
+                        If StringaSQLFallback2.Trim <> "" Then
+                            SwErrore = False
+                            Comando = New SqlCommand(StringaSQLFallback2, Connessione)
+                            Try
+                                Reader = Comando.ExecuteReader()
+                            Catch ex As Exception
+                                SwErrore = True
+                                DescrizioneErrore = ex.Message
+                            End Try
+                        End If
+                    End If
+
+                End If
+            End If
+
             If SwErrore = False Then
 
                 With Reader
