@@ -48,6 +48,23 @@ Public Class PianiOperativiTest
         End Using
     End Sub
 
+    ' A step added from another step's add-new handler tells the host when its values change.
+    <Xunit.Fact>
+    Public Sub ListaOperazioniPassoAggiuntoSegnalaLeModifiche()
+        Using Padre As New System.Windows.Forms.Panel, Lista As New ListaOperazioniControlloScorrevole
+            Padre.Controls.Add(Lista)
+            Lista.CaricaDati(SERVER, "LanleRix", 5, Guid.NewGuid)
+            Dim Metodo = GetType(ListaOperazioniControlloScorrevole).GetMethod("HANDLER_AggiungiOperazioneNuova")
+            Dim Argomenti = Metodo.GetParameters().Select(Function(P) If(P.ParameterType Is GetType(String), CObj(""), If(P.ParameterType.IsValueType, Activator.CreateInstance(P.ParameterType), Nothing))).ToArray()
+            Argomenti(6) = TipoOperazionePianoOperativo.OPERAZIONE_TICKET_IT
+            Messaggi(Sub() Metodo.Invoke(Lista, Argomenti))
+            Dim Modifiche As Integer = 0
+            AddHandler Lista.ListaControlliControlloScorrevole_ValoriModificati, Sub() Modifiche += 1
+            GetType(ListaOperazioniControlloContenuto_virtual).GetMethod("LanciaEventoClasseBase_ValoriModificati", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Lista.Controls(Lista.Controls.Count - 1), Nothing)
+            Xunit.Assert.Equal(1, Modifiche)
+        End Using
+    End Sub
+
     ' A load stopped once (the window closed mid-load) does not stop every later load at once.
     <Xunit.Fact>
     Public Sub PermessiInterruzioneNonBloccaIlCaricamentoSuccessivo()

@@ -308,6 +308,7 @@ Public Class ListaOperazioniControlloScorrevole
                                                                                             SIDGruppoSupportoOperazioneGoTo)
 
         End Select
+        AddHandler ControlloOperazioneGoTo.ValoriModificati, AddressOf HANDLER_ValoriModificati
         AddHandler ControlloOperazioneGoTo.AggiungiOperazioneNuova, AddressOf HANDLER_AggiungiOperazioneNuova
         AddHandler ControlloOperazioneGoTo.RichiestaEliminaOperazioneConRenumber, AddressOf HANDLER_RichiestaEliminaOperazioneConRenumber
         AddHandler ControlloOperazioneGoTo.AggiungiOperazioneEsistente, AddressOf HANDLER_AggiungiOperazioneEsistente
