@@ -229,6 +229,12 @@ Public Class ProprietàContratto350
         SwAvvisoAzzeramentoTicketVisualizzato_internal = False
         SwAvvisoAzzeramentoDataScadenzaVisualizzato_internal = False
 
+        ' A contract not found by an earlier load left the fields locked (DisattivaControllo).
+        ' They are unlocked here; the type- and option-dependent ones follow the values loaded.
+        For Each Campo As Control In New Control() {TextBoxDescrizioneContratto, RadioButtonContrattoIndeterminato, RadioButtonContrattoAScadenza, RadioButtonContrattoPerTicket, CheckBoxConsentiSospensioneChiamate, CheckBoxConsentiAnnullamentoChiamate, CheckBoxConsentiValutazioneChiamate, CheckBoxConsentiLavorazioneChiamateMultipla, CheckBoxConsentiInserimentoManualeMinutiLavorati, TextBoxNoteContratto}
+            Campo.Enabled = True
+        Next
+
         ' GUID_NULLO as the contract SID means a new contract.
         If SIDContratto_internal <> GUID_NULLO Then
             ''contratto esistente
@@ -467,9 +473,9 @@ Public Class ProprietàContratto350
     End Sub
 
     ''' <summary>
-    ''' Only ControllaTipoContratto and ControllaVisualizzazioneControlli set controls enabled
-    ''' again, and they cover just the type-dependent and option-dependent fields. The document
-    ''' buttons are enabled again when CaricaDati loads an existing contract.
+    ''' CaricaDati enables the fields again at the next load, with ControllaTipoContratto and
+    ''' ControllaVisualizzazioneControlli for the type-dependent and option-dependent fields. The
+    ''' document buttons are enabled again when CaricaDati loads an existing contract.
     ''' </summary>
     Private Sub DisattivaControllo()
         'disattiva tutti i controlli
