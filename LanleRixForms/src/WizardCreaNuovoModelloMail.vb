@@ -381,13 +381,14 @@ Public Class WizardCreaNuovoModelloMail
             RaiseEvent TrasformaBottoneEseguiInModifica()
 
             ' The prompt is shown only when the answered flag is False and the first-load flag has
-            ' already been cleared. CaricaDati sets both flags to suppress it again.
+            ' already been cleared; the first-load check only clears that flag, so the next check
+            ' asks. CaricaDati sets both flags to suppress it again.
             If SwControlloModelloEsistenteGiàRisposto_internal = False Then
-                SwControlloModelloEsistenteGiàRisposto_internal = True
                 If SwPrimoCaricamentoFormNonEseguireControlloModelloEsistente_internal = True Then
                     'è il primo caricamento e non devo eseguire il controllo
                     SwPrimoCaricamentoFormNonEseguireControlloModelloEsistente_internal = False
                 Else
+                    SwControlloModelloEsistenteGiàRisposto_internal = True
                     'non è il primo caricamento e si deve eseguire il controllo
                     RispostasSelezionata = MsgBox(My.Resources.Resources.Il_template_esiste_già + ". " + My.Resources.Resources.Vuoi_caricarlo, MsgBoxStyle.Question Or MsgBoxStyle.YesNo, My.Resources.Resources.Attenzione)
                     If RispostasSelezionata = Windows.Forms.DialogResult.Yes Then
