@@ -302,8 +302,11 @@ Partial Public Class StoredProcedures
                                 If SwConfigurazioneInAggiornamento = False Then
 
 
+                                    ' updlock keeps the counter row locked until the commit, so a
+                                    ' second call for the same connector waits and reads the
+                                    ' counter this call writes.
                                     stringaSQL = "select UltimaRigaLog"
-                                    stringaSQL = stringaSQL & " from AggiornamentoConnettori"
+                                    stringaSQL = stringaSQL & " from AggiornamentoConnettori with (updlock)"
                                     stringaSQL = stringaSQL & " where GUIDConnettore = '" & GUIDConnettore.ToString & "'"
                                     ' The parameter is already upper-cased and trimmed, so only
                                     ' the column needs upper(). The column is not trimmed here,
