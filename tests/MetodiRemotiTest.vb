@@ -96,6 +96,20 @@ Public Class MetodiRemotiTest
         Xunit.Assert.Equal(New Date(2024, 2, 29, 10, 15, 0), Letta)
     End Sub
 
+    ' An incremental run that cannot reach RALBETO leaves the last-run time it started from.
+    <Xunit.Fact>
+    Public Sub AggiornamentoInterrottoLasciaLUltimaEsecuzionePrecedente()
+        CreaChiave().Close()
+        Dim M As New BrariDex.MetodiRemoti.Metodi
+        Dim Log = GetType(BrariDex.MetodiRemoti.Metodi).GetField("LogEventi", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+        Log.SetValue(M, New BrariDex.MetodiRemoti.LogEventi("np:nessuno", "LanleRix", 1, "PC", BrariDex.MetodiRemoti.TipoLogging.TIPO_CRITICAL_SYSTEM))
+        M.ScriviUltimaEsecuzioneProcesso(New Date(2024, 2, 29, 10, 15, 0))
+        Xunit.Assert.Equal(BrariDex.MetodiRemoti.ReturnGestioneEsecuzioneServizio.SERVIZIO_INTERROTTO_INASPETTATAMENTE, M.EseguiAggiornamentoRALBETO40("np:nessuno", "LanleRix", 1, 1, 1, "np:nessuno", "RALBETO", BrariDex.MetodiRemoti.EsecuzioneTipoAggiornamento.AGGIORNAMENTO_INCREMENTALE, BrariDex.MetodiRemoti.TipoAggiornamento.AGGIORNA_NET_BIOS, Guid.Empty, False, 0, "", "g"))
+        Dim Letta As Date
+        M.LeggiUltimaEsecuzioneProcesso(Letta)
+        Xunit.Assert.Equal(New Date(2024, 2, 29, 10, 15, 0), Letta)
+    End Sub
+
     <Xunit.Fact>
     Public Sub TimeoutSalvatiERilettiEUnConnectionTimeOutIllegibileRiportaTuttiAiMinimi()
         CreaChiave().Close()

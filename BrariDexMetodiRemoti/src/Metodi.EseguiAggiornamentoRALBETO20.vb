@@ -162,9 +162,9 @@ Partial Public Class Metodi
                 MessaggioErrore = My.Resources.Resources.Impossibile_scrivere_il_valore_UltimaEsecuzioneProcesso_Il_prossimo_aggiornamento_incrementale_potrebbe_non_essere_affidabile
                 ' The time stored here is the start of this run, taken before any RALBETO row is read.
                 ' Machines scanned while the import is running therefore fall inside the next
-                ' incremental window. The value is written even if the run later stops on a
-                ' connection or query error, so the next incremental run filters from this run's
-                ' start time. A failed write does not stop the run; only this log line records it.
+                ' incremental window. If the run later stops on a connection or query error, the
+                ' no-run value is written at the end instead. A failed write does not stop the run;
+                ' only this log line records it.
                 Me.LogEventi.ScriviRigaLog(BrariDex.Trace.TipoTrace.TRACE_NO, TipoRigaLog.TIPO_CRITICAL, MessaggioErrore, TipoOggettoRigaLog.NESSUN_OGGETTO, "", False)
             End If
 
@@ -1577,6 +1577,10 @@ Partial Public Class Metodi
             Me.LogEventi.ScriviRigaLog(BrariDex.Trace.TipoTrace.TRACE_SEMPRE, TipoRigaLog.TIPO_CRITICAL, MessaggioErrore, TipoOggettoRigaLog.NESSUN_OGGETTO, "", False)
             StatoServizioEsecuzioneAggiornamento = ReturnGestioneEsecuzioneServizio.SERVIZIO_INTERROTTO_INASPETTATAMENTE
         End Try
+
+        ' An interrupted run stores the no-run value, so the next incremental run is a complete one
+        ' and what this run did not copy is read again.
+        If StatoServizioEsecuzioneAggiornamento = ReturnGestioneEsecuzioneServizio.SERVIZIO_INTERROTTO_INASPETTATAMENTE Then ScriviUltimaEsecuzioneProcesso(DATA_DUMMY)
 
         'Azzera la percentuale di avanzamento
         PercentualeEsecuzioneServizioAggiornamento = 0

@@ -2062,6 +2062,10 @@ Partial Public Class Metodi
             Risultato = ReturnGestioneEsecuzioneServizio.SERVIZIO_INTERROTTO_INASPETTATAMENTE
         End Try
 
+        ' An interrupted run puts back the last-run time it read, or with none the no-run value
+        ' (so the next incremental run is a complete one), and what it did not copy is read again.
+        If Risultato = ReturnGestioneEsecuzioneServizio.SERVIZIO_INTERROTTO_INASPETTATAMENTE Then Me.ScriviUltimaEsecuzioneProcesso(If(UltimaStringaQuery <> "", DateAdd(DateInterval.Minute, 1, UltimaDataAggiornamento), DATA_DUMMY))
+
         ' Reset on every path that reaches the end, so a finished or interrupted run both leave
         ' progress at 0.
         Me.PercentualeEsecuzioneServizioAggiornamento = 0

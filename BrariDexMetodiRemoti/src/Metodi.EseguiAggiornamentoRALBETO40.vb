@@ -137,8 +137,7 @@ Partial Public Class Metodi
                 ' DataEsecuzione was captured before either RALBETO query runs, and it is stored
                 ' before any machine is copied. The next incremental run therefore starts from the
                 ' moment this run began, so scans that arrive while this run is in progress are
-                ' picked up next time. The stored time does not depend on how this run ends: after
-                ' an aborted run, the next incremental run still starts from this timestamp.
+                ' picked up next time. An interrupted run puts the earlier time back at the end.
                 Case ReturnGestionePianificazione.SCRITTURA_ULTIMA_ESECUZIONE_ESEGUITA
                     'Tutto OK
                 Case Else
@@ -2421,6 +2420,10 @@ Partial Public Class Metodi
             StatoServizioAggiornamento = ReturnGestioneEsecuzioneServizio.SERVIZIO_INTERROTTO_INASPETTATAMENTE
             EseguiAggiornamentoRALBETO40 = ReturnGestioneEsecuzioneServizio.SERVIZIO_INTERROTTO_INASPETTATAMENTE
         End Try
+
+        ' An interrupted run puts back the last-run time it read, or with none the no-run value
+        ' (so the next incremental run is a complete one), and what it did not copy is read again.
+        If EseguiAggiornamentoRALBETO40 = ReturnGestioneEsecuzioneServizio.SERVIZIO_INTERROTTO_INASPETTATAMENTE Then ScriviUltimaEsecuzioneProcesso(If(strDataUltimaEsecuzione <> "", DateAdd(DateInterval.Minute, 1, UltimaEsecuzioneProcesso), DATA_DUMMY))
 
         ' The progress value is reset on every exit path that reaches this line. It reads 0 both
         ' before a run starts and after it ends, and never keeps the last value.

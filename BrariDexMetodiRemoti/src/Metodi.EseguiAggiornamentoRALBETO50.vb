@@ -186,8 +186,8 @@ Partial Public Class Metodi
             End Select
 
             ' The start time is stored as the last successful run before any RALBETO data is read. The
-            ' next incremental run therefore compares LastHWScan against this moment even if this
-            ' run fails or stops part way through the machine list. Taking Date.Now before the
+            ' next incremental run therefore compares LastHWScan against this moment; a run that is
+            ' interrupted puts the earlier time back at the end. Taking Date.Now before the
             ' queries means a machine scanned while this run is working gets a LastHWScan after
             ' the stored value and is read again next time. If the write fails, the problem is
             ' only logged as critical and the update carries on.
@@ -2418,6 +2418,10 @@ Partial Public Class Metodi
             StatoServizioAggiornamento = ReturnGestioneEsecuzioneServizio.SERVIZIO_INTERROTTO_INASPETTATAMENTE
             EseguiAggiornamentoRALBETO50 = ReturnGestioneEsecuzioneServizio.SERVIZIO_INTERROTTO_INASPETTATAMENTE
         End Try
+
+        ' An interrupted run puts back the last-run time it read, or with none the no-run value
+        ' (so the next incremental run is a complete one), and what it did not copy is read again.
+        If EseguiAggiornamentoRALBETO50 = ReturnGestioneEsecuzioneServizio.SERVIZIO_INTERROTTO_INASPETTATAMENTE Then ScriviUltimaEsecuzioneProcesso(If(DataUltimaEsecuzioneSQL <> "", DateAdd(DateInterval.Minute, 1, UltimaEsecuzione), DATA_DUMMY))
 
         ' This sits after the Try, so the progress value goes back to 0 on every way out of the
         ' method, including after an exception.
