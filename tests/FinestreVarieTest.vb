@@ -5,7 +5,7 @@ Imports LanleRix.ImageControls
 Imports LanleRix.StoredProcedures
 
 ''' <summary>
-''' 007 Forms: the rating dialog, the contract properties dialog, the manual work period,
+''' 007 Forms: the rating dialog, the contract properties dialog, the supplier panel, the manual work period,
 ''' the inherited enterprise services list and the dependent-tickets diagram, with a database (here a
 ''' server that fails at once) out of reach.
 ''' </summary>
@@ -43,6 +43,14 @@ Public Class FinestreVarieTest
             Messaggi(Sub() Contratto.CaricaDati(SERVER, "LanleRix", 5, Guid.NewGuid, Guid.NewGuid, Guid.NewGuid))
             Xunit.Assert.True(Trova(Of Button)(Contratto, "ButtonAggiungiDocumentoAContratto").Enabled)
             Xunit.Assert.True(Trova(Of Button)(Contratto, "ButtonEliminaDocumentoDaContratto").Enabled)
+        End Using
+    End Sub
+
+    ' A supplier that cannot be read shows why, instead of passing for loaded.
+    <Xunit.Fact>
+    Public Sub FornitoreIllegibileMostraLErrore()
+        Using Fornitore As New ControlloFornitore350
+            Xunit.Assert.Equal(1, Messaggi(Sub() Fornitore.CaricaDati(SERVER, "LanleRix", 5, Guid.NewGuid, Guid.NewGuid)).Count)
         End Using
     End Sub
 

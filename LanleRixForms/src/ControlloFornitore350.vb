@@ -230,13 +230,13 @@ Public Class ControlloFornitore350
         Else
 
             Connessione = New SqlConnection(LogiXSP.StringaConnessione(NomeServer, NomeDatabase))
-            ' If the connection fails, the fields keep what they already showed, and ValoriSalvati
-            ' is still raised at the end.
+            ' If the connection fails, the error is shown, the fields keep what they already
+            ' showed, and ValoriSalvati is still raised at the end.
             Try
                 Connessione.Open()
             Catch ex As Exception
                 SwErrore = True
-                Dim MessaggioErrore As String = ex.Message
+                MsgBox(ex.Message, MsgBoxStyle.Critical, My.Resources.Attenzione)
             End Try
 
             If Not SwErrore Then
@@ -258,7 +258,7 @@ Public Class ControlloFornitore350
                     ReaderDittaDichiarante = Comando.ExecuteReader()
                 Catch ex As Exception
                     SwErrore = True
-                    Dim MessaggioErrore As String = ex.Message
+                    MsgBox(ex.Message, MsgBoxStyle.Critical, My.Resources.Attenzione)
                 End Try
 
                 If Not SwErrore Then
