@@ -1354,11 +1354,11 @@ Partial Public Class FormCaricamentoDatiTabellaLogEreditato302
                                                 ' PosizioneOrigineOggetto describes the row's
                                                 ' workstation, OggettoPostazione.
                                                 ' PosizioneDestinazioneOggetto describes the one
-                                                ' held in OggettoPostazioneNew. The messages below
-                                                ' use them with that meaning.
+                                                ' the object was found at, OggettoPostazioneOld.
+                                                ' The messages below use them with that meaning.
                                                 PosizioneOrigineOggetto = StringaPosizionePostazione(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, OggettoOrganizzazione, OggettoPostazione)
 
-                                                PosizioneDestinazioneOggetto = StringaPosizionePostazione(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, OggettoOrganizzazioneCorrente, OggettoPostazioneNew)
+                                                PosizioneDestinazioneOggetto = StringaPosizionePostazione(NomeServer_internal, NomeDataBase_internal, ConnectionTimeOut_internal, OggettoOrganizzazioneCorrente, OggettoPostazioneOld)
 
                                                 ' SwTrasferimentoOggettoConfermato works like the
                                                 ' similar-object flag. Once the dialog sets it,
